@@ -1,0 +1,329 @@
+Partial Public Class Formulas
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Solves σ = N / A for the missing size. Profile mode gives an area (knownL = 1), breedte
+    ''' gives b, and hoogte gives h. Units are kN and kN/cm², so the result is in cm² or cm. For
+    ''' example, N = 120 kN, σ = 1.2 kN/cm² and h = 20 cm give b = 120 / (1.2 * 20) = 5 cm.
+    ''' </summary>
+    Public Sub minN(ByRef max As Double, ByRef breedte As Boolean, ByRef hoogte As Boolean, ByRef detail As Boolean)
+        RTBTensionCalculations.AddText("Normaalspanning σ = N / A => A = N / σ " & ControlChars.CrLf, Color.Yellow, False)
+        Dim missingdim As String = "A"
+        Dim toelbSpanning As Double
+        Dim knownL As Double
+        ' With neither flag set, knownL stays 1 so that the same division in the result line
+        ' yields an area instead of a length.
+        If Not ((breedte = True) Or (hoogte = True)) Then
+            toelbSpanning = StringToDouble(TSigma.Text)
+            knownL = 1
+        Else
+            If detail = True Then RTBTensionCalculations.AddText("     => b*h = N / σ" & ControlChars.CrLf, Color.Yellow, False)
+            If breedte = True Then
+                RTBTensionCalculations.AddText("     => b = N / (σ * h)" & ControlChars.CrLf, Color.Yellow, False)
+                knownL = StringToDouble(THoogte.Text)
+                missingdim = "b"
+            ElseIf hoogte = True Then
+                RTBTensionCalculations.AddText("     => h = N / (σ * b)" & ControlChars.CrLf, Color.Yellow, False)
+                missingdim = "h"
+                knownL = StringToDouble(TBasis.Text)
+            End If
+            toelbSpanning = StringToDouble(TSigma.Text)
+        End If
+        If detail = True Then
+            RTBTensionCalculations.AddText("     Gegeven:" & ControlChars.CrLf & "          Nmax = " & CStr(R3(max)) & "kN" & ControlChars.CrLf & "          toelaatbare spanning = " & CStr(R3(toelbSpanning)) & "kN/cm²" & ControlChars.CrLf, Color.LightGreen, False)
+            If (breedte = True) Or (hoogte = True) Then
+                RTBTensionCalculations.AddText("          " & missingdim & " = " & CStr(knownL) & "cm", Color.LightGreen, False)
+            End If
+            RTBTensionCalculations.AddText(ControlChars.CrLf & ControlChars.CrLf, Color.LightGreen, False)
+            RTBTensionCalculations.AddText("     Berekening:" & ControlChars.CrLf, Color.LightGreen, False)
+            RTBTensionCalculations.AddText("          " & missingdim & " = " & CStr(R3(max)) & " / ", Color.LightGreen, False)
+            If (breedte = True) Or (hoogte = True) Then
+                RTBTensionCalculations.AddText("(" & CStr(R3(toelbSpanning)) & " * " & CStr(knownL) & ")" & ControlChars.CrLf, Color.LightGreen, False)
+            Else
+                RTBTensionCalculations.AddText(CStr(R3(toelbSpanning)) & ControlChars.CrLf, Color.LightGreen, False)
+            End If
+        End If
+        If detail = True Then
+            RTBTensionCalculations.AddText("     ", Color.LightGreen, False)
+        End If
+        ' A σ of zero makes this Infinity, or NaN when N is also zero. In the profile branch no
+        ' row can then pass the > test, so the "no HEA profile" message is shown.
+        RTBTensionCalculations.AddText("     => " & missingdim & " = " & CStr(R3(max / (toelbSpanning * knownL))), Color.LightGreen, False)
+        If (hoogte = True) Or (breedte = True) Then
+            RTBTensionCalculations.AddText("cm" & ControlChars.CrLf, Color.LightGreen, False)
+            RTBTensionCalculations.AddText("     De balk moet minimaal " & CStr(R1(max / (toelbSpanning * knownL))) & "cm ", Color.LightGreen, False)
+            If hoogte = True Then
+                RTBTensionCalculations.AddText("hoog zijn", Color.LightGreen, False)
+            Else
+                RTBTensionCalculations.AddText("breed zijn", Color.LightGreen, False)
+            End If
+        Else
+            ' From here on hoogte is only a "profile found" flag. Because it is ByRef, a variable
+            ' passed by the caller also ends up changed.
+            hoogte = False
+            RTBTensionCalculations.AddText("cm²" & ControlChars.CrLf, Color.LightGreen, False)
+            ' Rows 0 to 23 are scanned in order and the first one that passes is taken. The table
+            ' must have at least 24 rows, sorted by increasing area, for this to give the smallest
+            ' fitting profile.
+            For i = 0 To 23
+                ' Column 2 is divided by 100 before it is compared with the cm² result. The test
+                ' is strictly greater, so a row whose area exactly equals the requirement is
+                ' skipped. For example, a required A of 21.28 cm² accepts a row holding 2530 (25.3
+                ' cm²).
+                If CDbl(profielen.Rows(i).Item(2)) / 100 > max / (toelbSpanning * knownL) Then
+                    If i = 0 Then
+                        RTBTensionCalculations.AddText("     Een " & CStr(profielen.Rows(i).Item(0)) & " volstaat reeds met een A = " & CStr(CDbl(profielen.Rows(i).Item(2)) / 100) & "cm²", Color.LightGreen, False)
+                    Else
+                        RTBTensionCalculations.AddText("     Er is minimum een " & CStr(profielen.Rows(i).Item(0)) & " nodig met een A = " & CStr(CDbl(profielen.Rows(i).Item(2)) / 100) & "cm²", Color.LightGreen, False)
+                    End If
+                    profiel = i
+                    hoogte = True
+                    Exit For
+                End If
+            Next
+            If hoogte = False Then
+                RTBTensionCalculations.AddText("Er is geen HEA profiel dat groot genoeg is. Het grootste profiel heeft een A= " & CStr(CDbl(profielen.Rows(23).Item(2))) & "cm² en is nog steeds te klein", Color.Red, False)
+                ' 24 is one past the last scanned row and marks that no profile was found.
+                profiel = 24
+            End If
+        End If
+        RTBTensionCalculations.AddText(ControlChars.CrLf & ControlChars.CrLf, Color.LightGreen, False)
+    End Sub
+    ''' <summary>
+    ''' Writes the worked calculation for the mode that is chosen: stresses (Radiospanning), minimum
+    ''' sizes (Radiodims) or maximum loads (RadioKrachten). TabControl2 index 1 runs N, V and M
+    ''' together without detail. Indexes 2, 3 and 4 run N, V or M alone with detail. Any other index
+    ''' writes nothing before Ready.
+    ''' </summary>
+    Public Sub CalculateTensions()
+        ' The maxima are read by position: 0 is N in kN, 1 is V in kN and 2 is M in kNm.
+        Dim U() As Double = NTMConstr.maxima
+        RTBTensionCalculations.Clear()
+        ' With invalid beam data, the normal-force tab is shown with an error, and nothing is
+        ' calculated and Ready is not called.
+        If ongeldig.Visible Then
+            TabControl2.SelectedIndex = 2
+            RTBTensionCalculations.AddText("Ongeldige balkgegevens ingevoerd", Color.Red, False)
+        Else
+            If Radiospanning.Checked Then
+                If TabControl2.SelectedIndex = 1 Then
+                    If ProfielRadio.Checked Then
+                        ' If ComboBox1 has no selection, SelectedIndex is -1 and this lookup
+                        ' throws.
+                        RTBTensionCalculations.AddText("BEREKENING SPANNINGEN IN PROFIEL " & CStr(ComboBox1.Items(ComboBox1.SelectedIndex)) & " MET N=" & CStr(R3(U(0))) & "kN, V=" & CStr(R3(U(1))) & "kN, M=" & CStr(R3(U(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
+                        N(U(0), True, False)
+                        Vprofile(U(1), False)
+                        MProfile(U(2), False)
+                    Else
+                        RTBTensionCalculations.AddText("BEREKENING SPANNINGEN IN RECHTHOEKIGE BALK MET N=" & CStr(R3(U(0))) & "kN, V=" & CStr(R3(U(1))) & "kN, M=" & CStr(R3(U(2))) & "kNm, b=" & TBasis.Text & "cm, h=" & THoogte.Text & "cm" & ControlChars.CrLf, Color.Pink, True)
+                        N(U(0), False, False)
+                        VRectangle(U(1), False)
+                        MRectangle(U(2), False)
+                    End If
+                ElseIf TabControl2.SelectedIndex = 2 Then
+                    If ProfielRadio.Checked Then
+                        RTBTensionCalculations.AddText("BEREKENING NORMAALSPANNING IN PROFIEL " & CStr(ComboBox1.Items(ComboBox1.SelectedIndex)) & " MET N= " & CStr(R3(U(0))) & "kN" & ControlChars.CrLf, Color.Pink, True)
+                        N(U(0), True, True)
+                    Else
+                        RTBTensionCalculations.AddText("BEREKENING NORMAALSPANNING IN RECHTHOEKIGE BALK MET N= " & CStr(R3(U(0))) & "kN, b=" & TBasis.Text & "cm, h=" & THoogte.Text & "cm" & ControlChars.CrLf, Color.Pink, True)
+                        N(U(0), False, True)
+                    End If
+                ElseIf TabControl2.SelectedIndex = 3 Then
+                    If ProfielRadio.Checked Then
+                        RTBTensionCalculations.AddText("BEREKENING SCHUIFSPANNING IN PROFIEL " & CStr(ComboBox1.Items(ComboBox1.SelectedIndex)) & " MET V= " & CStr(R3(U(1))) & "kN" & ControlChars.CrLf, Color.Pink, True)
+                        Vprofile(U(1), True)
+                    Else
+                        RTBTensionCalculations.AddText("BEREKENING SCHUIFSPANNING IN RECHTHOEKIGE BALK MET V= " & CStr(R3(U(1))) & "kN, b=" & TBasis.Text & "cm, h=" & THoogte.Text & "cm" & ControlChars.CrLf, Color.Pink, True)
+                        VRectangle(U(1), True)
+                    End If
+                ElseIf TabControl2.SelectedIndex = 4 Then
+                    If ProfielRadio.Checked Then
+                        RTBTensionCalculations.AddText("BEREKENING BUIGSPANNING IN PROFIEL " & CStr(ComboBox1.Items(ComboBox1.SelectedIndex)) & " MET  M= " & CStr(R3(U(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
+                        MProfile(U(2), True)
+                    Else
+                        RTBTensionCalculations.AddText("BEREKENING BUIGSPANNING IN RECHTHOEKIGE BALK MET M= " & CStr(R3(U(2))) & "kNm, b=" & TBasis.Text & "cm, h=" & THoogte.Text & "cm" & ControlChars.CrLf, Color.Pink, True)
+                        MRectangle(U(2), True)
+                    End If
+                End If
+            ElseIf Radiodims.Checked Then
+                If TabControl2.SelectedIndex = 1 Then
+                    If ProfielRadio.Checked Then
+                        RTBTensionCalculations.AddText("BEREKENING MINIMUM HEA-PROFIEL MET N=" & CStr(R3(U(0))) & "kN, V=" & CStr(R3(U(1))) & "kN, M=" & CStr(R3(U(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
+                        ' In the combined tab, N, V and M are each worked out separately without
+                        ' detail, one after the other.
+                        minN(U(0), False, False, False)
+                        minVprofiel(U(1), False)
+                        minMprofiel(U(2), False)
+                    Else
+                        If Radiobreedte.Checked Then
+                            RTBTensionCalculations.AddText("BEREKENING MINIMUM BREEDTE IN RECHTHOEKIGE BALK MET EEN HOOGTE VAN " & THoogte.Text & "cm EN N=" & CStr(R3(U(0))) & "kN, V=" & CStr(R3(U(1))) & "kN, M=" & CStr(R3(U(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
+                            ' The breedte and hoogte arguments follow Radiobreedte, so exactly one
+                            ' of them is True for a rectangular beam.
+                            minN(U(0), True, False, False)
+                            minVbalk(U(1), False, False)
+                            minMbalk(U(2), False, False)
+                        Else
+                            RTBTensionCalculations.AddText("BEREKENING MINIMUM HOOGTE IN RECHTHOEKIGE BALK MET EEN BREEDTE VAN " & TBasis.Text & "cm EN N=" & CStr(R3(U(0))) & "kN, V=" & CStr(R3(U(1))) & "kN, M=" & CStr(R3(U(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
+                            minN(U(0), False, True, False)
+                            minVbalk(U(1), True, False)
+                            minMbalk(U(2), True, False)
+                        End If
+                    End If
+                ElseIf TabControl2.SelectedIndex = 2 Then
+                    If ProfielRadio.Checked Then
+                        RTBTensionCalculations.AddText("BEREKENING MINIMUM HEA-PROFIEL MET N= " & CStr(R3(U(0))) & "kN" & ControlChars.CrLf, Color.Pink, True)
+                        minN(U(0), False, False, True)
+                    Else
+                        If Radiobreedte.Checked Then
+                            RTBTensionCalculations.AddText("BEREKENING MINIMUM BREEDTE IN RECHTHOEKIGE BALK MET EEN HOOGTE VAN " & THoogte.Text & "cm EN N= " & CStr(R3(U(0))) & "kN" & ControlChars.CrLf, Color.Pink, True)
+                            minN(U(0), True, False, True)
+                        Else
+                            RTBTensionCalculations.AddText("BEREKENING MINIMUM HOOGTE IN RECHTHOEKIGE BALK MET EEN BREEDTE VAN " & TBasis.Text & "cm EN N= " & CStr(R3(U(0))) & "kN" & ControlChars.CrLf, Color.Pink, True)
+                            minN(U(0), False, True, True)
+                        End If
+                    End If
+                ElseIf TabControl2.SelectedIndex = 3 Then
+                    If ProfielRadio.Checked Then
+                        RTBTensionCalculations.AddText("BEREKENING MINIMUM HEA-PROFIEL MET V= " & CStr(R3(U(1))) & "kN" & ControlChars.CrLf, Color.Pink, True)
+                        minVprofiel(U(1), True)
+                    Else
+                        If Radiobreedte.Checked Then
+                            RTBTensionCalculations.AddText("BEREKENING MINIMUM BREEDTE IN RECHTHOEKIGE BALK MET EEN HOOGTE VAN " & THoogte.Text & "cm EN V= " & CStr(R3(U(1))) & "kN" & ControlChars.CrLf, Color.Pink, True)
+                            minVbalk(U(1), False, True)
+                        Else
+                            RTBTensionCalculations.AddText("BEREKENING MINIMUM HOOGTE IN RECHTHOEKIGE BALK MET EEN BREEDTE VAN " & TBasis.Text & "cm EN V= " & CStr(R3(U(1))) & "kN" & ControlChars.CrLf, Color.Pink, True)
+                            minVbalk(U(1), True, True)
+                        End If
+                    End If
+                ElseIf TabControl2.SelectedIndex = 4 Then
+                    If ProfielRadio.Checked Then
+                        RTBTensionCalculations.AddText("BEREKENING MINIMUM HEA-PROFIEL MET M = " & CStr(R3(U(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
+                        minMprofiel(U(2), True)
+                    Else
+                        If Radiobreedte.Checked Then
+                            RTBTensionCalculations.AddText("BEREKENING MINIMUM BREEDTE IN RECHTHOEKIGE BALK MET EEN HOOGTE VAN " & THoogte.Text & "cm EN M= " & CStr(R3(U(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
+                            minMbalk(U(2), False, True)
+                        Else
+                            RTBTensionCalculations.AddText("BEREKENING MINIMUM HOOGTE IN RECHTHOEKIGE BALK MET EEN BREEDTE VAN " & TBasis.Text & "cm EN M= " & CStr(R3(U(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
+                            minMbalk(U(2), True, True)
+                        End If
+                    End If
+                End If
+            ElseIf RadioKrachten.Checked Then
+                If TabControl2.SelectedIndex = 1 Then
+                    If ProfielRadio.Checked Then
+                        RTBTensionCalculations.AddText("BEREKENING MAXIMUM N, V, M IN PROFIEL" & ControlChars.CrLf, Color.Pink, True)
+                        MaxN(True, False)
+                        maxVprofiel(False)
+                        maxMprofiel(False)
+                    Else
+                        RTBTensionCalculations.AddText("BEREKENING MAXIMUM N, V, M IN RECHTHOEKIGE BALK MET b=" & TBasis.Text & "cm, h=" & THoogte.Text & "cm" & ControlChars.CrLf, Color.Pink, True)
+                        MaxN(False, False)
+                        maxVbalk(False)
+                        maxMbalk(False)
+                    End If
+                ElseIf TabControl2.SelectedIndex = 2 Then
+                    If ProfielRadio.Checked Then
+                        RTBTensionCalculations.AddText("BEREKENING MAXIMUM NORMAALKRACHT IN PROFIEL " & CStr(ComboBox1.Items(ComboBox1.SelectedIndex)) & ControlChars.CrLf, Color.Pink, True)
+                        MaxN(True, True)
+                    Else
+                        RTBTensionCalculations.AddText("BEREKENING MAXIMUM NORMAALKRACHT IN RECHTHOEKIGE BALK MET b=" & TBasis.Text & "cm, h=" & THoogte.Text & "cm" & ControlChars.CrLf, Color.Pink, True)
+                        MaxN(False, True)
+                    End If
+                ElseIf TabControl2.SelectedIndex = 3 Then
+                    If ProfielRadio.Checked Then
+                        RTBTensionCalculations.AddText("BEREKENING MAXIMUM DWARSKRACHT IN PRFOFIEL" & CStr(ComboBox1.Items(ComboBox1.SelectedIndex)) & ControlChars.CrLf, Color.Pink, True)
+                        maxVprofiel(True)
+                    Else
+                        RTBTensionCalculations.AddText("BEREKENING MAXIMUM DWARSKRACHT IN RECHTHOEKIGE BALK MET b=" & TBasis.Text & "cm, h=" & THoogte.Text & "cm" & ControlChars.CrLf, Color.Pink, True)
+                        maxVbalk(True)
+                    End If
+                ElseIf TabControl2.SelectedIndex = 4 Then
+                    If ProfielRadio.Checked Then
+                        RTBTensionCalculations.AddText("BEREKENING MAXIMUM MOMENT IN PROFIEL" & CStr(ComboBox1.Items(ComboBox1.SelectedIndex)) & ControlChars.CrLf, Color.Pink, True)
+                        maxMprofiel(True)
+                    Else
+                        RTBTensionCalculations.AddText("BEREKENING MAXIMUM MOMENT IN RECHTHOEKIGE BALK MET b=" & TBasis.Text & "cm, h=" & THoogte.Text & "cm" & ControlChars.CrLf, Color.Pink, True)
+                        maxMbalk(True)
+                    End If
+                End If
+            End If
+            ' Ready is called once, after all text for the chosen mode has been added.
+            RTBTensionCalculations.Ready()
+        End If
+    End Sub
+    Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs)
+        Update1()
+    End Sub
+    Sub Update1()
+        Dim N As Integer = ComboBox1.SelectedIndex
+        ' The boxes are enabled first so that index 0 always leaves them editable, whatever the
+        ' earlier choice was.
+        TA.Enabled = True
+        TI.Enabled = True
+        TW.Enabled = True
+        LinkLabel1.Visible = True
+        ' SelectedIndex is -1 when nothing is selected, so that case takes the restore branch just
+        ' like index 0.
+        If N > 0 Then
+            ' Saves what the boxes hold before ShowprofileData fills them, so that choosing index
+            ' 0 later can put those values back. CDbl throws InvalidCastException if any box is
+            ' not numeric, and then the profile is not shown.
+            specialb = CDbl(Tb.Text)
+            specialI = CDbl(TI.Text)
+            specialW = CDbl(TW.Text)
+            specialA = CDbl(TA.Text)
+            specialBBuiten = CDbl(TBBuiten.Text)
+            specialHBuiten = CDbl(THBuiten.Text)
+            specialcy = CDbl(TCY.Text)
+            specialcz = CDbl(TCZ.Text)
+            GroupBox5.Visible = False
+            ShowprofileData(N)
+            ' Disabling happens after ShowprofileData so that the table values are already in
+            ' place when the boxes are locked.
+            TA.Enabled = False
+            TI.Enabled = False
+            TW.Enabled = False
+            LinkLabel1.Visible = False
+            profielhoogte.Visible = True
+            profielbreedte.Visible = True
+            profiellijf.Visible = True
+            profielflens.Visible = True
+        Else
+            GroupBox5.Visible = True
+            ' Puts back the values saved the last time a table profile was chosen.
+            Tb.Text = CStr(specialb)
+            TI.Text = CStr(specialI)
+            TW.Text = CStr(specialW)
+            TA.Text = CStr(specialA)
+            TBBuiten.Text = CStr(specialBBuiten)
+            THBuiten.Text = CStr(specialHBuiten)
+            TCY.Text = CStr(specialcy)
+            TCZ.Text = CStr(specialcz)
+        End If
+    End Sub
+    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs)
+        Update2()
+    End Sub
+    ''' <summary>
+    ''' Index 0 of ComboBox2 is a user-entered material. A higher index fills G, E, σ and τ through
+    ''' ShowMaterial and locks them. Unlike Update1, nothing is saved or restored, so the table
+    ''' values stay in the boxes after switching back to index 0.
+    ''' </summary>
+    Sub Update2()
+        Dim N As Integer = ComboBox2.SelectedIndex
+        ' The boxes are enabled first so that index 0, or no selection, always leaves them
+        ' editable.
+        TG.Enabled = True
+        TE.Enabled = True
+        TSigma.Enabled = True
+        TTau.Enabled = True
+        If N > 0 Then
+            ShowMaterial(N)
+            TG.Enabled = False
+            TE.Enabled = False
+            TSigma.Enabled = False
+            TTau.Enabled = False
+        End If
+    End Sub
+End Class

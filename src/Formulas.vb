@@ -1,0 +1,181 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Partial Public Class Formulas
+    Inherits System.Windows.Forms.Form
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    ''' <summary>
+    ''' WithEvents lets event handlers bind to these controls through Handles clauses; assigning a
+    ''' different control to one of these fields moves those handlers to the new instance.
+    ''' </summary>
+    Friend WithEvents TabFuncties As TabPage
+    Friend WithEvents Label18 As Label
+    Friend WithEvents tbFinal As RichTextBox
+    Friend WithEvents tbFunctions As RichTextBox
+    Friend WithEvents TabReactions As TabPage
+    Friend WithEvents TabControl1 As TabControl
+    Friend WithEvents TabSpanningen As TabPage
+    Friend WithEvents GroupBox4 As GroupBox
+    Friend WithEvents TAfst As NumericTextBoxSpanningen
+    Friend WithEvents TTau As NumericTextBoxSpanningen
+    Friend WithEvents TSigma As NumericTextBoxSpanningen
+    Friend WithEvents TE As NumericTextBoxSpanningen
+    Friend WithEvents TG As NumericTextBoxSpanningen
+    Friend WithEvents TW As NumericTextBoxSpanningen
+    Friend WithEvents TI As NumericTextBoxSpanningen
+    Friend WithEvents Tb As NumericTextBoxSpanningen
+    Friend WithEvents THoogte As NumericTextBoxSpanningenForI
+    Friend WithEvents TBasis As NumericTextBoxSpanningenForI
+    Friend WithEvents Labelb As Label
+    Friend WithEvents LabelbE As Label
+    Friend WithEvents LinkLabel1 As LinkLabel
+    Friend WithEvents Label22 As Label
+    Friend WithEvents Label23 As Label
+    Friend WithEvents Label26 As Label
+    Friend WithEvents LabelOE As Label
+    Friend WithEvents Label25 As Label
+    Friend WithEvents Label24 As Label
+    Friend WithEvents Label20 As Label
+    Friend WithEvents Label21 As Label
+    Friend WithEvents Label17 As Label
+    Friend WithEvents ComboBox2 As ComboBox
+    Friend WithEvents Label15 As Label
+    Friend WithEvents Label16 As Label
+    Friend WithEvents Label13 As Label
+    Friend WithEvents Label14 As Label
+    Friend WithEvents Label12 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Label19 As Label
+    Friend WithEvents profielEG As Label
+    Friend WithEvents profiellijf As Label
+    Friend WithEvents profielflens As Label
+    Friend WithEvents profielbreedte As Label
+    Friend WithEvents profielhoogte As Label
+    Friend WithEvents ComboBox1 As ComboBox
+    Friend WithEvents ongeldig As Label
+    Friend WithEvents LAresult As Label
+    Friend WithEvents Label11 As Label
+    Friend WithEvents Label10 As Label
+    Friend WithEvents LIResult As Label
+    Friend WithEvents LIberekening As Label
+    Friend WithEvents Label9 As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label6 As Label
+    Friend WithEvents labelx As Label
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents GroupBox1 As GroupBox
+    Friend WithEvents GroupBox2 As GroupBox
+    Friend WithEvents Radiobreedte As RadioButton
+    Friend WithEvents Radiohoogte As RadioButton
+    Friend WithEvents Radiodims As RadioButton
+    Friend WithEvents RadioKrachten As RadioButton
+    Friend WithEvents Radiospanning As RadioButton
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents TabControl2 As TabControl
+    Friend WithEvents TabPage4 As TabPage
+    Friend WithEvents TabPage5 As TabPage
+    Friend WithEvents TabPage6 As TabPage
+    Friend WithEvents TabPage7 As TabPage
+    Friend WithEvents TabPage8 As TabPage
+    Friend WithEvents GroupBox3 As GroupBox
+    Friend WithEvents ProfielRadio As RadioButton
+    Friend WithEvents RechthoekRadio As RadioButton
+    Friend WithEvents Rechthoekgroup As GroupBox
+    Friend WithEvents ProfielGroup As GroupBox
+    Friend WithEvents TS As NumericTextBoxSpanningen
+    Friend WithEvents LabelS As Label
+    Friend WithEvents labelSE As Label
+    Friend WithEvents GroupBox5 As GroupBox
+    Friend WithEvents Label30 As Label
+    Friend WithEvents Label31 As Label
+    Friend WithEvents Label32 As Label
+    Friend WithEvents Label33 As Label
+    Friend WithEvents Label7 As Label
+    Friend WithEvents Label28 As Label
+    Friend WithEvents Label27 As Label
+    Friend WithEvents Label29 As Label
+    Friend WithEvents TA As NumericTextBoxSpanningenForS
+    Friend WithEvents TCY As NumericTextBoxSpanningenForS
+    Friend WithEvents TCZ As NumericTextBoxSpanningenForS
+    Friend WithEvents TBBuiten As NumericTextBoxSpanningenForS
+    Friend WithEvents THBuiten As NumericTextBoxSpanningenForS
+    Friend WithEvents LinkLabel2 As LinkLabel
+    Friend WithEvents TabEG As TabPage
+    Friend WithEvents ComboTeller As ComboBox
+    Friend WithEvents Label42 As Label
+    Friend WithEvents Label41 As Label
+    Friend WithEvents Label40 As Label
+    Friend WithEvents o2Text As NumericTextboxEigengewichten
+    Friend WithEvents o1Text As NumericTextboxEigengewichten
+    Friend WithEvents lText As NumericTextboxEigengewichten
+    Friend WithEvents dTekst As NumericTextboxEigengewichten
+    Friend WithEvents Label39 As Label
+    Friend WithEvents Label38 As Label
+    Friend WithEvents Label37 As Label
+    Friend WithEvents Label36 As Label
+    Friend WithEvents Label35 As Label
+    Friend WithEvents Label34 As Label
+    Friend WithEvents Label46 As Label
+    Friend WithEvents Label45 As Label
+    Friend WithEvents Label44 As Label
+    Friend WithEvents Label43 As Label
+    Friend WithEvents RTGewichtberekening As CustomRichTextbox
+    Friend WithEvents OngeldigLabel2 As Label
+    Friend WithEvents Label47 As Label
+    Friend WithEvents ComboNoemer As ComboBox
+    Friend WithEvents Label48 As Label
+    Friend WithEvents dLabel As Label
+    Friend WithEvents oLabel As Label
+    Friend WithEvents lLabel As Label
+    Friend WithEvents Label49 As Label
+    Friend WithEvents LoadRT As CustomRichTextbox
+    Friend WithEvents EGEenheidLabel As Label
+    Friend WithEvents EGLabel As Label
+    Friend WithEvents Label50 As Label
+    Friend WithEvents EGCustomTB As numericTextBoxEG
+
+    ''' <summary>
+    ''' Public Double fields start at zero until code assigns them, so a reader gets 0 rather than
+    ''' an error when no value has been set.
+    ''' </summary>
+    Public traagheidsmoment As Double 'Rechthoek
+    Public oppervlakte As Double
+    Public weerstandsmoment As Double
+
+    ''' <summary>
+    ''' Dim at class level makes these tables private to the form; both hold Nothing until a table
+    ''' is assigned.
+    ''' </summary>
+    Dim profielen As DataTable 'Profielen
+    Dim materialen As DataTable 'Profielen
+
+    Public EG As Double 'Eigengewichten
+    Public I As Double 'Eigengewichten
+    Public b As Double 'Eigengewichten
+    Public h As Double 'Eigengewichten
+    Public f As Double 'Eigengewichten
+    Public A As Double 'Eigengewichten
+    Public l As Double 'Eigengewichten
+    Public W As Double 'Eigengewichten
+
+    Public specialb As Double ' Kan gebruikt worden als de breedte moet worden ingevuld door spanningen.
+    Public specialA As Double ' Opp
+    Public specialI As Double ' torsiemoment
+    Public specialW As Double ' weerstandsmoment
+    Public specialcz As Double ' StaalBalken op tortie
+    Public specialcy As Double
+    Public specialHBuiten As Double
+    Public specialBBuiten As Double
+    Public profiel As Integer
+
+    ''' <summary>
+    ''' These are not WithEvents, so no Handles clause can bind to their events, and each holds
+    ''' Nothing until the form assigns it.
+    ''' </summary>
+    Public RTBReactionCalculations As BackGroundTextBox
+    Public RTBTensionCalculations As BackGroundTextBox
+End Class

@@ -1,0 +1,427 @@
+Public Class TraagheidsmomentForm
+
+    Public Shapes As New List(Of Shape)
+
+    Public selectedShape As Shape
+    Public StartPoint As Point
+
+    Public isChanged As Boolean = True
+    Public pixels(1000, 1000) As Boolean
+    Public biggestOverlap As Integer
+
+    Public movingDirection As Side
+
+    Public minx As Integer
+    Public miny As Integer
+    Public maxx As Integer
+    Public maxy As Integer
+
+    Public xAxis As AxisLine
+    Public yAxis As AxisLine
+
+    Private prevx As Integer
+    Private prevy As Integer
+
+    Public hasChanged As Boolean = True
+
+    Private Sub TraagheidsmomentForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+
+        dPanel.ClearDrawing()
+
+        dPanel.Render()
+
+        isChanged = True
+
+    End Sub
+
+    Sub UpdateUI()
+
+        If Visible Then
+            DrawShapes()
+            DrawAxis()
+
+            dPanel.Render()
+            
+            ' Drawing happens on every call. The tables are recalculated only after a change.
+            If hasChanged Then
+                CalculateG()
+                CalculateI()
+                hasChanged = False
+            End If
+        End If
+      
+    End Sub
+
+    Sub CalculateG()
+
+        GxTable1.Calculate(Shapes)
+        GyTable1.Calculate(Shapes)
+
+    End Sub
+
+    Sub CalculateI()
+
+        IxTable1.Calculate(Shapes)
+        IyTable1.Calculate(Shapes)
+
+    End Sub
+
+    Sub RemoveSelectedShape()
+
+        RemoveShape(selectedShape)
+    End Sub
+
+    Sub RemoveShape(ByRef s As Shape)
+
+        If s.children.Count > 0 Then
+            MarkChildren(s)
+            ' 6 is MsgBoxResult.Yes. On No nothing is removed, but the descendants stay marked as
+            ' blocking until UnblockAll runs.
+            If MsgBox("Er hangen andere figuren vast aan deze figuur. Deze worden ook verwijderd. Ben je zeker dat je wil doorgaan?", MsgBoxStyle.YesNo, "Figuren verwijderen?") = 6 Then
+                RemoveChildren(s)
+                Shapes.Remove(s)
+            End If
+        Else
+            Shapes.Remove(s)
+        End If
+
+    End Sub
+
+    Sub MarkChildren(ByRef c As Shape)
+
+        For Each s As Shape In c.children
+            MarkChildren(s)
+            s.blocking = True
+        Next
+
+    End Sub
+
+    Sub RemoveChildren(ByRef c As Shape)
+
+        ' Depth-first, so grandchildren go before their parent. Only Shapes is changed, never the
+        ' children list being iterated.
+        For Each s As Shape In c.children
+            RemoveChildren(s)
+            Shapes.Remove(s)
+        Next
+
+    End Sub
+
+    Sub CalculateStartpoints()
+
+        For Each s As Shape In Shapes
+            s.GetStartPoint()
+        Next
+
+    End Sub
+
+    Sub Resetpixels()
+
+        ' Clears all 1001 × 1001 cells, because Length counts every element of the 2-D array.
+        Array.Clear(pixels, 0, pixels.Length)
+
+        biggestOverlap = 0
+
+    End Sub
+
+    Sub DrawShapes()
+
+        ' Start points must be current before the grid is reset and the shapes are drawn into it.
+        CalculateStartpoints()
+
+        dPanel.dgraphics.Clear(Settings.backColor)
+
+        Resetpixels()
+
+        dPanel.dgraphics.DrawRectangle(Draw.dashPen, New Rectangle(StartPoint.X, StartPoint.Y, dPanel.OverallScale(1000), dPanel.OverallScale(1000)))
+
+        For Each s As Shape In Shapes
+            s.Draw(pixels)
+        Next
+
+        For Each o As Shape In Shapes
+            o.DrawDimensions()
+        Next
+
+        If Not IsNothing(selectedShape) Then
+            ' Runs after every shape has filled the pixel grid, so overlap is judged against the
+            ' full picture.
+            selectedShape.RemoveOverlap()
+            selectedShape.DrawSideline()
+            selectedShape.DrawOffsetDistance()
+        End If
+
+    End Sub
+
+    Sub DrawAxis()
+
+        GetBounds()
+
+        xAxis.x = minx
+        xAxis.Size = maxx - minx + 50
+
+        yAxis.x = minx
+        yAxis.Size = maxy - miny + 50
+
+        If Settings.XAxisOnTop Then
+            xAxis.y = miny
+            yAxis.y = miny
+        Else
+            xAxis.y = maxy
+            yAxis.y = maxy
+        End If
+
+        xAxis.Draw()
+        yAxis.Draw()
+
+    End Sub
+
+    Function Scaledpoint(ByRef x As Integer, ByRef y As Integer) As Point
+
+        Dim p As New Point(dPanel.OverallScale(x) + StartPoint.X, dPanel.OverallScale(y) + StartPoint.Y)
+
+        Return p
+
+    End Function
+
+    Sub GetBounds()
+
+        ' Needs at least one shape: on an empty list Shapes(0) throws. The loop starts at 1
+        ' because index 0 seeds the bounds.
+        minx = Shapes(0).Left
+        maxx = Shapes(0).Right
+        miny = Shapes(0).Top
+        maxy = Shapes(0).Bottom
+
+        For k = 1 To Shapes.Count - 1
+            minx = Math.Min(minx, Shapes(k).Left)
+            maxx = Math.Max(maxx, Shapes(k).Right)
+
+            miny = Math.Min(miny, Shapes(k).Top)
+            maxy = Math.Max(maxy, Shapes(k).Bottom)
+        Next
+
+    End Sub
+
+    Private Sub TraagheidsmomentForm_MouseEnter(sender As Object, e As EventArgs) Handles Me.MouseEnter
+        dPanel.dgraphics = dPanel.drawingGraphics.Graphics
+    End Sub
+
+    Sub LeftMove(prevx As Double, prevy As Double)
+
+        If Not IsNothing(selectedShape) Then
+            If selectedShape.selectedSide > 0 Then
+                selectedShape.Stretch(prevx, prevy)
+            Else
+                If IsNothing(selectedShape.parent) Then
+                    MoveAll(prevx, prevy)
+                    ' Resets the reference point so the next move uses only the new delta.
+                    dPanel.RememberMousePosition()
+                Else
+                    selectedShape.MoveOnParent(prevx, prevy)
+                End If
+            End If
+            hasChanged = True
+
+        Else
+            ' With no selection, a drag pans the whole view by the pixel delta.
+            StartPoint.X += DataManager.Mouse.X - prevx
+            StartPoint.Y += DataManager.Mouse.Y - prevy
+            dPanel.RememberMousePosition()
+
+        End If
+
+    End Sub
+
+    Sub MoveStartpoint(ByRef prevScale As Double)
+
+        ' Moves the origin toward the mouse by (1 - prevScale) of the distance. Mouse X 500,
+        ' StartPoint.X 100 and prevScale 0.8 give 180.
+        StartPoint.X += CInt((DataManager.Mouse.X - StartPoint.X) * (1 - prevScale))
+        StartPoint.Y += CInt((DataManager.Mouse.Y - StartPoint.Y) * (1 - prevScale))
+
+    End Sub
+
+    Sub MoveAll(ByRef prevx As Integer, ByRef prevy As Integer)
+        
+        ' Converts the pixel delta to drawing units. At scale 2, a mouse move of 20 px to the
+        ' right gives dx = -10, which MoveBase subtracts, so the base shifts +10.
+        MoveBase((prevx - DataManager.Mouse.X) / dPanel.Scaledbl(1), (prevy - DataManager.Mouse.Y) / dPanel.Scaledbl(1))
+
+    End Sub
+
+    Sub MoveBase(ByRef dx As Double, ByRef dy As Double)
+
+        ' Only the first shape's start point is set directly. The others are recomputed from it by
+        ' CalculateStartpoints.
+        Shapes.First.startpoint.X -= dx
+        Shapes.First.startpoint.Y -= dy
+
+        CalculateStartpoints()
+
+        Dim xx As Integer
+        Dim yy As Integer
+        Dim xxx As Integer
+        Dim yyy As Integer
+
+        ' The four values start at 0 and come back as the extent of the composition. Anything
+        ' below 0 or above 1000 is pushed back inside the drawing area.
+        Shapes.First.MoveChildBackWithinDrawingArea(xx, yy, xxx, yyy)
+
+        If xx < 0 Then Shapes.First.startpoint.X -= xx
+        If yy < 0 Then Shapes.First.startpoint.Y -= yy
+
+        If xxx > 1000 Then Shapes.First.startpoint.X += (1000 - xxx)
+        If yyy > 1000 Then Shapes.First.startpoint.Y += (1000 - yyy)
+
+        CalculateStartpoints()
+
+    End Sub
+
+    Sub MoveBackWithinDrawingArea()
+
+        Dim xx As Integer
+        Dim yy As Integer
+
+        For Each s As Shape In Shapes
+            ' xx and yy start at 0, so only negative Left or Top values count. For example, Left =
+            ' -30 gives MoveBase(-30, 0), which shifts the base +30.
+            xx = Math.Min(xx, s.Left)
+            yy = Math.Min(yy, s.Top)
+        Next
+
+        If Not xx = 0 Or Not yy = 0 Then
+            MoveBase(xx, yy)
+        End If
+
+    End Sub
+
+    Private Sub Tabs_MouseEnter(sender As Object, e As EventArgs) Handles TabPage1.MouseEnter, TabPage3.MouseEnter, TabPage2.MouseEnter, TabPage4.MouseEnter
+        Cursor = Cursors.SizeAll
+    End Sub
+
+    Private Sub Tabs_MouseLeave(sender As Object, e As EventArgs) Handles TabPage1.MouseLeave, TabPage3.MouseLeave, TabPage2.MouseLeave, TabPage4.MouseLeave
+        Cursor = Cursors.Default
+    End Sub
+
+    Private Sub Tabs_MouseDown(sender As Object, e As MouseEventArgs) Handles TabPage1.MouseDown, TabPage3.MouseDown, TabPage2.MouseDown, TabPage4.MouseDown
+        ' e.X is relative to the tab page, which moves with the tabs, so the grab point stays
+        ' valid during the drag.
+        prevx = e.X
+        prevy = e.Y
+    End Sub
+
+    Private Sub Panel1_MouseDown(sender As Object, e As MouseEventArgs)
+
+    End Sub
+
+    Private Sub Panel1_MouseEnter(sender As Object, e As EventArgs)
+
+    End Sub
+
+    Private Sub Panel1_MouseLeave(sender As Object, e As EventArgs)
+
+    End Sub
+
+    Private Sub Panel1_MouseMove(sender As Object, e As MouseEventArgs)
+
+    End Sub
+
+    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox1.CheckedChanged
+        TableTabs.Visible = CheckBox1.Checked
+    End Sub
+
+    Private Sub Tabs_MouseMove(sender As Object, e As MouseEventArgs) Handles TabPage1.MouseMove, TabPage2.MouseMove, TabPage3.MouseMove, TabPage4.MouseMove
+        If e.Button = MouseButtons.Left Then
+            With TableTabs
+                .Left += e.X - prevx
+                .Top += e.Y - prevy
+            End With
+        End If
+    End Sub
+
+    Sub CutRect()
+
+        selectedShape.CutRect()
+
+    End Sub
+
+    Sub AddRect(ByRef Connection As Side)
+
+        Dim freeSpaceStart = 0.0
+        Dim freeSpaceEnd = selectedShape.GetLength(Connection)
+
+        GetFreeSpace(Connection, freeSpaceStart, freeSpaceEnd)
+
+        ' At least 1 unit of free length is needed. Shapes.Last must already be the new shape.
+        If freeSpaceEnd - freeSpaceStart > 1 Then
+
+            Shapes.Last.SetConnection(freeSpaceStart, freeSpaceEnd - freeSpaceStart)
+            selectedShape.children.Add(Shapes.Last)
+            selectedShape = Shapes.Last
+            CalculateStartpoints()
+            MoveBackWithinDrawingArea()
+            isChanged = True
+
+        Else
+            NoRoom()
+        End If
+
+    End Sub
+
+    Sub UnblockAll()
+
+        For Each s As Shape In Shapes
+            s.blocking = False
+        Next
+
+    End Sub
+
+    Sub GetFreeSpace(ByRef connection As Side, ByRef freeSpaceStart As Double, ByRef freeSpaceEnd As Double)
+
+        For Each s As Shape In Shapes
+
+            If ReferenceEquals(s.parent, selectedShape) And connection = s.Mirror(s.connection) Then
+
+                ' A start that lies inside an existing child is moved past that child's end. With
+                ' length 100 and a child at 0..30, the free range becomes 30..100.
+                If MyMath.IsBetween(freeSpaceStart, s.offset, s.offset + s.ConnectionLength) Then
+
+                    If s.offset + s.ConnectionLength > freeSpaceEnd Then
+                        NoRoom()
+                    Else
+                        freeSpaceStart = s.offset + s.ConnectionLength
+                    End If
+                End If
+
+                If MyMath.IsBetween(freeSpaceEnd, s.offset, s.offset + s.ConnectionLength) Then
+                    freeSpaceEnd = s.offset
+                End If
+
+                ' A child lying wholly inside the range either pushes the start past it when flush
+                ' with the start, or cuts the end back to its offset.
+                If MyMath.IsBetween(s.offset, freeSpaceStart, freeSpaceEnd) And MyMath.IsBetween(s.offset + s.ConnectionLength, freeSpaceStart, freeSpaceEnd) Then
+                    If s.offset = freeSpaceStart Then
+                        If s.offset + s.ConnectionLength = freeSpaceEnd Then
+                            NoRoom()
+                        Else
+                            freeSpaceStart = s.offset + s.ConnectionLength
+                        End If
+                    Else
+                        freeSpaceEnd = s.offset
+                    End If
+                End If
+            End If
+
+        Next
+
+    End Sub
+
+    Private Sub NoRoom()
+        MsgBox("Er is geen plaats om nog een vlak toe te voegen")
+    End Sub
+
+    Private Sub TraagheidsmomentForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        isChanged = False
+    End Sub
+End Class

@@ -1,0 +1,18 @@
+Public Class Unknown
+    Public myvalue As Double
+    Public Overridable Property value As Double
+        Get
+            Return myvalue
+        End Get
+        Set(value As Double)
+            myvalue = value
+        End Set
+    End Property
+    ''' <summary>
+    ''' Position in the solver's unknowns list. Unknown does not override Equals, so the match is by
+    ''' reference.
+    ''' </summary>
+    Public Function ListNumber() As Integer
+        Return DataManager.NTMConstr.unknowns.IndexOf(Me)
+    End Function
+End Class
