@@ -178,7 +178,7 @@ Public MustInherit Class Construction
         Next
         partsNeedRecalculation = False
     End Sub
-    Sub RecalculateChildren(ByRef _parent As ConstructionPart)
+    Sub RecalculateChildren(ByVal _parent As ConstructionPart)
         For Each p As ConstructionPart In Parts.Where(Function(x) ReferenceEquals(x.parent, _parent))
             p.Recalculate()
             RecalculateChildren(p)

@@ -490,16 +490,16 @@ Public Class ConstructionPart
         Dim kleur As Brush = New SolidBrush(Settings.constructionColor)
         Dim p1 As New Pen(kleur, Me.Scale(3))
         p1.EndCap = Drawing2D.LineCap.ArrowAnchor
-        Me.dGraphics.DrawLine(New Pen(kleur, Me.Scale(2)), myline.MiddleX,
-                              myline.MiddleY, myline.MiddleX - Me.Scale(40) * Math.Sin(myline.AngleRAD),
-                              myline.MiddleY - Me.Scale(40) * Math.Cos(myline.AngleRAD))
-        Me.dGraphics.DrawEllipse(New Pen(kleur, Me.Scale(2)), myline.MiddleX - Me.Scale(40) * Math.Sin(myline.AngleRAD) - Me.Scale(6),
-                              myline.MiddleY - Me.Scale(40) * Math.Cos(myline.AngleRAD) - Me.Scale(6), Me.Scale(12), Me.Scale(12))
+        Me.dGraphics.DrawLine(New Pen(kleur, Me.Scale(2)), CSng(myline.MiddleX),
+                              CSng(myline.MiddleY), CSng(myline.MiddleX - Me.Scale(40) * Math.Sin(myline.AngleRAD)),
+                              CSng(myline.MiddleY - Me.Scale(40) * Math.Cos(myline.AngleRAD)))
+        Me.dGraphics.DrawEllipse(New Pen(kleur, Me.Scale(2)), New RectangleF(myline.MiddleX - Me.Scale(40) * Math.Sin(myline.AngleRAD) - Me.Scale(6),
+                              myline.MiddleY - Me.Scale(40) * Math.Cos(myline.AngleRAD) - Me.Scale(6), Me.Scale(12), Me.Scale(12)))
 
-        Me.dGraphics.DrawLine(p1, myline.MiddleX - Me.Scale(25) * Math.Sin(myline.AngleRAD) - Me.Scale(15) * Math.Cos(myline.AngleRAD),
-                              myline.MiddleY - Me.Scale(25) * Math.Cos(myline.AngleRAD) + Me.Scale(15) * Math.Sin(myline.AngleRAD),
-                              myline.MiddleX - Me.Scale(25) * Math.Sin(myline.AngleRAD) + Me.Scale(20) * Math.Cos(myline.AngleRAD),
-                              myline.MiddleY - Me.Scale(25) * Math.Cos(myline.AngleRAD) - Me.Scale(20) * Math.Sin(myline.AngleRAD))
+        Me.dGraphics.DrawLine(p1, New PointF(myline.MiddleX - Me.Scale(25) * Math.Sin(myline.AngleRAD) - Me.Scale(15) * Math.Cos(myline.AngleRAD),
+                              myline.MiddleY - Me.Scale(25) * Math.Cos(myline.AngleRAD) + Me.Scale(15) * Math.Sin(myline.AngleRAD)),
+                              New PointF(myline.MiddleX - Me.Scale(25) * Math.Sin(myline.AngleRAD) + Me.Scale(20) * Math.Cos(myline.AngleRAD),
+                              myline.MiddleY - Me.Scale(25) * Math.Cos(myline.AngleRAD) - Me.Scale(20) * Math.Sin(myline.AngleRAD)))
     End Sub
 
     ''' <summary>

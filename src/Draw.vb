@@ -5,28 +5,31 @@ Imports System.Drawing.Drawing2D
 ''' before drawing, so no caller may rely on values left behind by an earlier call.
 ''' </summary>
 Module Draw
+    ' All stay Nothing until LoadSettings assigns them.
     Public solidpen As Pen
     Public dottedPen As Pen
     Public dashPen As Pen
     Public dashdotpen As Pen
     Public solidbrush As SolidBrush
+    Public traceerkruisPen As Pen
 
 
+    <Runtime.CompilerServices.Extension>
     Public Sub DrawCircle(ByRef dpanel As Drawingpanel, ByRef color As Color, ByRef centerPoint As Point, ByRef straal As Integer, Optional ByRef thickness As Integer = 0)
         If thickness = 0 Then
             ' straal is used as the diameter. Centre (100,50) with straal 20 gives the box (90,40)
             ' of 20 by 20. A thickness of 0 fills the shape, and any other value outlines it.
-            dpanel.dgraphics.FillEllipse(New SolidBrush(color), centerPoint.X - straal / 2, centerPoint.Y - straal / 2, straal, straal)
+            dpanel.dgraphics.FillEllipse(New SolidBrush(color), New RectangleF(centerPoint.X - straal / 2, centerPoint.Y - straal / 2, straal, straal))
         Else
-            dpanel.dgraphics.DrawEllipse(New Pen(color, thickness), centerPoint.X - straal / 2, centerPoint.Y - straal / 2, straal, straal)
+            dpanel.dgraphics.DrawEllipse(New Pen(color, thickness), New RectangleF(centerPoint.X - straal / 2, centerPoint.Y - straal / 2, straal, straal))
         End If
     End Sub
 
     Public Sub DrawSquare(ByRef dpanel As Drawingpanel, ByRef color As Color, ByRef centerPoint As Point, ByRef size As Integer, Optional ByRef thickness As Integer = 0)
         If thickness = 0 Then
-            dpanel.dgraphics.FillRectangle(New SolidBrush(color), centerPoint.X - size / 2, centerPoint.Y - size / 2, size, size)
+            dpanel.dgraphics.FillRectangle(New SolidBrush(color), New RectangleF(centerPoint.X - size / 2, centerPoint.Y - size / 2, size, size))
         Else
-            dpanel.dgraphics.DrawRectangle(New Pen(color, thickness), centerPoint.X - size / 2, centerPoint.Y - size / 2, size, size)
+            dpanel.dgraphics.DrawRectangle(New Pen(color, thickness), CSng(centerPoint.X - size / 2), CSng(centerPoint.Y - size / 2), size, size)
         End If
     End Sub
 
@@ -53,6 +56,7 @@ Module Draw
             textlocation.Y += dpanel.ScaleText(10 + 20 * otherside)
         End If
     End Sub
+    <Runtime.CompilerServices.Extension>
     Public Sub DrawstringAtAngleDist(ByRef dpanel As myPanel, ByRef text As String, ByRef startpoint As Point, ByRef angleRAD As Double, ByRef distance As Double, ByRef color As Color, Optional ByRef dx As Integer = 0, Optional ByRef dy As Integer = 0, Optional ByRef centerx As Boolean = False)
         ' A distance of 0 draws nothing, even when dx or dy are set.
         If distance = 0 Then Exit Sub
@@ -78,6 +82,7 @@ Module Draw
         DrawString(dpanel, text, New Rectangle(startpoint, New Size(dpanel.ScaleObj(150), dpanel.ScaleObj(30))), Settings.Font(Settings.TextSize), color)
     End Sub
 
+    <Runtime.CompilerServices.Extension>
     Public Sub DrawStringFixedSize(ByRef dpanel As myPanel, ByRef text As String, ByRef rect As Rectangle, Optional color As Color = Nothing)
         DrawString(dpanel, text, rect, Settings.Font(Settings.TextSize), color)
     End Sub
@@ -94,12 +99,14 @@ Module Draw
         dpanel.dgraphics.DrawString(text, f, b, rect)
     End Sub
 
+    <Runtime.CompilerServices.Extension>
     Public Sub DrawTriangle(ByRef dpanel As myPanel, ByRef Startpoint As Point, ByRef AngleRAD As Double, ByRef color As Color, Optional ByRef size As Integer = 3)
 
         ' The tip is at Startpoint and the two base corners lie size away, π/8 to either side of
         ' AngleRAD, which gives a 45° point.
         DrawTriangle(dpanel, Startpoint, GetPointAtDistanceAndAngleFromPoint(Startpoint, AngleRAD - Math.PI / 8, size), GetPointAtDistanceAndAngleFromPoint(Startpoint, AngleRAD + Math.PI / 8, size), color)
     End Sub
+    <Runtime.CompilerServices.Extension>
     Public Sub DrawTriangle(ByRef dpanel As myPanel, ByRef p1 As Point, ByRef p2 As Point, ByRef p3 As Point, ByRef color As Color)
         Dim mypath As New GraphicsPath
         mypath.AddLine(p1, p2)
@@ -112,6 +119,7 @@ Module Draw
     End Sub
 
 
+    <Runtime.CompilerServices.Extension>
     Public Sub HatchArea(ByRef dPanel As myPanel, ByRef color As Color, ByRef startPointLeft As Point, ByRef endPointLeft As Point, ByRef startPointRight As Point, ByRef endPointRight As Point)
         Dim i As Double
         Dim lengthbottom As Double
@@ -201,27 +209,32 @@ Module Draw
         dpanel.dgraphics.DrawLine(dashPen, startPoint, endPoint)
     End Sub
 
+    <Runtime.CompilerServices.Extension>
     Public Sub DrawLine(ByRef dpanel As myPanel, ByRef c As Color, ByRef x1 As Integer, ByRef y1 As Integer, ByRef x2 As Integer, ByRef y2 As Integer, Optional ByRef thickness As Integer = 1)
         solidpen.Color = c
         solidpen.Width = thickness
         dpanel.dgraphics.DrawLine(solidpen, x1, y1, x2, y2)
     End Sub
 
+    <Runtime.CompilerServices.Extension>
     Public Sub DrawLine(ByRef dpanel As myPanel, ByRef c As Color, ByRef startpoint As Point, ByRef endpoint As Point, Optional ByRef thickness As Integer = 1)
         solidpen.Color = c
         solidpen.Width = thickness
         dpanel.dgraphics.DrawLine(solidpen, startpoint, endpoint)
     End Sub
 
+    <Runtime.CompilerServices.Extension>
     Public Sub DrawConstrLine(ByRef dpanel As myPanel, ByRef c As Color, ByRef startpoint As Point, ByRef endpoint As Point)
 
         DrawLine(dpanel, c, startpoint.X, startpoint.Y, endpoint.X, endpoint.Y, dpanel.ConstructionThickness)
     End Sub
+    <Runtime.CompilerServices.Extension>
     Public Sub DrawArrow(ByRef dpanel As myPanel, ByRef c As Color, ByRef x1 As Integer, ByRef y1 As Integer, ByRef x2 As Integer, ByRef y2 As Integer)
         DrawLine(dpanel, c, x1, y1, x2, y2, dpanel.ArrowThickness)
         DrawArrowHead(dpanel, c, New Point(x1, y1), DistanceBetweenPoints(x1, y1, x2, y2), GetAngleRADBetweenPoints(x1, y1, x2, y2))
     End Sub
 
+    <Runtime.CompilerServices.Extension>
     Public Sub DrawArrow(ByRef dpanel As myPanel, ByRef c As Color, ByRef startpoint As Point, ByRef size As Double, ByRef anglerad As Double)
         Dim dpoint As Point
         dpoint = GetPointAtDistanceAndAngleFromPoint(startpoint, anglerad, dpanel.ScaleObj(size))
@@ -242,6 +255,7 @@ Module Draw
     End Sub
 
 
+    <Runtime.CompilerServices.Extension>
     Public Sub DrawAngleValue(ByRef dpanel As myPanel, ByRef angle As Double, ByRef startpoint As Point)
         Dim a As Double = R3(AngleToXAxis(angle))
         ' A rounded angle of 0 draws no mark.
@@ -251,21 +265,21 @@ Module Draw
         ' The branch follows the angle in degrees. Below 90 and from 270 up, the reference line
         ' points right; in between, it points left.
         If angle < 90 Then
-            dpanel.dgraphics.DrawArc(dpanel.hulpDistPen, startpoint.X - dpanel.ScaleText(15), startpoint.Y - dpanel.ScaleText(15), dpanel.ScaleText(30), dpanel.ScaleText(30), -angle, a)
+            dpanel.dgraphics.DrawArc(dpanel.hulpDistPen, New RectangleF(startpoint.X - dpanel.ScaleText(15), startpoint.Y - dpanel.ScaleText(15), dpanel.ScaleText(30), dpanel.ScaleText(30)), -angle, a)
             dpanel.dgraphics.DrawLine(dpanel.hulpDistPen, startpoint, New Point(startpoint.X + dpanel.ScaleText(40), startpoint.Y))
             hoekpoint = GetPointAtDistanceAndAngleFromPoint(startpoint, ToRAD(angle / 2), dpanel.ScaleText(40))
         ElseIf angle < 180 Then
-            dpanel.dgraphics.DrawArc(dpanel.hulpDistPen, startpoint.X - dpanel.ScaleText(15), startpoint.Y - dpanel.ScaleText(15), dpanel.ScaleText(30), dpanel.ScaleText(30), 180, a)
+            dpanel.dgraphics.DrawArc(dpanel.hulpDistPen, New RectangleF(startpoint.X - dpanel.ScaleText(15), startpoint.Y - dpanel.ScaleText(15), dpanel.ScaleText(30), dpanel.ScaleText(30)), 180, a)
             dpanel.dgraphics.DrawLine(dpanel.hulpDistPen, startpoint, New Point(startpoint.X - dpanel.ScaleText(40), startpoint.Y))
             hoekpoint = GetPointAtDistanceAndAngleFromPoint(startpoint, ToRAD(90 + angle / 2), dpanel.ScaleText(40))
             hoekpoint.X -= size.Width
         ElseIf angle < 270 Then
-            dpanel.dgraphics.DrawArc(dpanel.hulpDistPen, startpoint.X - dpanel.ScaleText(15), startpoint.Y - dpanel.ScaleText(15), dpanel.ScaleText(30), dpanel.ScaleText(30), 360 - CInt(angle), a)
+            dpanel.dgraphics.DrawArc(dpanel.hulpDistPen, New RectangleF(startpoint.X - dpanel.ScaleText(15), startpoint.Y - dpanel.ScaleText(15), dpanel.ScaleText(30), dpanel.ScaleText(30)), 360 - CInt(angle), a)
             dpanel.dgraphics.DrawLine(dpanel.hulpDistPen, startpoint, New Point(startpoint.X - dpanel.ScaleText(40), startpoint.Y))
             hoekpoint = GetPointAtDistanceAndAngleFromPoint(startpoint, ToRAD(angle / 2 + 90), dpanel.ScaleText(40))
             hoekpoint.X -= size.Width
         Else
-            dpanel.dgraphics.DrawArc(dpanel.hulpDistPen, startpoint.X - dpanel.ScaleText(15), startpoint.Y - dpanel.ScaleText(15), dpanel.ScaleText(30), dpanel.ScaleText(30), 0, a)
+            dpanel.dgraphics.DrawArc(dpanel.hulpDistPen, New RectangleF(startpoint.X - dpanel.ScaleText(15), startpoint.Y - dpanel.ScaleText(15), dpanel.ScaleText(30), dpanel.ScaleText(30)), 0, a)
             dpanel.dgraphics.DrawLine(dpanel.hulpDistPen, startpoint, New Point(startpoint.X + dpanel.ScaleText(40), startpoint.Y))
             hoekpoint = GetPointAtDistanceAndAngleFromPoint(startpoint, ToRAD(180 + angle / 2), dpanel.ScaleText(40))
         End If

@@ -9,9 +9,10 @@ Public Enum steunType
 End Enum
 
 ''' <summary>
-''' Values start at 1, so a default 0 matches no side.
+''' Values start at 1; none (0) is no side.
 ''' </summary>
 Public Enum Side
+    none = 0
     up = 1
     right = 2
     down = 3

@@ -251,6 +251,7 @@ Module MyMath
         Next
         Return False
     End Function
+    <Runtime.CompilerServices.Extension>
     Function MovePoint(ByRef p As Point, ByRef deltax As Integer, ByRef deltay As Integer) As Point
         Return New Point(p.X + deltax, p.Y + deltay)
     End Function

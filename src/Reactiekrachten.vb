@@ -185,7 +185,7 @@ Partial Public Class Reactiekrachten
     End Sub
 
     Private Sub openBackUp_Click(sender As Object, e As EventArgs) Handles openBackup.Click
-        OpenBackup()
+        FileManager.OpenBackup()
     End Sub
 #End Region
 
