@@ -261,6 +261,11 @@ Public MustInherit Class componentLine
 
     Public parent As ArrowLine
 
+    Sub New(ByRef _parent As ArrowLine)
+        MyBase.New(_parent.X1, _parent.Y1)
+        parent = _parent
+    End Sub
+
     ''' <summary>
     ''' A component starts where its parent starts.
     ''' </summary>

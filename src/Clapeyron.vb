@@ -109,8 +109,26 @@ Module Clapeyron
         Else
             Return True
         End If
+        Reactiekrachten.checkClapeyron.ForeColor = Color.Red
         Return False
 
+    End Function
+
+    Public Sub AddCalculationText(ByVal text As String, ByVal c As Color)
+        Formulas.RTBReactionCalculations.AddText(text, c)
+    End Sub
+
+    Public Function HasOnlyOneHorizontalConstrPart() As Boolean
+        Return NTMConstr.Parts.Count = 1 And NTMConstr.Parts.First.Angle Mod 180 = 0
+    End Function
+
+    Public Function VerdeeldekrachtenAreRectangular() As Boolean
+        For Each p In NTMConstr.Parts
+            For Each q In p.objects.OfType(Of PuntkrachtVerdeeld)
+                If q.Size <> q.anderePuntkracht.Size Then Return False
+            Next
+        Next
+        Return True
     End Function
 
     Public Sub RenderBaseClapeyronEquations()
@@ -122,6 +140,7 @@ Module Clapeyron
             AddCalculationText(clapMsg & vbNewLine, Color.Pink)
         Else
             AddCalculationText(vbNewLine & vbNewLine & "BEREKENING HYPERSTATISCHE CONSTRUCTIE VIA CLAPEYRON IS MOGELIJK: " & vbNewLine, Color.LightGreen)
+            If needsInitiation Then NTMConstr.Parts.First.InitiateClapeyron()
             BuildBaseClapeyronEquations()
             WriteClapeyronEquations()
         End If

@@ -1,5 +1,8 @@
 Public Class ClapeyronPopUpPanel
     Inherits PopUpPanel
+    Public Sub New(ByRef parentPanel As ConstructionPanel)
+        MyBase.New(parentPanel)
+    End Sub
 
     ''' <summary>
     ''' Drawn only while the Clapeyron checkbox on the main form is ticked; otherwise this does

@@ -56,7 +56,7 @@ Public MustInherit Class Construction
         Parts.Add(New ConstructionPart(Nothing))
     End Sub
     Public Overloads Sub Removepart(sender As Object, e As EventArgs)
-        Removepart(closestObject)
+        Removepart(selectedobject)
     End Sub
     Public Overloads Sub Removepart(ByRef part As ConstructionPart)
         Dim tobedeletedparts As List(Of ConstructionPart)

@@ -65,21 +65,20 @@ Public MustInherit Class ConstructionObject
     End Function
 
     Overridable Function HSign() As Integer
-        Return Line.XComp
+        Return Math.Sign(R3(Line.XComp))
     End Function
 
     Overridable Function VSign() As Integer
-        Return Line.YComp
+        Return Math.Sign(R3(Line.YComp))
     End Function
 
     Overridable Function MHSign(ByRef baseMPoint) As Integer
-        ' Not clamped to ±1: the component is multiplied by the screen Y offset and then converted
-        ' to Integer. Only its sign should matter to callers.
-        Return Line.XComp * (Y - baseMPoint.y)
+        ' The sign of the component times the screen Y offset; only the sign matters to callers.
+        Return Math.Sign(R3(Line.XComp * (Y - baseMPoint.y)))
     End Function
 
     Overridable Function MVSign(ByRef baseMPoint) As Integer
-        Return Line.YComp * (X - baseMPoint.x)
+        Return Math.Sign(R3(Line.YComp * (X - baseMPoint.x)))
     End Function
 
     Public Sub New(ByRef _parent As ConstructionPart, ByRef distance As Double)

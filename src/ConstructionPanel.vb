@@ -128,3 +128,19 @@ Public Class ConstructionPanel
         parentConstr.CycleThrougObjects()
     End Sub
 End Class
+
+Public Class NMTPanel
+    Inherits ConstructionPanel
+    Public Sub New(ByRef constr As Construction)
+        MyBase.New(constr)
+    End Sub
+End Class
+
+Public Class VakwerkPanel
+    Inherits ConstructionPanel
+    Public Sub New(ByRef constr As Construction)
+        MyBase.New(constr)
+        ' The form has no truss tab, so this panel stays out of sight.
+        Visible = False
+    End Sub
+End Class

@@ -89,7 +89,7 @@ Public Class ConstructionPart
 
         ' The end of this part now connects to the new part, so any fixed-end support on it
         ' becomes a hinge support.
-        For Each obj In Me.objects.OfType(Of InklemmingEind)()
+        For Each obj In Me.objects.OfType(Of InklemmingEind)().ToList()
             ParentConstr.ChangeSteunpuntType(steunType.scharnier, obj)
         Next
 

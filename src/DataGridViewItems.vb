@@ -100,6 +100,10 @@ End Class
 Public Class SCell
     Inherits CalculatedCell
 
+    Public Sub New(ByRef a As Double, ByRef d As Double)
+        MyBase.New(a * d, "= " & a & "x" & d)
+    End Sub
+
     Public Overrides Sub MarkCells(ByRef table As DataGridView)
         ' Cells 2 and 3 of this row must be CustomCell, or the cast throws.
         CType(table.Rows(Me.RowIndex).Cells(2), CustomCell).Mark()
@@ -127,6 +131,76 @@ Public Class TotalCell
         e.Graphics.DrawLine(CustomCell.TotalPen, e.CellBounds.Left, e.CellBounds.Top, e.CellBounds.Right, e.CellBounds.Top)
     End Sub
 
+End Class
+Public Class ACell
+    Inherits CalculatedCell
+
+    Public Sub New(ByRef a As Double, ByRef t As String)
+        MyBase.New(a, t)
+    End Sub
+End Class
+Public Class DistCell
+    Inherits CalculatedCell
+
+    Public Sub New(ByRef d As Double)
+        MyBase.New(d)
+    End Sub
+
+    Public Sub New(ByRef d As Double, ByRef t As String)
+        MyBase.New(d, t)
+    End Sub
+End Class
+Public Class AbCell
+    Inherits CalculatedCell
+
+    Public Sub New(ByRef a As Double, ByRef b As Double)
+        MyBase.New(R1(a * b * b), "= " & a & "x" & b & "²")
+    End Sub
+
+    Public Overrides Sub MarkCells(ByRef table As DataGridView)
+        ' Computed from the area and the distance b in columns 2 and 3 of this row.
+        CType(table.Rows(Me.RowIndex).Cells(2), CustomCell).Mark()
+        CType(table.Rows(Me.RowIndex).Cells(3), CustomCell).Mark()
+    End Sub
+End Class
+Public Class ICell
+    Inherits CalculatedCell
+
+    Public Sub New(ByRef i As Double, ByRef t As String)
+        MyBase.New(i, t)
+    End Sub
+End Class
+''' <summary>
+''' The label and the result of the last row share one box: the left cell draws its left edge, the
+''' right cell its right edge, and both draw the top and bottom.
+''' </summary>
+Public Class EndTotalCellLeft
+    Inherits TextCell
+
+    Public Sub New(ByRef text As String)
+        MyBase.New(text)
+    End Sub
+
+    Public Overrides Sub SpecialPainting(ByVal e As DataGridViewCellPaintingEventArgs)
+        MyBase.SpecialPainting(e)
+        With e.CellBounds
+            e.Graphics.DrawLines(CustomCell.TotalPen, {New Point(.Right, .Top), New Point(.Left, .Top), New Point(.Left, .Bottom - 1), New Point(.Right, .Bottom - 1)})
+        End With
+    End Sub
+End Class
+Public Class EndTotalCellRight
+    Inherits CalculatedCell
+
+    Public Sub New(ByRef d As Double, ByRef t As String)
+        MyBase.New(d, t)
+    End Sub
+
+    Public Overrides Sub SpecialPainting(ByVal e As DataGridViewCellPaintingEventArgs)
+        MyBase.SpecialPainting(e)
+        With e.CellBounds
+            e.Graphics.DrawLines(CustomCell.TotalPen, {New Point(.Left, .Top), New Point(.Right - 1, .Top), New Point(.Right - 1, .Bottom - 1), New Point(.Left, .Bottom - 1)})
+        End With
+    End Sub
 End Class
 Public Class EndTotalCellG
     Inherits EndTotalCellRight

@@ -68,6 +68,8 @@ Module DataManager
     Public Sub CreateConstructions()
 
         NTMConstr = New NTM()
+        bresseDPanel = New BressePopUpPanel(NTMConstr.DPanel)
+        clapeyronDPanel = New ClapeyronPopUpPanel(NTMConstr.DPanel)
         NTMConstr.CreateStartConstruction()
         vakwerkConstr = New Vakwerk()
     End Sub
@@ -91,5 +93,23 @@ Module DataManager
             Formulas.RTBReactionCalculations.AddText(Equations(i, 4), Color.Yellow)
             Formulas.RTBReactionCalculations.AddText(Equations(i, 5), Color.White)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' A positive sign writes the term on the left side, a negative one on the right; the column
+    ''' within the side follows highlightCounter. The first term of a side gets no " + ".
+    ''' </summary>
+    Public Sub AppendToWrittenEquation(ByVal text As String, ByVal row As Integer, ByVal sign As Double)
+        If text = "" Or sign = 0 Then Exit Sub
+        Dim side As Integer = If(sign > 0, 0, 3)
+        Equations(row, side + Math.Min(highlightCounter, 2)) &= " + " & text
+        Dim first As Boolean = True
+        For col = side To side + 2
+            If Equations(row, col) <> "" Then
+                If first And Equations(row, col).StartsWith(" + ") Then Equations(row, col) = Equations(row, col).Substring(3)
+                If Not first And Not Equations(row, col).StartsWith(" + ") Then Equations(row, col) = " + " & Equations(row, col)
+                first = False
+            End If
+        Next
     End Sub
 End Module

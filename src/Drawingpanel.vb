@@ -349,6 +349,7 @@ Public MustInherit Class Drawingpanel
         changes.Clear()
         Change.currentIndex = -1
         Reactiekrachten.changeList.Items.Clear()
+        Reactiekrachten.CurrentConstr().hasChanged = False
     End Sub
 
     ''' <summary>
@@ -375,6 +376,7 @@ Public MustInherit Class Drawingpanel
         End If
 
         changes.Add(change)
+        Reactiekrachten.CurrentConstr().hasChanged = True
 
     End Sub
 
@@ -445,6 +447,7 @@ Public MustInherit Class Drawingpanel
     ''' and redo as one step.
     ''' </summary>
     Public Sub EndChange()
+        If Not changes.Exists(Function(x) x.index = -1) Then Exit Sub
 
         Change.currentIndex += 1
 

@@ -13,7 +13,6 @@ Module FileManager
     End Sub
 
     Public Sub CheckIfChanged()
-        Formulas.Close()
         'check if changes have been made
         If Not IsNothing(NTMConstr) Then
             If Reactiekrachten.Visible And NTMConstr.hasChanged Then
@@ -42,11 +41,12 @@ Module FileManager
                 End If
             End If
         End If
+        Formulas.Close()
     End Sub
 
     Public Sub SaveBackup()
         ' After one failed backup this flag stays False, so no further backups are tried and
-        ' opening the backup is disabled.
+        ' opening the backup is disabled. A written backup enables opening it.
         If Settings.CIsAccessible = True Then
             Dim path As String
             ' Same path that OpenBackup reads from.
@@ -54,7 +54,9 @@ Module FileManager
 
             Try
                 If Not IsNothing(NTMConstr) Then
+                    My.Computer.FileSystem.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\react")
                     Save(path, NTMConstr)
+                    Reactiekrachten.openBackup.Enabled = True
                 End If
             Catch ex As Exception
                 Settings.CIsAccessible = False
@@ -114,8 +116,9 @@ Module FileManager
                 NTMConstr.Open(reader)
                 reader.Close()
                 ' The title shows the path only after the header was accepted and the file was
-                ' read.
+                ' read; Opslaan then writes to this file.
                 Reactiekrachten.Text = "React! - " & filePath
+                savePath = filePath
                 If IsNothing(NTMConstr.Parts) Then
                     'if for some reason something goes wrong 
                     'put in already defined contruction

@@ -45,6 +45,9 @@ Public Class ChangeSizeForm
 
     Private Sub InputForm_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         TraagheidsmomentForm.Enabled = True
+        ' The boxes change the shape while typing, so the drawing and the tables follow on closing.
+        TraagheidsmomentForm.isChanged = True
+        TraagheidsmomentForm.UpdateUI()
     End Sub
 
     Private Sub undobutton_Click(sender As Object, e As EventArgs) Handles undobutton.Click

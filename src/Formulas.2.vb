@@ -82,13 +82,211 @@ Partial Public Class Formulas
                 End If
             Next
             If hoogte = False Then
-                RTBTensionCalculations.AddText("Er is geen HEA profiel dat groot genoeg is. Het grootste profiel heeft een A= " & CStr(CDbl(profielen.Rows(23).Item(2))) & "cm² en is nog steeds te klein", Color.Red, False)
+                RTBTensionCalculations.AddText("Er is geen HEA profiel dat groot genoeg is. Het grootste profiel heeft een A= " & CStr(CDbl(profielen.Rows(23).Item(2)) / 100) & "cm² en is nog steeds te klein", Color.Red, False)
                 ' 24 is one past the last scanned row and marks that no profile was found.
                 profiel = 24
             End If
         End If
         RTBTensionCalculations.AddText(ControlChars.CrLf & ControlChars.CrLf, Color.LightGreen, False)
     End Sub
+
+    ''' <summary>
+    ''' The worked calculations below follow minN: a yellow formula, with detail the given values
+    ''' and the calculation, then the result. Units: kN, cm, kN/cm², moments in kNm (x 100 = kNcm).
+    ''' </summary>
+    Private Sub Schrijf(ByVal tekst As String)
+        RTBTensionCalculations.AddText("     " & tekst & ControlChars.CrLf, Color.LightGreen, False)
+    End Sub
+    Private Sub Gegeven(ByVal ParamArray regels() As String)
+        Schrijf("Gegeven:")
+        For Each regel In regels
+            Schrijf("     " & regel)
+        Next
+        Schrijf("")
+        Schrijf("Berekening:")
+    End Sub
+    ''' <summary>
+    ''' Compares a stress with the allowed one; in red when it does not pass.
+    ''' </summary>
+    Private Sub Toets(ByVal naam As String, ByVal spanning As Double, ByVal toelaatbaar As Double)
+        Dim voldoet As Boolean = spanning <= toelaatbaar
+        RTBTensionCalculations.AddText("     => " & naam & " = " & CStr(R3(spanning)) & "kN/cm²" & If(voldoet, " ≤ ", " > ") & "toelaatbare spanning " & CStr(R3(toelaatbaar)) & "kN/cm²: " & If(voldoet, "voldoet", "voldoet niet") & ControlChars.CrLf & ControlChars.CrLf, If(voldoet, Color.LightGreen, Color.Red), False)
+    End Sub
+    ''' <summary>
+    ''' Scans rows 0 to 23 as minN does and takes the first profile that passes.
+    ''' </summary>
+    Private Sub ZoekProfiel(ByVal past As Func(Of Integer, Boolean), ByVal eigenschap As Func(Of Integer, String))
+        For i = 0 To 23
+            If past(i) Then
+                If i = 0 Then
+                    Schrijf("Een " & CStr(profielen.Rows(i).Item(0)) & " volstaat reeds met " & eigenschap(i))
+                Else
+                    Schrijf("Er is minimum een " & CStr(profielen.Rows(i).Item(0)) & " nodig met " & eigenschap(i))
+                End If
+                profiel = i
+                Schrijf("")
+                Exit Sub
+            End If
+        Next
+        RTBTensionCalculations.AddText("Er is geen HEA profiel dat groot genoeg is. Het grootste profiel heeft " & eigenschap(23) & " en is nog steeds te klein" & ControlChars.CrLf & ControlChars.CrLf, Color.Red, False)
+        profiel = 24
+    End Sub
+
+    Public Sub N(ByVal max As Double, ByVal profiel As Boolean, ByVal detail As Boolean)
+        Dim opp As Double = If(profiel, StringToDouble(TA.Text), oppervlakte)
+        RTBTensionCalculations.AddText("Normaalspanning σ = N / A" & ControlChars.CrLf, Color.Yellow, False)
+        If detail Then
+            Gegeven("N = " & CStr(R3(max)) & "kN", "A = " & CStr(R3(opp)) & "cm²")
+            Schrijf("     σ = " & CStr(R3(max)) & " / " & CStr(R3(opp)))
+        End If
+        Toets("σ", BerekenNspanning(max, opp), StringToDouble(TSigma.Text))
+    End Sub
+    Public Sub VRectangle(ByVal max As Double, ByVal detail As Boolean)
+        RTBTensionCalculations.AddText("Schuifspanning τ = 3 * V / (2 * A)" & ControlChars.CrLf, Color.Yellow, False)
+        If detail Then
+            Gegeven("V = " & CStr(R3(max)) & "kN", "A = b * h = " & CStr(R3(oppervlakte)) & "cm²")
+            Schrijf("     τ = 3 * " & CStr(R3(max)) & " / (2 * " & CStr(R3(oppervlakte)) & ")")
+        End If
+        Toets("τ", berekenVspanningbalk(max, 0), StringToDouble(TTau.Text))
+    End Sub
+    Public Sub Vprofile(ByVal max As Double, ByVal detail As Boolean)
+        Dim S, breedte, traagheid As Double
+        SchuifGegevens(0, S, breedte, traagheid)
+        RTBTensionCalculations.AddText("Schuifspanning τ = V * S / (I * b)" & ControlChars.CrLf, Color.Yellow, False)
+        If detail Then
+            Gegeven("V = " & CStr(R3(max)) & "kN", "S = " & CStr(R3(S)) & "cm³ (statisch moment t.o.v. het zwaartepunt)", "I = " & CStr(R3(traagheid)) & "cm4", "b = " & CStr(R3(breedte)) & "cm (breedte in het zwaartepunt)")
+            Schrijf("     τ = " & CStr(R3(max)) & " * " & CStr(R3(S)) & " / (" & CStr(R3(traagheid)) & " * " & CStr(R3(breedte)) & ")")
+            If ComboBox1.SelectedIndex > 0 Then Schrijf("     net onder de flens: τ = " & CStr(berekenVspanningprofiel(max, h / 2 - f)) & "kN/cm²")
+        End If
+        Toets("τ", berekenVspanningprofiel(max, 0), StringToDouble(TTau.Text))
+    End Sub
+    Public Sub MRectangle(ByVal max As Double, ByVal detail As Boolean)
+        RTBTensionCalculations.AddText("Buigspanning σ = M / W met W = b * h² / 6" & ControlChars.CrLf, Color.Yellow, False)
+        If detail Then
+            Gegeven("M = " & CStr(R3(max)) & "kNm = " & CStr(R3(max * 100)) & "kNcm", "W = " & TBasis.Text & " * " & THoogte.Text & "² / 6 = " & CStr(R3(weerstandsmoment)) & "cm³")
+            Schrijf("     σ = " & CStr(R3(max * 100)) & " / " & CStr(R3(weerstandsmoment)))
+        End If
+        Toets("σ", max * 100 / weerstandsmoment, StringToDouble(TSigma.Text))
+    End Sub
+    Public Sub MProfile(ByVal max As Double, ByVal detail As Boolean)
+        Dim Wprofiel As Double = StringToDouble(TW.Text)
+        RTBTensionCalculations.AddText("Buigspanning σ = M / W" & ControlChars.CrLf, Color.Yellow, False)
+        If detail Then
+            Gegeven("M = " & CStr(R3(max)) & "kNm = " & CStr(R3(max * 100)) & "kNcm", "W = " & CStr(R3(Wprofiel)) & "cm³")
+            Schrijf("     σ = " & CStr(R3(max * 100)) & " / " & CStr(R3(Wprofiel)))
+        End If
+        Toets("σ", max * 100 / Wprofiel, StringToDouble(TSigma.Text))
+    End Sub
+
+    Public Sub MaxN(ByVal profiel As Boolean, ByVal detail As Boolean)
+        Dim opp As Double = If(profiel, StringToDouble(TA.Text), oppervlakte)
+        Dim sigma As Double = StringToDouble(TSigma.Text)
+        RTBTensionCalculations.AddText("Normaalspanning σ = N / A => N = σ * A" & ControlChars.CrLf, Color.Yellow, False)
+        If detail Then
+            Gegeven("toelaatbare spanning = " & CStr(R3(sigma)) & "kN/cm²", "A = " & CStr(R3(opp)) & "cm²")
+            Schrijf("     N = " & CStr(R3(sigma)) & " * " & CStr(R3(opp)))
+        End If
+        Schrijf("=> Nmax = " & CStr(R3(sigma * opp)) & "kN" & ControlChars.CrLf)
+    End Sub
+    Public Sub maxVbalk(ByVal detail As Boolean)
+        Dim tau As Double = StringToDouble(TTau.Text)
+        RTBTensionCalculations.AddText("Schuifspanning τ = 3 * V / (2 * A) => V = 2 * τ * A / 3" & ControlChars.CrLf, Color.Yellow, False)
+        If detail Then
+            Gegeven("toelaatbare schuifspanning = " & CStr(R3(tau)) & "kN/cm²", "A = b * h = " & CStr(R3(oppervlakte)) & "cm²")
+            Schrijf("     V = 2 * " & CStr(R3(tau)) & " * " & CStr(R3(oppervlakte)) & " / 3")
+        End If
+        Schrijf("=> Vmax = " & CStr(R3(2 * tau * oppervlakte / 3)) & "kN" & ControlChars.CrLf)
+    End Sub
+    Public Sub maxVprofiel(ByVal detail As Boolean)
+        Dim tau As Double = StringToDouble(TTau.Text)
+        Dim S, breedte, traagheid As Double
+        SchuifGegevens(0, S, breedte, traagheid)
+        RTBTensionCalculations.AddText("Schuifspanning τ = V * S / (I * b) => V = τ * I * b / S" & ControlChars.CrLf, Color.Yellow, False)
+        If detail Then
+            Gegeven("toelaatbare schuifspanning = " & CStr(R3(tau)) & "kN/cm²", "I = " & CStr(R3(traagheid)) & "cm4", "b = " & CStr(R3(breedte)) & "cm (breedte in het zwaartepunt)", "S = " & CStr(R3(S)) & "cm³ (statisch moment t.o.v. het zwaartepunt)")
+            Schrijf("     V = " & CStr(R3(tau)) & " * " & CStr(R3(traagheid)) & " * " & CStr(R3(breedte)) & " / " & CStr(R3(S)))
+        End If
+        Schrijf("=> Vmax = " & CStr(R3(tau * traagheid * breedte / S)) & "kN" & ControlChars.CrLf)
+    End Sub
+    Public Sub maxMbalk(ByVal detail As Boolean)
+        Dim sigma As Double = StringToDouble(TSigma.Text)
+        RTBTensionCalculations.AddText("Buigspanning σ = M / W => M = σ * W met W = b * h² / 6" & ControlChars.CrLf, Color.Yellow, False)
+        If detail Then
+            Gegeven("toelaatbare spanning = " & CStr(R3(sigma)) & "kN/cm²", "W = " & TBasis.Text & " * " & THoogte.Text & "² / 6 = " & CStr(R3(weerstandsmoment)) & "cm³")
+            Schrijf("     M = " & CStr(R3(sigma)) & " * " & CStr(R3(weerstandsmoment)) & " = " & CStr(R3(sigma * weerstandsmoment)) & "kNcm")
+        End If
+        Schrijf("=> Mmax = " & CStr(R3(sigma * weerstandsmoment / 100)) & "kNm" & ControlChars.CrLf)
+    End Sub
+    Public Sub maxMprofiel(ByVal detail As Boolean)
+        Dim sigma As Double = StringToDouble(TSigma.Text)
+        Dim Wprofiel As Double = StringToDouble(TW.Text)
+        RTBTensionCalculations.AddText("Buigspanning σ = M / W => M = σ * W" & ControlChars.CrLf, Color.Yellow, False)
+        If detail Then
+            Gegeven("toelaatbare spanning = " & CStr(R3(sigma)) & "kN/cm²", "W = " & CStr(R3(Wprofiel)) & "cm³")
+            Schrijf("     M = " & CStr(R3(sigma)) & " * " & CStr(R3(Wprofiel)) & " = " & CStr(R3(sigma * Wprofiel)) & "kNcm")
+        End If
+        Schrijf("=> Mmax = " & CStr(R3(sigma * Wprofiel / 100)) & "kNm" & ControlChars.CrLf)
+    End Sub
+
+    ''' <summary>
+    ''' hoogte True gives the least h for the b in TBasis, False the least b for the h in THoogte.
+    ''' </summary>
+    Public Sub minVbalk(ByVal max As Double, ByVal hoogte As Boolean, ByVal detail As Boolean)
+        Dim tau As Double = StringToDouble(TTau.Text)
+        Dim bekend As Double = StringToDouble(If(hoogte, TBasis.Text, THoogte.Text))
+        Dim minimum As Double = 3 * max / (2 * tau * bekend)
+        RTBTensionCalculations.AddText("Schuifspanning τ = 3 * V / (2 * b * h) => " & If(hoogte, "h = 3 * V / (2 * τ * b)", "b = 3 * V / (2 * τ * h)") & ControlChars.CrLf, Color.Yellow, False)
+        If detail Then
+            Gegeven("Vmax = " & CStr(R3(max)) & "kN", "toelaatbare schuifspanning = " & CStr(R3(tau)) & "kN/cm²", If(hoogte, "b = ", "h = ") & CStr(bekend) & "cm")
+            Schrijf("     " & If(hoogte, "h", "b") & " = 3 * " & CStr(R3(max)) & " / (2 * " & CStr(R3(tau)) & " * " & CStr(bekend) & ")")
+        End If
+        Schrijf("=> " & If(hoogte, "h", "b") & " = " & CStr(R3(minimum)) & "cm")
+        Schrijf("De balk moet minimaal " & CStr(R1(minimum)) & "cm " & If(hoogte, "hoog zijn", "breed zijn") & ControlChars.CrLf)
+    End Sub
+    Public Sub minMbalk(ByVal max As Double, ByVal hoogte As Boolean, ByVal detail As Boolean)
+        Dim sigma As Double = StringToDouble(TSigma.Text)
+        Dim bekend As Double = StringToDouble(If(hoogte, TBasis.Text, THoogte.Text))
+        Dim minimum As Double = If(hoogte, Math.Sqrt(6 * max * 100 / (sigma * bekend)), 6 * max * 100 / (sigma * bekend ^ 2))
+        RTBTensionCalculations.AddText("Buigspanning σ = M / W = 6 * M / (b * h²) => " & If(hoogte, "h = √(6 * M / (σ * b))", "b = 6 * M / (σ * h²)") & ControlChars.CrLf, Color.Yellow, False)
+        If detail Then
+            Gegeven("Mmax = " & CStr(R3(max)) & "kNm = " & CStr(R3(max * 100)) & "kNcm", "toelaatbare spanning = " & CStr(R3(sigma)) & "kN/cm²", If(hoogte, "b = ", "h = ") & CStr(bekend) & "cm")
+            Schrijf("     " & If(hoogte, "h = √(6 * " & CStr(R3(max * 100)) & " / (" & CStr(R3(sigma)) & " * " & CStr(bekend) & "))", "b = 6 * " & CStr(R3(max * 100)) & " / (" & CStr(R3(sigma)) & " * " & CStr(bekend) & "²)"))
+        End If
+        Schrijf("=> " & If(hoogte, "h", "b") & " = " & CStr(R3(minimum)) & "cm")
+        Schrijf("De balk moet minimaal " & CStr(R1(minimum)) & "cm " & If(hoogte, "hoog zijn", "breed zijn") & ControlChars.CrLf)
+    End Sub
+    ''' <summary>
+    ''' The least HEA profile whose τ in the centroid stays below the allowed τ.
+    ''' </summary>
+    Public Sub minVprofiel(ByVal max As Double, ByVal detail As Boolean)
+        Dim tau As Double = StringToDouble(TTau.Text)
+        Dim taus(23) As Double
+        For i = 0 To 23
+            Dim S, breedte, traagheid As Double
+            ProfielSchuif(i, 0, S, breedte, traagheid)
+            taus(i) = max * S / (traagheid * breedte)
+        Next
+        RTBTensionCalculations.AddText("Schuifspanning τ = V * S / (I * b) ≤ toelaatbare schuifspanning" & ControlChars.CrLf, Color.Yellow, False)
+        If detail Then
+            Gegeven("Vmax = " & CStr(R3(max)) & "kN", "toelaatbare schuifspanning = " & CStr(R3(tau)) & "kN/cm²")
+            Schrijf("     τ = " & CStr(R3(max)) & " * S / (I * b) in het zwaartepunt van elk profiel, van klein naar groot")
+        End If
+        ZoekProfiel(Function(i) taus(i) < tau, Function(i) "een τ = " & CStr(R3(taus(i))) & "kN/cm²")
+    End Sub
+    ''' <summary>
+    ''' The least HEA profile whose W exceeds M / σ.
+    ''' </summary>
+    Public Sub minMprofiel(ByVal max As Double, ByVal detail As Boolean)
+        Dim sigma As Double = StringToDouble(TSigma.Text)
+        RTBTensionCalculations.AddText("Buigspanning σ = M / W => W = M / σ" & ControlChars.CrLf, Color.Yellow, False)
+        If detail Then
+            Gegeven("Mmax = " & CStr(R3(max)) & "kNm = " & CStr(R3(max * 100)) & "kNcm", "toelaatbare spanning = " & CStr(R3(sigma)) & "kN/cm²")
+            Schrijf("     W = " & CStr(R3(max * 100)) & " / " & CStr(R3(sigma)))
+        End If
+        Schrijf("=> W = " & CStr(R3(max * 100 / sigma)) & "cm³")
+        ZoekProfiel(Function(i) CDbl(profielen.Rows(i).Item(8)) > max * 100 / sigma, Function(i) "een W = " & CStr(profielen.Rows(i).Item(8)) & "cm³")
+    End Sub
+
     ''' <summary>
     ''' Writes the worked calculation for the mode that is chosen: stresses (Radiospanning), minimum
     ''' sizes (Radiodims) or maximum loads (RadioKrachten). TabControl2 index 1 runs N, V and M
@@ -325,5 +523,8 @@ Partial Public Class Formulas
             TSigma.Enabled = False
             TTau.Enabled = False
         End If
+    End Sub
+    Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
+        TraagheidsmomentForm.Show()
     End Sub
 End Class

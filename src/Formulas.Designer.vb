@@ -683,8 +683,9 @@ Partial Class Formulas
         'LinkLabel1
         '
         Me.LinkLabel1.AutoSize = True
-        Me.LinkLabel1.Location = New System.Drawing.Point(22, 284)
+        Me.LinkLabel1.Location = New System.Drawing.Point(22, 302)
         Me.LinkLabel1.Name = "LinkLabel1"
+        Me.LinkLabel1.Text = "Traagheidsmoment berekenen"
         Me.LinkLabel1.Size = New System.Drawing.Size(0, 13)
         Me.LinkLabel1.TabIndex = 74
         '

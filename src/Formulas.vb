@@ -178,4 +178,124 @@ Partial Public Class Formulas
     ''' </summary>
     Public RTBReactionCalculations As BackGroundTextBox
     Public RTBTensionCalculations As BackGroundTextBox
+
+    Dim gewicht As Double ' Rekentool eigengewichten: het gewicht omgezet naar kN en m
+    Dim macht As Integer ' de macht van m in de noemer van dat gewicht
+
+    ''' <summary>
+    ''' Everything is set up here, because the examples set the lists before the form is ever
+    ''' shown. Nothing here may reach the default instance (Formulas.…) while it is being created,
+    ''' so no Text is changed after the handlers are joined.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+        RTBReactionCalculations = New BackGroundTextBox(TabReactions)
+        RTBTensionCalculations = New BackGroundTextBox(TabSpanningen)
+        ' Docking goes in reverse z-order: in front, the text fills only what Panel1 leaves free.
+        TabSpanningen.Controls(TabSpanningen.Controls.Count - 1).BringToFront()
+        profielen = LeesTabel("profielen.csv", ComboBox1)
+        materialen = LeesTabel("materialen.csv", ComboBox2)
+        ComboBox1.SelectedIndex = 0
+        ComboBox2.SelectedIndex = 0
+        ComboTeller.SelectedIndex = 0
+        ComboNoemer.SelectedIndex = 9
+        GroupBox4.Visible = True
+        RTBTensionCalculations.Hide()
+        AddHandler ComboBox1.SelectedIndexChanged, AddressOf ComboBox1_SelectedIndexChanged
+        AddHandler ComboBox2.SelectedIndexChanged, AddressOf ComboBox2_SelectedIndexChanged
+        AddHandler TabControl2.SelectedIndexChanged, AddressOf TabControl2_TabIndexChanged
+        AddHandler ComboTeller.SelectedIndexChanged, AddressOf EGCustomTB.ExecuteChanges
+        AddHandler ComboNoemer.SelectedIndexChanged, AddressOf EGCustomTB.ExecuteChanges
+        For Each radio In New RadioButton() {Radiospanning, RadioKrachten, Radiodims, Radiobreedte, Radiohoogte, RechthoekRadio, ProfielRadio}
+            AddHandler radio.CheckedChanged, AddressOf RadioButtons_Check
+        Next
+        For Each tekstvak In New NumericTextBox() {TAfst, TTau, TSigma, TE, TG, TW, TI, Tb, TS, THoogte, TBasis, TA, TCY, TCZ, TBBuiten, THBuiten, dTekst, lText, o1Text, o2Text, EGCustomTB}
+            tekstvak.AddTextChangedHandler()
+        Next
+        RadioButtons_Check()
+        CalculateI()
+        CalculateS()
+        ConvertEG()
+        CalculateLoad()
+    End Sub
+
+    ''' <summary>
+    ''' Reads a table that ships next to the program: the first line names the columns, every
+    ''' further line is a row with its fields separated by ";" and "." as decimal point. Column 0
+    ''' is the name the list shows, so list index = row index.
+    ''' </summary>
+    Private Function LeesTabel(ByVal bestand As String, ByVal lijst As ComboBox) As DataTable
+        Dim tabel As New DataTable With {.Locale = Globalization.CultureInfo.InvariantCulture}
+        Dim regels() As String = IO.File.ReadAllLines(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, bestand))
+        For Each kolom In regels(0).Split(";"c)
+            tabel.Columns.Add(kolom, If(tabel.Columns.Count = 0, GetType(String), GetType(Double)))
+        Next
+        For Each regel In regels.Skip(1)
+            lijst.Items.Add(tabel.Rows.Add(regel.Split(";"c)).Item(0))
+        Next
+        Return tabel
+    End Function
+
+    ''' <summary>
+    ''' The static case: the three equilibrium equations, the hinge equations and the reactions.
+    ''' </summary>
+    Public Sub RenderEquations()
+        RTBReactionCalculations.Clear()
+        NTMConstr.BuildStaticEquations()
+        RenderBaseEquations()
+    End Sub
+
+    ''' <summary>
+    ''' Writes the rows BuildStaticEquations filled: 0 ΣH, 1 ΣV, 2 ΣM about baseMPoint, then per
+    ''' hinge row orderNumber*2+1 (left of it) and orderNumber*2+2 (right of it).
+    ''' </summary>
+    Public Sub RenderBaseEquations()
+        RTBReactionCalculations.AddText("BEREKENING REACTIEKRACHTEN" & vbNewLine, Color.Pink, True)
+        RTBReactionCalculations.AddText("ΣH = 0:   ", Color.Pink)
+        WriteEquation(0)
+        RTBReactionCalculations.AddText(vbNewLine & "ΣV = 0:   ", Color.Pink)
+        WriteEquation(1)
+        RTBReactionCalculations.AddText(vbNewLine & "ΣM" & NTMConstr.baseMPoint.Name & " = 0:   ", Color.Pink)
+        WriteEquation(2)
+        For Each p In NTMConstr.Parts
+            For Each s In p.objects.OfType(Of ScharnierPunt)
+                RTBReactionCalculations.AddText(vbNewLine & "ΣM links van scharnier " & s.Name & " = 0:   ", Color.Pink)
+                WriteEquation(s.orderNumber * 2 + 1)
+                RTBReactionCalculations.AddText(vbNewLine & "ΣM rechts van scharnier " & s.Name & " = 0:   ", Color.Pink)
+                WriteEquation(s.orderNumber * 2 + 2)
+            Next
+        Next
+        RTBReactionCalculations.AddText(vbNewLine, Color.White)
+        WriteReactions()
+    End Sub
+
+    ''' <summary>
+    ''' Writes only when Clapeyron applies: the reactions that follow from its support moments.
+    ''' </summary>
+    Public Sub RenderClapeyronEquations()
+        If ClapeyronHasSolution() Then WriteReactions()
+    End Sub
+
+    Private Sub WriteReactions()
+        RTBReactionCalculations.AddText(vbNewLine & "     => Reactiekrachten:" & vbNewLine, Color.Yellow)
+        For Each p In NTMConstr.Parts
+            For Each sp In p.objects.OfType(Of Steunpunt)
+                RTBReactionCalculations.AddText("          " & sp.LReact.Name & " = " & Math.Abs(R3(sp.LReact.Size)) & "kN" & vbNewLine, Color.White)
+                If TypeOf sp Is Scharnier Then RTBReactionCalculations.AddText("          " & CType(sp, Scharnier).EReact.Name & " = " & Math.Abs(R3(CType(sp, Scharnier).EReact.Size)) & "kN" & vbNewLine, Color.White)
+                If TypeOf sp Is Inklemming Then RTBReactionCalculations.AddText("          M" & sp.Name & " = " & Math.Abs(R3(CType(sp, Inklemming).MReact.myUnknown.value)) & "kNm" & vbNewLine, Color.White)
+            Next
+        Next
+    End Sub
+
+    Public Sub FinishEquations()
+        RTBReactionCalculations.Ready()
+    End Sub
+
+    ''' <summary>
+    ''' E (kN/cm²) times I (cm⁴), in kNm².
+    ''' </summary>
+    Public Function EI() As Double
+        If RechthoekRadio.Checked Then Return CDbl(TE.Text) * traagheidsmoment / 10000
+        Return CDbl(TE.Text) * CDbl(TI.Text) / 10000
+    End Function
 End Class

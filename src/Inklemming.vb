@@ -1,5 +1,8 @@
 Public Class InklemmingBegin
     Inherits Inklemming
+    Public Sub New(ByRef _parent As ConstructionPart)
+        MyBase.New(_parent, 0)
+    End Sub
     Public Overrides Function NValueAtX(ByRef x As Double) As Object
         Return MyMath.ValueAtX(x, Distance, LReact.unknown.value, 0, 0, 0, 0, 0)
     End Function
@@ -65,6 +68,9 @@ End Class
 
 Public Class InklemmingEind
     Inherits Inklemming
+    Public Sub New(ByRef _parent As ConstructionPart)
+        MyBase.New(_parent, _parent.Size)
+    End Sub
     Public Overrides Property Angle As Double
         Get
             Return parent.Angle + 90

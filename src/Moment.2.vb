@@ -47,6 +47,11 @@ Public Class ClapMOment
     Inherits Moment
     Dim sp As Steunpunt
     Public beginOrEnd As Boolean
+    Public Sub New(ByRef _sp As Steunpunt, ByRef _beginOrEnd As Boolean)
+        MyBase.New(_sp.parent, _sp.Distance)
+        sp = _sp
+        beginOrEnd = _beginOrEnd
+    End Sub
     ''' <summary>
     ''' Support coordinates minus the panel offset give coordinates local to clapeyronDPanel.
     ''' </summary>

@@ -652,6 +652,8 @@ Public Class NTM
                             ' Both messages were cleared at the start, so this is empty apart from
                             ' line breaks when both methods are checked.
                             DataManager.errorMsg = Bresse.bresseMsg & vbNewLine & vbNewLine & Clapeyron.clapMsg
+                        Else
+                            Reactiekrachten.SetHyperStaticNotCombinableWithScharnieren()
                         End If
                     Else
                         DataManager.errorMsg = "De constructie is hyperstatisch en zal pas in semester twee berekenbaar zijn met deze software"
@@ -689,8 +691,10 @@ Public Class NTM
             End If
         Else
             OrderObjects()
-            ' A message set earlier, such as the one from IsCalculatableWithC1C2, is kept. The
+            ' SetUnstable replaces the message when there are too few reactions. Otherwise a
+            ' message set earlier, such as the one from IsCalculatableWithC1C2, is kept. The
             ' generic text is used only when none exists.
+            Reactiekrachten.SetUnstable(UnknownCount() < 3 + scharnierCount)
             If DataManager.errorMsg = "" Then DataManager.errorMsg = "De constructie is niet stabiel."
             Return False
         End If
@@ -768,18 +772,18 @@ Public Class NTM
                     ' relies on the add call putting the load's pair of objects at the end of the
                     ' part's list.
                     Parts.Last.objects(Parts.Last.objects.Count - 2).Distance = properties(1)
-                    CType(Parts.Last.objects.Last, MomentHebbend).Distance = properties(3)
+                    CType(Parts.Last.objects.Last, PuntkrachtVerdeeld).Distance = properties(3)
 
 
                 Case "l"
                     Parts.Last.AddLoodrecht(properties(2), properties(4))
                     Parts.Last.objects(Parts.Last.objects.Count - 2).Distance = properties(1)
-                    CType(Parts.Last.objects.Last, MomentHebbend).Distance = properties(3)
+                    CType(Parts.Last.objects.Last, PuntkrachtVerdeeld).Distance = properties(3)
 
                 Case "m"
                     Parts.Last.AddMobiel(properties(2), properties(4))
                     Parts.Last.objects(Parts.Last.objects.Count - 2).Distance = properties(1)
-                    CType(Parts.Last.objects.Last, MomentHebbend).Distance = properties(3)
+                    CType(Parts.Last.objects.Last, PuntkrachtVerdeeld).Distance = properties(3)
 
                 Case "r" '= rolopl
                     Parts.Last.AddRolOplegging(properties(2), 0)
@@ -827,19 +831,19 @@ Public Class NTM
                     Formulas.Tb.Text = properties(10)
                     Formulas.TS.Text = properties(11)
                 Case "x"
-                    ' The start point is clamped to at most 200 in x and 100 in y, whatever the
-                    ' file holds.
-                    Parts.First.myline.x = Math.Min(200, CInt(properties(1)))
-                    Parts.First.myline.y = Math.Min(100, CInt(properties(2)))
+                    ' The start point is kept at least 200 in x and 100 in y, so it stays in view.
+                    Parts.First.myline.x = Math.Max(200, CInt(properties(1)))
+                    Parts.First.myline.y = Math.Max(100, CInt(properties(2)))
                 ' This line must follow the "w" line. The custom-section branch reads I, A, W and
                 ' b back from the text boxes that "w" filled, and CDbl fails on non-numeric text.
                 Case "combo"
-                    ' Only "True" switches to a profile. Any other value leaves the radio buttons
-                    ' as they are.
+                    ' "True" switches to a profile, any other value to a rectangle.
                     If properties(1) = "True" Then
                         Formulas.ProfielRadio.Checked = True
-                        Formulas.RadioButtons_Check()
+                    Else
+                        Formulas.RechthoekRadio.Checked = True
                     End If
+                    Formulas.RadioButtons_Check()
                     ' An index of 0 or less means a custom section, so the custom dimensions from
                     ' fields 4 to 7 are kept instead of a list entry.
                     If CDbl(properties(2)) > 0 Then
@@ -868,6 +872,8 @@ Public Class NTM
         Formulas.Update1()
         Formulas.Update2()
         SetBaseMPoint()
+        ' The parts and objects added while reading are no undo steps.
+        DPanel.ClearChanges()
     End Sub
 #End Region
 

@@ -294,25 +294,26 @@ Public Class OffsetTextbox : Inherits ShapeTextbox
         ' The offset is only stored when it lies within the allowed range.
         If CheckDistance() Then
             If Me.Text = "" Then Me.Text = selectedShape.width
-            selectedShape.offset = CInt(Me.Text)
+            selectedShape.offset = Val(Me.Text)
             TraagheidsmomentForm.MoveBackWithinDrawingArea()
         End If
     End Sub
     Function CheckDistance() As Boolean
         Dim ok = True
-        ' The clamped value written below must not run CustomTextChanged again.
+        ' The clamped value written below must not run CustomTextChanged again. Val reads the lone
+        ' "-" of a negative number being typed as 0.
         RemoveHandler Me.TextChanged, AddressOf CustomTextChanged
         Select Case selectedShape.connection
             Case Side.up, Side.down
                 ' An offset along the top or bottom must stay within -(width-1) to width-1 of the
                 ' parent. A parent 10 wide allows -9 to 9, and a value outside that is clamped to
                 ' the limit.
-                If CDbl(Me.Text) < (-selectedShape.parent.width + 1) Then
+                If Val(Me.Text) < (-selectedShape.parent.width + 1) Then
                     InvalidInput()
                     ChangeSizeForm.ongeldig.Text = "De figuur kan maximaal " & (-selectedShape.parent.width + 1) & " verschoven worden of ze hangt niet meer vast aan de hoofdfiguur."
                     Me.Text = -selectedShape.parent.width + 1
                     ok = False
-                ElseIf CDbl(Me.Text) > (selectedShape.parent.width - 1) Then
+                ElseIf Val(Me.Text) > (selectedShape.parent.width - 1) Then
                     InvalidInput()
                     ChangeSizeForm.ongeldig.Text = "De figuur kan maximaal " & (selectedShape.parent.width - 1) & " verschoven worden of ze hangt niet meer vast aan de hoofdfiguur."
                     Me.Text = selectedShape.parent.width - 1
@@ -320,12 +321,12 @@ Public Class OffsetTextbox : Inherits ShapeTextbox
                 End If
             Case Side.right, Side.left
                 ' The same range applies for the left and right sides, using the parent height.
-                If CDbl(Me.Text) < (-selectedShape.parent.height + 1) Then
+                If Val(Me.Text) < (-selectedShape.parent.height + 1) Then
                     InvalidInput()
                     ChangeSizeForm.ongeldig.Text = "De figuur kan maximaal " & (-selectedShape.parent.height + 1) & " verschoven worden of ze hangt niet meer vast aan de hoofdfiguur."
                     Me.Text = -selectedShape.parent.height + 1
                     ok = False
-                ElseIf CDbl(Me.Text) > (selectedShape.parent.height - 1) Then
+                ElseIf Val(Me.Text) > (selectedShape.parent.height - 1) Then
                     InvalidInput()
                     ChangeSizeForm.ongeldig.Text = "De figuur kan maximaal " & (selectedShape.parent.height - 1) & " verschoven worden of ze hangt niet meer vast aan de hoofdfiguur."
                     Me.Text = selectedShape.parent.height - 1
@@ -349,7 +350,7 @@ Public MustInherit Class SizeTextbox : Inherits ShapeTextbox
     End Sub
     Public Overrides Function CheckSize() As Boolean
         Dim ok = True
-        If CInt(Me.Text) > 1000 Then
+        If Val(Me.Text) > 1000 Then
             InvalidInput()
             ChangeSizeForm.ongeldig.Text = "De " & BreedHoog() & " van figuren is beperkt tot 1000"
             Me.Text = -TraagheidsmomentForm.selectedShape.offset + 1

@@ -94,6 +94,9 @@ End Class
 
 Public Class BressePopUpPanel
     Inherits PopUpPanel
+    Public Sub New(ByRef parentPanel As ConstructionPanel)
+        MyBase.New(parentPanel)
+    End Sub
 
     Public Overrides Sub Render()
         If Reactiekrachten.checkBresse.Checked Then

@@ -83,7 +83,7 @@ Public Class Puntkracht
     End Sub
     Overridable Sub AddToBresseEquationTG12()
         If Me Is closestObject Then highlightCounter += 1
-        Dim s As String = R3(Math.Abs(Line.YComp)) & "*" & R3(Distance) & "^3/48"
+        Dim s As String = R3(Math.Abs(Line.YComp)) & "*" & R3(parent.Size) & "^3/48"
         AppendToWrittenEquation(s, 3, Line.YComp)
     End Sub
     Overridable Sub AddToBresseEquationTG345()
@@ -144,13 +144,13 @@ Public Class Puntkracht
         Return -R3(myArrow.vComp.Size * a.Size ^ 3 / 4)
     End Function
     Function ClapeyronValueToLeft(ByRef a As Area) As Double
-        ' F*a*(L²-a²)/L with a measured from the area start. Example: F 10, a 1, L 4 gives
-        ' 10*1*15/4 = 37.5.
-        Return R3(myArrow.vComp.Size * (Distance - a.StartDistance) * (a.Size ^ 2 - (Distance - a.StartDistance) ^ 2) / (a.Size))
+        ' -F*a*(L²-a²)/L with a measured from the area start, negative like ClapeyronValue and
+        ' the texts. Example: F 10, a 1, L 4 gives -10*1*15/4 = -37.5.
+        Return -R3(myArrow.vComp.Size * (Distance - a.StartDistance) * (a.Size ^ 2 - (Distance - a.StartDistance) ^ 2) / (a.Size))
     End Function
     Function ClapeyronValueToRight(ByRef a As Area) As Double
         ' Same as ToLeft, with a measured from the area end.
-        Return R3(myArrow.vComp.Size * (a.StartDistance + a.Size - Distance) * (a.Size ^ 2 - (a.Size + a.StartDistance - Distance) ^ 2) / (a.Size))
+        Return -R3(myArrow.vComp.Size * (a.StartDistance + a.Size - Distance) * (a.Size ^ 2 - (a.Size + a.StartDistance - Distance) ^ 2) / (a.Size))
     End Function
     Overridable Sub DrawClapeyronLeft(ByRef offset As Integer, ByRef starty As Integer, ByRef extray As Integer, ByRef sp As Steunpunt)
         myArrow.DrawOnPopup(clapeyronDPanel, starty)
@@ -323,6 +323,10 @@ Public Class Puntkracht
 End Class
 Public Class Resultante
     Inherits Puntkracht
+    Sub New(ByRef _parent As ConstructionPart)
+        MyBase.New(_parent, 0)
+        myArrow = New Resultanteline(X(), Y(), 90, 0)
+    End Sub
     Overrides Property Angle As Double
         Get
             Return myArrow.angle

@@ -288,17 +288,17 @@ Public MustInherit Class PuntkrachtVerdeeld
     End Sub
 
     Public Overrides Function HSign() As Integer
-        Return myArrow.XComp
+        Return Math.Sign(R3(myArrow.XComp))
     End Function
     Public Overrides Function VSign() As Integer
-        Return myArrow.YComp
+        Return Math.Sign(R3(myArrow.YComp))
     End Function
 
     Public Overrides Function MHSign(ByRef baseMPoint As Object) As Integer
-        Return R.myArrow.XComp * (R.Y - baseMPoint.y)
+        Return Math.Sign(R3(R.myArrow.XComp * (R.Y - baseMPoint.y)))
     End Function
     Public Overrides Function MVSign(ByRef baseMPoint As Object) As Integer
-        Return R.myArrow.YComp * (R.X - baseMPoint.X)
+        Return Math.Sign(R3(R.myArrow.YComp * (R.X - baseMPoint.X)))
     End Function
     ''' <summary>
     ''' The resultant is refreshed first so the matrix receives the current split.
@@ -609,23 +609,17 @@ Public MustInherit Class PuntkrachtVerdeeld
     End Function
 
     ''' <summary>
-    ''' This walks the supports from areaIndex and adds the load to every area whose start support
-    ''' it extends past. Once the walk runs past the last area, the overhang moment at the last
-    ''' support is added to the last moment instead, and the walk stops.
+    ''' The load joins every real area whose start support lies from Distance up to before its end.
+    ''' A part before the first support or past the last one adds its overhang moment to the first
+    ''' or last moment.
     ''' </summary>
     Public Overrides Sub AddToClapArea(ByRef areaIndex As Integer)
         If IsBeginKracht() Then
-            MyBase.AddToClapArea(areaIndex)
-            Dim j = 0
-            Do While EindKracht.Distance > Clapeyron.sps(areaIndex + j).Distance
-                If areaIndex + j <= Clapeyron.areas.Count - 1 Then
-                    Clapeyron.areas(areaIndex + j).pks.Add(Me)
-                Else
-                    Clapeyron.momenten.Last.Size += EindKracht.GetUitkragingRechts(Clapeyron.sps.Last.Distance)
-                    Exit Do
-                End If
-                j += 1
-            Loop
+            If Distance < Clapeyron.sps.First.Distance Then MyBase.AddToClapArea(areaIndex)
+            For k = 0 To Clapeyron.areas.Count - 1
+                If Distance <= Clapeyron.sps(k).Distance And EindKracht.Distance > Clapeyron.sps(k).Distance And Not TypeOf Clapeyron.sps(k) Is FictionalRol Then Clapeyron.areas(k).pks.Add(Me)
+            Next
+            If EindKracht.Distance > Clapeyron.sps.Last.Distance Then Clapeyron.momenten.Last.Size += EindKracht.GetUitkragingRechts(Clapeyron.sps.Last.Distance)
         End If
     End Sub
 

@@ -193,7 +193,7 @@ Partial Public Class Reactiekrachten
     ''' <summary>
     ''' Any method toggle or tab click forces a full re-solve and redraw.
     ''' </summary>
-    Private Sub ControlClicked(sender As Object, e As EventArgs) Handles checkClapeyron.Click, CheckVervorming.Click, checkBresse.Click, checkEvenwicht.Click, checkScharnier.Click, tabs.Click
+    Private Sub ControlClicked(sender As Object, e As EventArgs) Handles checkClapeyron.Click, CheckVervorming.Click, checkBresse.Click, checkEvenwicht.Click, checkScharnier.Click, CheckC1C2.Click, tabs.Click
         reactionsNeedRecalculation = True
         redrawIsNeeded = True
         updateUI()

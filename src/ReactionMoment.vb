@@ -3,6 +3,11 @@ Partial Public Class ReactionMoment
     Private parentInkl As Inklemming
     Public myUnknown As Unknown
 
+    Public Sub New(ByRef inkl As Inklemming)
+        MyBase.New(inkl.parent, inkl.Distance)
+        parentInkl = inkl
+        myUnknown = New MUnknown(Me)
+    End Sub
 
     Public Overrides Function GetProperties() As String
         Return ""

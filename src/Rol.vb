@@ -106,6 +106,9 @@ End Class
 ''' </summary>
 Public Class FictionalRol
     Inherits Rol
+    Public Sub New(ByRef _parent As ConstructionPart, Optional ByRef _distance As Double = 0)
+        MyBase.New(_parent, _distance)
+    End Sub
 
     Public Overrides Function X() As Double
         If Distance = 0 Then

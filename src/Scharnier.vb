@@ -246,6 +246,12 @@ Public MustInherit Class Inklemming
     Public MReact As ReactionMoment
 #End Region
 
+    Public Sub New(ByRef _parent As ConstructionPart, ByRef _distance As Double)
+        MyBase.New(_parent, _distance)
+        MReact = New ReactionMoment(Me)
+        ParentConstr.unknowns.Add(MReact.myUnknown)
+    End Sub
+
 #Region "opbouw van structuur"
 
     Public Overrides Sub addUnknowns()

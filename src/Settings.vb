@@ -260,7 +260,7 @@ Module Settings
     End Sub
 
     Public Sub HideFormulas()
-        My.Forms.Formulas.Close()
+        My.Forms.Formulas.Hide()
     End Sub
 
 #End Region

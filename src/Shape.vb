@@ -1,7 +1,8 @@
 Public MustInherit Class Shape
     Public Shared lineWidth As Integer = 3
     ''' <summary>
-    ''' Captured once, when the Shape type is first initialized.
+    ''' Captured when the Shape type is first initialized, and set again by the form's Load because
+    ''' a reopened form has a new panel.
     ''' </summary>
     Public Shared dpanel As Drawingpanel = TraagheidsmomentForm.dPanel
     Public offset As Double

@@ -78,14 +78,13 @@ Public MustInherit Class Steunpunt
     End Sub
 
     Public Function MHLSign(ByRef baseMPoint) As Integer
-        Dim temp As Integer = LReact.XComp * (Y - baseMPoint.y)
-        ' A zero product means the reaction passes through the point. It falls back to +1 after
-        ' the conversion to Integer.
+        Dim temp As Integer = Math.Sign(R3(LReact.XComp * (Y - baseMPoint.y)))
+        ' A zero product means the reaction passes through the point. It falls back to +1.
         If temp = 0 Then temp = 1
         Return temp
     End Function
     Public Function MVLSign(ByRef baseMPoint) As Integer
-        Dim temp As Integer = LReact.YComp * (X - baseMPoint.x)
+        Dim temp As Integer = Math.Sign(R3(LReact.YComp * (X - baseMPoint.x)))
         If temp = 0 Then temp = 1
         Return temp
     End Function

@@ -140,7 +140,6 @@ Partial Class TraagheidsmomentForm
         '
         'IxTable1
         '
-        Me.IxTable1.Axis = Nothing
         Me.IxTable1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.IxTable1.DistAxis = Nothing
         Me.IxTable1.Location = New System.Drawing.Point(20, 20)
@@ -162,7 +161,6 @@ Partial Class TraagheidsmomentForm
         '
         'IyTable1
         '
-        Me.IyTable1.Axis = Nothing
         Me.IyTable1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.IyTable1.DistAxis = Nothing
         Me.IyTable1.Location = New System.Drawing.Point(20, 20)

@@ -22,9 +22,14 @@ Public Class TraagheidsmomentForm
     Private prevx As Integer
     Private prevy As Integer
 
-    Public hasChanged As Boolean = True
-
     Private Sub TraagheidsmomentForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+
+        Shape.dpanel = dPanel
+        Shapes.Add(New Rect(Nothing, Side.none))
+        Shapes.First.startpoint = New Point(200, 200)
+        xAxis = New AxisLine(0, 0)
+        yAxis = New AxisLine(0, 0)
+        yAxis.angle = If(Settings.XAxisOnTop, 270, 90)
 
         dPanel.ClearDrawing()
 
@@ -43,10 +48,10 @@ Public Class TraagheidsmomentForm
             dPanel.Render()
             
             ' Drawing happens on every call. The tables are recalculated only after a change.
-            If hasChanged Then
+            If isChanged Then
                 CalculateG()
                 CalculateI()
-                hasChanged = False
+                isChanged = False
             End If
         End If
       
@@ -69,6 +74,7 @@ Public Class TraagheidsmomentForm
     Sub RemoveSelectedShape()
 
         RemoveShape(selectedShape)
+        isChanged = True
     End Sub
 
     Sub RemoveShape(ByRef s As Shape)
@@ -221,7 +227,7 @@ Public Class TraagheidsmomentForm
                     selectedShape.MoveOnParent(prevx, prevy)
                 End If
             End If
-            hasChanged = True
+            isChanged = True
 
         Else
             ' With no selection, a drag pans the whole view by the pixel delta.
@@ -343,6 +349,7 @@ Public Class TraagheidsmomentForm
     Sub CutRect()
 
         selectedShape.CutRect()
+        isChanged = True
 
     End Sub
 
@@ -353,9 +360,10 @@ Public Class TraagheidsmomentForm
 
         GetFreeSpace(Connection, freeSpaceStart, freeSpaceEnd)
 
-        ' At least 1 unit of free length is needed. Shapes.Last must already be the new shape.
+        ' At least 1 unit of free length is needed. The new shape is added as Shapes.Last.
         If freeSpaceEnd - freeSpaceStart > 1 Then
 
+            Shapes.Add(New Rect(selectedShape, selectedShape.Mirror(Connection)))
             Shapes.Last.SetConnection(freeSpaceStart, freeSpaceEnd - freeSpaceStart)
             selectedShape.children.Add(Shapes.Last)
             selectedShape = Shapes.Last

@@ -1,5 +1,11 @@
 Public Class Unknown
     Public myvalue As Double
+    Private parentReaction As Reaction
+    Public Sub New()
+    End Sub
+    Public Sub New(ByRef r As Reaction)
+        parentReaction = r
+    End Sub
     Public Overridable Property value As Double
         Get
             Return myvalue

@@ -1,5 +1,9 @@
 Public Class TGLine
     Inherits ConstructionLine
+    Sub New(ByRef x1 As Double, ByRef y1 As Double, ByRef _size As Double)
+        MyBase.New(x1, y1)
+        Size = _size
+    End Sub
     Public Overrides Sub Draw()
         React__v04._00.Draw.DrawConstrLine(bresseDPanel, constructionColor, Startpoint, Endpoint)
     End Sub

@@ -265,6 +265,22 @@ Public MustInherit Class myPanel
                              (startpoint.Y + endpoint.Y) / 2 - 5, False)
         End With
     End Sub
+    ''' <summary>
+    ''' Distance lines with a ready-made label, such as "30mm", drawn at (xs, ys).
+    ''' </summary>
+    Public Sub DrawDistanceLine(ByRef startpoint As Point, ByRef endpoint As Point, ByRef c As Color, ByRef text As String, ByRef xs As Integer, ByRef ys As Integer)
+        Draw.dashPen.Color = c
+        dgraphics.DrawLine(Draw.dashPen, startpoint, endpoint)
+        dgraphics.DrawLine(Draw.dashPen, startpoint.X - 5, startpoint.Y + 5, startpoint.X + 5, startpoint.Y - 5)
+        dgraphics.DrawLine(Draw.dashPen, endpoint.X - 5, endpoint.Y + 5, endpoint.X + 5, endpoint.Y - 5)
+        Draw.DrawStringFixedSize(Me, text, New Rectangle(xs, ys, 100, 20), c)
+    End Sub
+    Public Sub DrawHorizDistanceLine(ByRef startpoint As Point, ByRef endpoint As Point, ByRef text As String)
+        DrawDistanceLine(startpoint, endpoint, hulpDistPen.Color, text, (startpoint.X + endpoint.X) / 2 - 10, startpoint.Y - 15)
+    End Sub
+    Public Sub DrawVertDistanceLine(ByRef startpoint As Point, ByRef endpoint As Point, ByRef text As String)
+        DrawDistanceLine(startpoint, endpoint, hulpDistPen.Color, text, startpoint.X + 10, (startpoint.Y + endpoint.Y) / 2 - 5)
+    End Sub
     Public Sub New()
         context = BufferedGraphicsManager.Current
         ' Kept above the 3000x3000 allocation so the context uses its own buffer rather than a
