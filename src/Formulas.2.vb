@@ -32,7 +32,7 @@ Partial Public Class Formulas
         If detail = True Then
             RTBTensionCalculations.AddText("     Gegeven:" & ControlChars.CrLf & "          Nmax = " & CStr(R3(max)) & "kN" & ControlChars.CrLf & "          toelaatbare spanning = " & CStr(R3(toelbSpanning)) & "kN/cm²" & ControlChars.CrLf, Color.LightGreen, False)
             If (breedte = True) Or (hoogte = True) Then
-                RTBTensionCalculations.AddText("          " & missingdim & " = " & CStr(knownL) & "cm", Color.LightGreen, False)
+                RTBTensionCalculations.AddText("          " & If(breedte, "h", "b") & " = " & CStr(knownL) & "cm", Color.LightGreen, False)
             End If
             RTBTensionCalculations.AddText(ControlChars.CrLf & ControlChars.CrLf, Color.LightGreen, False)
             RTBTensionCalculations.AddText("     Berekening:" & ControlChars.CrLf, Color.LightGreen, False)
@@ -298,8 +298,9 @@ Partial Public Class Formulas
         Dim U() As Double = NTMConstr.maxima
         RTBTensionCalculations.Clear()
         ' With invalid beam data, the normal-force tab is shown with an error, and nothing is
-        ' calculated and Ready is not called.
-        If ongeldig.Visible Then
+        ' calculated and Ready is not called. The boxes are read themselves: ongeldig is never
+        ' Visible here while its GroupBox4 is hidden on the calculation tabs.
+        If Not New NumericTextBox() {TTau, TSigma, TE, TW, TI, Tb, TS, THoogte, TBasis, TA}.All(Function(vak) IsNumeric(vak.Text)) Then
             TabControl2.SelectedIndex = 2
             RTBTensionCalculations.AddText("Ongeldige balkgegevens ingevoerd", Color.Red, False)
         Else

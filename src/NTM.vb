@@ -609,7 +609,8 @@ Public Class NTM
     End Function
     ''' <summary>
     ''' Flags and messages are cleared first, and the deformation box starts red. It turns green
-    ''' only after CalculateC12 succeeds.
+    ''' only after CalculateC12 succeeds. The equilibrium, superposition and Clapeyron boxes also
+    ''' start red, so a path that does not reach their checks leaves no stale colour.
     ''' </summary>
     Public Overrides Function CalculateReactions() As Boolean
         reactionsNeedRecalculation = False
@@ -617,6 +618,9 @@ Public Class NTM
         Clapeyron.clapMsg = ""
         Bresse.bresseMsg = ""
         Reactiekrachten.CheckVervorming.ForeColor = Color.Red
+        Reactiekrachten.checkEvenwicht.ForeColor = Color.Red
+        Reactiekrachten.checkBresse.ForeColor = Color.Red
+        Reactiekrachten.checkClapeyron.ForeColor = Color.Red
         If IsCalculatableWithC1C2() Then
             CreateMatrix()
             If CalculateC12() Then
