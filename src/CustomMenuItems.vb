@@ -285,7 +285,7 @@ Public Class BackGroundTextBox
         Copy()
         parentTB.Clear()
         parentTB.ZoomFactor = savedzoomfactor
-        parentTB.Paste()
+        parentTB.Rtf = Rtf
         parentTB.Refresh()
         parentTB.Select(1, 0)
         parentTB.ZoomFactor = savedzoomfactor

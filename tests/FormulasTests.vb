@@ -14,7 +14,7 @@ Public Class FormulasTests
 
     ''' <summary>
     ''' The program's start behind the licence check (once), then a rectangle 5 x 20 of the user's
-    ''' own material on the summary tab, with the given maxima N, V (kN) and M (kNm).
+    ''' own material, with the given maxima N, V (kN) and M (kNm).
     ''' </summary>
     Private Shared Function Window(N As Double, V As Double, M As Double) As Formulas
         If NTMConstr Is Nothing Then CType(DefaultForm("Reactiekrachten"), Reactiekrachten).ContinueLoading()
@@ -34,9 +34,12 @@ Public Class FormulasTests
         Return f
     End Function
 
+    ''' <summary>
+    ''' The summary tab's text, calculated as Resolve does it.
+    ''' </summary>
     Private Shared Function Summary(f As Formulas) As String
-        f.TabControl2.SelectedIndex = 0
         f.TabControl2.SelectedIndex = 1
+        f.CalculateTensions()
         Return f.RTBTensionCalculations.Text
     End Function
 
@@ -116,8 +119,10 @@ Public Class FormulasTests
     <Fact>
     Public Sub HidingTheWindow_KeepsItAndItsValues()
         Dim f = Window(0, 0, 0)
+        Dim main = CType(DefaultForm("Reactiekrachten"), Reactiekrachten)
+        main.Checkberekeningen.Checked = True
         f.TBasis.Text = "7"
-        HideFormulas()
+        main.Checkberekeningen.Checked = False
         Assert.False(f.IsDisposed)
         Assert.Same(f, DefaultForm("Formulas"))
         Assert.Equal("7", f.TBasis.Text)
