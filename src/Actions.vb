@@ -49,11 +49,13 @@ Public Class SizeChange
         ' on undo as well as on redo.
         If newvalue < 0.0 Then obj.Mirror()
         obj.Size = oldvalue
+        partsNeedRecalculation = True
     End Sub
 
     Public Overrides Sub Redo()
         If newvalue < 0.0 Then obj.Mirror()
         obj.Size = newvalue
+        partsNeedRecalculation = True
     End Sub
 
 End Class

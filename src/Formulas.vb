@@ -246,22 +246,22 @@ Partial Public Class Formulas
     End Sub
 
     ''' <summary>
-    ''' Writes the rows BuildStaticEquations filled: 0 ΣH, 1 ΣV, 2 ΣM about baseMPoint, then per
+    ''' Writes the rows BuildStaticEquations filled: 0 H, 1 V, 2 M about baseMPoint, then per
     ''' hinge row orderNumber*2+1 (left of it) and orderNumber*2+2 (right of it).
     ''' </summary>
     Public Sub RenderBaseEquations()
         RTBReactionCalculations.AddText("BEREKENING REACTIEKRACHTEN" & vbNewLine, Color.Pink, True)
-        RTBReactionCalculations.AddText("ΣH = 0:   ", Color.Pink)
+        RTBReactionCalculations.AddText("H-evenwicht:   ", Color.Pink)
         WriteEquation(0)
-        RTBReactionCalculations.AddText(vbNewLine & "ΣV = 0:   ", Color.Pink)
+        RTBReactionCalculations.AddText(vbNewLine & "V-evenwicht:   ", Color.Pink)
         WriteEquation(1)
-        RTBReactionCalculations.AddText(vbNewLine & "ΣM" & NTMConstr.baseMPoint.Name & " = 0:   ", Color.Pink)
+        RTBReactionCalculations.AddText(vbNewLine & "M-evenwicht rond " & NTMConstr.baseMPoint.Name & ":   ", Color.Pink)
         WriteEquation(2)
         For Each p In NTMConstr.Parts
             For Each s In p.objects.OfType(Of ScharnierPunt)
-                RTBReactionCalculations.AddText(vbNewLine & "ΣM links van scharnier " & s.Name & " = 0:   ", Color.Pink)
+                RTBReactionCalculations.AddText(vbNewLine & "M-evenwicht links van scharnier " & s.Name & ":   ", Color.Pink)
                 WriteEquation(s.orderNumber * 2 + 1)
-                RTBReactionCalculations.AddText(vbNewLine & "ΣM rechts van scharnier " & s.Name & " = 0:   ", Color.Pink)
+                RTBReactionCalculations.AddText(vbNewLine & "M-evenwicht rechts van scharnier " & s.Name & ":   ", Color.Pink)
                 WriteEquation(s.orderNumber * 2 + 2)
             Next
         Next
