@@ -459,7 +459,7 @@ Public Class ConstructionPart
     Sub OrderObjects()
         ' Later steps such as InitializeFields and DrawDistances assume this ascending order.
         objects = objects.OrderBy(Function(obj) obj.Distance).ToList
-        counter(0) = 0
+        counter(0) = ParentConstr.Parts.TakeWhile(Function(p) p IsNot Me).Sum(Function(p) p.objects.OfType(Of Steunpunt).Count)
         For Each obj In objects.OfType(Of Steunpunt)()
             obj.orderNumber = DataManager.Count(0)
         Next

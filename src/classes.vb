@@ -140,6 +140,8 @@ Public Class Reaction
         MyBase.New(_parent.X, _parent.Y)
         parent = _parent
         unknown = New Unknown(Me)
+        vComp = New VertComponentLine(Me)
+        hComp = New HorizComponentLine(Me)
     End Sub
     Public Overrides Property Size As Double
         Get
@@ -205,13 +207,12 @@ Public Class Reaction
     End Function
     Function HSign() As Integer
         ' A reaction that rounds to zero still reports 1, unless it has no horizontal direction at
-        ' all. Otherwise the component is rounded by CInt, which rounds halves to even and throws
-        ' on overflow.
+        ' all. Otherwise the sign of the rounded component.
         If R3(Size) = 0 Then
             If angle = 90 Or angle = 270 Then Return 0
             Return 1
         Else
-            Return CInt(XComp)
+            Return Math.Sign(R3(XComp))
         End If
     End Function
     Function VSign() As Integer
@@ -219,18 +220,17 @@ Public Class Reaction
             If angle = 0 Or angle = 180 Then Return 0
             Return 1
         Else
-            Return CInt(YComp)
+            Return Math.Sign(R3(YComp))
         End If
     End Function
     ''' <summary>
-    ''' baseMPoint is untyped, so .y is resolved at run time and the Double result is narrowed to
-    ''' Integer.
+    ''' baseMPoint is untyped, so .y is resolved at run time; only the sign is returned.
     ''' </summary>
     Function MHSign(ByRef baseMPoint) As Integer
-        Return XComp() * (Y1() - baseMPoint.y)
+        Return Math.Sign(R3(XComp() * (Y1() - baseMPoint.y)))
     End Function
     Function MVSign(ByRef baseMPoint) As Integer
-        Return YComp() * (X1() - baseMPoint.x)
+        Return Math.Sign(R3(YComp() * (X1() - baseMPoint.x)))
     End Function
 
 

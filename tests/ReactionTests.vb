@@ -1,0 +1,195 @@
+Imports System.Reflection
+
+''' <summary>
+''' Support reactions and the calculation text (equilibrium, hinges, superposition, Clapeyron),
+''' driven through the main form's default instance as the program uses them. Expected values are
+''' hand calculations. Needs a display (Xvfb).
+''' </summary>
+Public Class ReactionTests
+
+    Private Shared Function DefaultForm(name As String) As Form
+        Dim myProj = GetType(Reactiekrachten).Assembly.GetType("React__v04._00.My.MyProject")
+        Dim forms = myProj.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Return CType(forms.GetType().GetProperty(name).GetValue(forms), Form)
+    End Function
+
+    ' The default forms belong to the thread that uses them.
+    <ThreadStatic> Private Shared loaded As Boolean
+
+    ''' <summary>
+    ''' The program's start behind the licence check (once per thread), shown without its redraw
+    ''' timer (the method boxes count only while visible), with Berekeningen and every method box
+    ''' ticked.
+    ''' </summary>
+    Private Shared Function Main() As Reactiekrachten
+        Dim f = CType(DefaultForm("Reactiekrachten"), Reactiekrachten)
+        If Not loaded Then
+            Dim key = GetType(Form).GetField("LoadEvent", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+            Dim ev = CType(GetType(ComponentModel.Component).GetProperty("Events", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), ComponentModel.EventHandlerList)
+            ev.RemoveHandler(key, ev(key))
+            f.ContinueLoading()
+            CType(GetType(Reactiekrachten).GetField("atimer", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), Timers.Timer).Stop()
+            f.Show()
+            loaded = True
+        End If
+        f.Checkberekeningen.Checked = True
+        For Each cb In {f.checkEvenwicht, f.checkScharnier, f.checkBresse, f.checkClapeyron, f.CheckC1C2}
+            cb.Checked = True
+        Next
+        closestObject = Nothing
+        Return f
+    End Function
+
+    ''' <summary>
+    ''' One pass of the form's update (solve, then write the text), as the redraw timer runs it.
+    ''' Returns the written calculation.
+    ''' </summary>
+    Private Shared Function Update(f As Reactiekrachten) As String
+        f.FPStimer.Enabled = False
+        reactionsNeedRecalculation = True
+        GetType(Reactiekrachten).GetMethod("updateUI", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+        Return CType(DefaultForm("Formulas"), Formulas).RTBReactionCalculations.Text
+    End Function
+
+    Private Shared Function Reactions() As Double()
+        Return NTMConstr.Parts.SelectMany(Function(p) p.objects.OfType(Of Steunpunt)).Select(Function(s) Math.Abs(R3(s.LReact.Size))).ToArray
+    End Function
+
+    <Fact>
+    Public Sub StartConstruction_GivesFiveKilonewtonAtBothSupportsWithItsEquations()
+        Dim f = Main()
+        f.HerstartToolStripMenuItem.PerformClick()
+        Dim text = Update(f)
+        Assert.Equal({5.0, 5.0}, Reactions())
+        Assert.Equal(Color.Green, f.checkEvenwicht.ForeColor)
+        Assert.Contains("V-evenwicht:   Va + Vb = 10kN", text)
+        Assert.Contains("M-evenwicht rond b:   Va * 5m = 10kN * " & CStr(2.5) & "m", text)
+        Assert.Contains("Va = 5kN", text)
+    End Sub
+
+    ''' <summary>
+    ''' Hand calculations of the examples; the vertical (first) reaction of each support in order.
+    ''' </summary>
+    <Theory>
+    <InlineData(1, New Double() {10, 62.5, 32.5})>
+    <InlineData(2, New Double() {5})>
+    <InlineData(3, New Double() {55.037, 14.16})>
+    <InlineData(4, New Double() {2.3})>
+    <InlineData(5, New Double() {85.02, 86.28})>
+    <InlineData(6, New Double() {0.824, 0.824})>
+    <InlineData(7, New Double() {2.472, 2.472})>
+    <InlineData(8, New Double() {2.009, 5.871, 2.009})>
+    <InlineData(9, New Double() {6.371})>
+    <InlineData(10, New Double() {2.639, 2.639})>
+    <InlineData(11, New Double() {9.236, 9.236})>
+    <InlineData(12, New Double() {24.703, 47.579, 44.462, 53.947, 17.259})>
+    Public Sub Example_IsSolvedAsByHandAndWritten(i As Integer, expected As Double())
+        Dim f = Main()
+        NTMConstr.CreateConstruction(i)
+        Dim text = Update(f)
+        Assert.True(NTMConstr.hasSolution)
+        Assert.Equal(expected, Reactions())
+        Assert.Contains("Reactiekrachten:", text)
+    End Sub
+
+    <Fact>
+    Public Sub Lantaarnpaal_WritesItsSmallLoadsInTheEquations()
+        ' 0.1 kN point loads (components under 0.5 kN) keep their terms.
+        Dim f = Main()
+        NTMConstr.CreateConstruction(4)
+        Dim text = Update(f)
+        Assert.Contains("V-evenwicht:   Va = " & CStr(0.2) & "kN/m*7m + " & CStr(0.1) & "kN + " & CStr(0.2) & "kN/m*" & CStr(3.5) & "m + " & CStr(0.1) & "kN", text)
+    End Sub
+
+    <Fact>
+    Public Sub Hinges_AddAMomentEquationOnEachSide()
+        ' Example 1, hinge at 2 m: Va*2 = 5*2*1 + 10*1 gives Va = 10.
+        Dim f = Main()
+        NTMConstr.CreateConstruction(1)
+        Dim text = Update(f)
+        Assert.Equal(Color.Green, f.checkScharnier.ForeColor)
+        Assert.Contains("M-evenwicht links van scharnier a:   Va * 2m = 5kN/m*2m * 1m + 10kN * 1m", text)
+        Assert.Contains("M-evenwicht rechts van scharnier a:", text)
+    End Sub
+
+    <Fact>
+    Public Sub HoveredObject_HasItsTermsInTheMiddleColumn()
+        Dim f = Main()
+        f.HerstartToolStripMenuItem.PerformClick()
+        Update(f)
+        closestObject = NTMConstr.Parts.First.objects.OfType(Of Puntkracht).First
+        NTMConstr.BuildStaticEquations()
+        Assert.Equal("Va + Vb", Equations(1, 0) & Equations(1, 1) & Equations(1, 2))
+        Assert.Equal("10kN", Equations(1, 4))
+        Assert.Equal("", Equations(1, 3) & Equations(1, 5))
+    End Sub
+
+    <Fact>
+    Public Sub ThreeSupports_SuperpositionAndClapeyronFollowTheirBoxes()
+        ' Example 8: span 8 m, support b at 4 m. Clapeyron: 16*Mb = -(2.472*2*(16-4)/4)*2 = -29.664.
+        Dim f = Main()
+        NTMConstr.CreateConstruction(8)
+        Dim text = Update(f)
+        Assert.Equal(Color.Green, f.checkBresse.ForeColor)
+        Assert.Equal(Color.Green, f.checkClapeyron.ForeColor)
+        Assert.Contains("Vb*(8m)³/48 = " & CStr(1.236) & "*83/48", text)
+        Assert.Contains("16*Mb = " & CStr(-29.664), text)
+        Assert.Contains("Mb=" & CStr(-1.854) & "kNm", text)
+        f.checkBresse.Checked = False
+        text = Update(f)
+        Assert.Equal(Color.Yellow, f.checkBresse.ForeColor)
+        Assert.DoesNotContain("SUPERPOSITIE", text)
+        f.CheckC1C2.Checked = False
+        text = Update(f)
+        Assert.Equal(Color.Red, f.checkClapeyron.ForeColor)
+        Assert.Equal(Color.Red, f.checkBresse.ForeColor)
+        Assert.Contains("Niet te berekenen", text)
+    End Sub
+
+    <Fact>
+    Public Sub FiveSupports_ClapeyronWritesOneEquationPerInnerSupport()
+        ' Example 12: 2*(-0.24) + 8*Mb + 2*Mc = -(3 + 21.75)*8/4, so 8*Mb + 2*Mc = -49.02.
+        Dim f = Main()
+        NTMConstr.CreateConstruction(12)
+        Dim text = Update(f)
+        Assert.Equal(Color.Red, f.checkBresse.ForeColor)
+        Assert.Contains("8*Mb + 2*Mc = " & CStr(-49.02), text)
+        Assert.Contains("2*Mb + 8*Mc + 2*Md = -87", text)
+        Assert.Contains("Md=" & CStr(-8.982) & "kNm", text)
+    End Sub
+
+    <Fact>
+    Public Sub RemovedSupport_GivesTheUnstableMessageInsteadOfAnAnswer()
+        Dim f = Main()
+        f.HerstartToolStripMenuItem.PerformClick()
+        Update(f)
+        NTMConstr.Parts.First.objects.OfType(Of Rol).First(Function(r) Not TypeOf r Is Scharnier).Remove()
+        Dim text = Update(f)
+        Assert.False(NTMConstr.hasSolution)
+        Assert.StartsWith("De constructie is niet stabiel", errorMsg)
+        Assert.Equal(Color.Red, f.checkEvenwicht.ForeColor)
+        Assert.Contains("Niet te berekenen", text)
+    End Sub
+
+    <Fact>
+    Public Sub HyperstaticWithHinge_RedForSuperpositionAndClapeyron()
+        ' Start construction plus a hinge and two rollers: 5 unknowns for 3 + 1 equations.
+        Dim f = Main()
+        f.HerstartToolStripMenuItem.PerformClick()
+        NTMConstr.Parts.First.AddScharnierPunt(1.5)
+        NTMConstr.Parts.First.AddRolOplegging(3, 0)
+        NTMConstr.Parts.First.AddRolOplegging(4, 0)
+        Update(f)
+        Assert.Equal(Color.Red, f.checkBresse.ForeColor)
+        Assert.Equal(Color.Red, f.checkClapeyron.ForeColor)
+        Assert.Equal("De methode van superpositie kan niet gecombineerd worden met inwendige scharnieren", f.CheckTooltip.GetToolTip(f.checkBresse))
+    End Sub
+
+    <Fact>
+    Public Sub TwoPartStructure_NamesEverySupportOnce()
+        Dim f = Main()
+        NTMConstr.CreateConstruction(3)
+        Update(f)
+        Assert.Equal({"a", "b"}, NTMConstr.Parts.SelectMany(Function(p) p.objects.OfType(Of Steunpunt)).Select(Function(s) s.Name).ToArray)
+    End Sub
+End Class
