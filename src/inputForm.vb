@@ -78,6 +78,8 @@ Public Class InputForm
         Me.Close()
 	End Sub
 	Private Sub OKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKButton.Click
+		' While a box shows "Geen geldige invoer." nothing is applied.
+		If ongeldig.Visible Then Exit Sub
 		If TAngle.Visible Then
 			' A lone minus sign is taken as 0.
 			If TAngle.Text = "-" Then TAngle.text = "0"
