@@ -187,8 +187,7 @@ Public Class CustomContextMenu
 
     Public Sub RemoveObject(ByVal sender As Object, ByVal e As EventArgs)
         ' Acts on selectedobject, which Finish set, and fails if that is not a ConstructionObject.
-        DirectCast(selectedobject, ConstructionObject).parent.RemoveObject(DirectCast(selectedobject, ConstructionObject))
-        DirectCast(selectedobject, ConstructionObject).parent.FinishAddRemoveObject()
+        DirectCast(selectedobject, ConstructionObject).Remove()
     End Sub
 
     Public Sub ScharnierNaarBeginBalk(ByVal sender As Object, ByVal e As EventArgs)

@@ -31,9 +31,10 @@ Partial Public Class Reactiekrachten
         AddHandler atimer.Elapsed, AddressOf RedrawTimer_Tick
 
         ' Show creates the form's handle first. TopLevel must be False before Controls.Add,
-        ' because a top-level form cannot be added to another control.
-        Formulas.Show()
+        ' because a top-level form cannot be added to another control. Under Mono it must also be
+        ' False before Show, or the hidden form's window stays over the drawing.
         Formulas.TopLevel = False
+        Formulas.Show()
         NTMConstr.DPanel.Controls.Add(Formulas)
         Formulas.Visible = False
     End Sub
