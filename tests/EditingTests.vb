@@ -1,0 +1,159 @@
+Imports System.Reflection
+
+''' <summary>
+''' Editing the construction through the panel's own mouse/key handlers, the context menus, the
+''' InputForm and undo/redo, on the main form's default instance. Needs a display (Xvfb).
+''' </summary>
+Public Class EditingTests
+
+    Private Shared Function DefaultForm(name As String) As Form
+        Dim myProj = GetType(Reactiekrachten).Assembly.GetType("React__v04._00.My.MyProject")
+        Dim forms = myProj.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Return CType(forms.GetType().GetProperty(name).GetValue(forms), Form)
+    End Function
+
+    ''' <summary>
+    ''' The program's start behind the licence check (once per thread), without its redraw timer,
+    ''' then a fresh start construction (beam 5 m, roller at 0, force 10 kN at 2.5, hinge at 5).
+    ''' </summary>
+    Private Shared Function Main() As Reactiekrachten
+        Dim f = CType(DefaultForm("Reactiekrachten"), Reactiekrachten)
+        If Not f.Visible Then
+            Dim key = GetType(Form).GetField("LoadEvent", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+            Dim ev = CType(GetType(ComponentModel.Component).GetProperty("Events", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), ComponentModel.EventHandlerList)
+            ev.RemoveHandler(key, ev(key))
+            f.ContinueLoading()
+            CType(GetType(Reactiekrachten).GetField("atimer", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), Timers.Timer).Stop()
+            f.Show()
+        End If
+        NTMConstr.CreateStartConstruction()
+        closestObject = Nothing
+        Update(f)
+        Return f
+    End Function
+
+    ''' <summary>One pass of the form's timer-driven update (recalculate, solve, draw).</summary>
+    Private Shared Sub Update(f As Reactiekrachten)
+        f.FPStimer.Enabled = False
+        GetType(Reactiekrachten).GetMethod("updateUI", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+    End Sub
+
+    ''' <summary>Raises a protected event handler (OnKeyDown, OnMouseUp, ...) of the NTM panel.</summary>
+    Private Shared Sub Raise(handler As String, e As EventArgs)
+        NTMConstr.DPanel.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(NTMConstr.DPanel, {e})
+    End Sub
+
+    Private Shared Function Reactions() As Double()
+        Return NTMConstr.Parts.SelectMany(Function(p) p.objects.OfType(Of Steunpunt)).Select(Function(s) R3(s.LReact.Size)).ToArray
+    End Function
+
+    <Fact>
+    Public Sub KeysThenUndoAndRedoButtons_StepThroughTheEditsAndTheReactionsFollow()
+        Dim f = Main()
+        Dim beam = NTMConstr.Parts.First
+        closestObject = beam
+        Raise("OnKeyDown", New KeyEventArgs(Keys.P)) ' second 10 kN force at 2.5 m
+        Update(f)
+        Assert.Equal({10.0, 10.0}, Reactions())
+        Raise("OnKeyDown", New KeyEventArgs(Keys.C)) ' new part at the end
+        ' A mouse release without an edit opens no undo step of its own.
+        Raise("OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+
+        f.Button1.PerformClick()
+        Assert.Equal(1, NTMConstr.Parts.Count)
+        Assert.Equal(2, beam.objects.OfType(Of Puntkracht).Count)
+        f.Button1.PerformClick()
+        Update(f)
+        Assert.Equal(1, beam.objects.OfType(Of Puntkracht).Count)
+        Assert.Equal({5.0, 5.0}, Reactions())
+
+        f.Button2.PerformClick()
+        f.Button2.PerformClick()
+        Update(f)
+        Assert.Equal(2, NTMConstr.Parts.Count)
+        Assert.Equal({10.0, 10.0}, Reactions())
+    End Sub
+
+    <Fact>
+    Public Sub AddingAPartAtAnEndClamp_TurnsItIntoAHingeSupportAndUndoesInTwoSteps()
+        Main()
+        Dim beam = NTMConstr.Parts.First
+        beam.AddInklemmingEind()
+        beam.AddPart()
+        Assert.Equal(2, NTMConstr.Parts.Count)
+        Assert.Empty(beam.objects.OfType(Of InklemmingEind))
+        Assert.Equal(2, beam.objects.Where(Function(o) o.GetType() Is GetType(Scharnier)).Count)
+
+        NTMConstr.DPanel.UndoChange()
+        NTMConstr.DPanel.UndoChange()
+        Assert.Equal(1, NTMConstr.Parts.Count)
+        Assert.Single(beam.objects.OfType(Of InklemmingEind))
+        Assert.Single(beam.objects.Where(Function(o) o.GetType() Is GetType(Scharnier)))
+    End Sub
+
+    <Fact>
+    Public Sub RemovingADistributedLoadFromItsMenu_RemovesBothEndsAndUndoPutsThemBack()
+        Main()
+        Dim beam = NTMConstr.Parts.First
+        beam.AddEigengewicht(5, 5)
+        Dim load = beam.objects.OfType(Of Eigengewicht).First
+        closestObject = load
+        NTMConstr.DPanel.myCustomContextMenu.GenerateRightClickForce(load)
+        Dim item = NTMConstr.DPanel.myCustomContextMenu.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Verwijder kracht")
+        item.PerformClick()
+        NTMConstr.DPanel.myCustomContextMenu.Close()
+        Assert.Empty(beam.objects.OfType(Of PuntkrachtVerdeeld))
+
+        NTMConstr.DPanel.UndoChange()
+        Assert.Equal(2, beam.objects.OfType(Of Eigengewicht).Count)
+    End Sub
+
+    <Fact>
+    Public Sub WheelZoomSteps_UndoAsOneStepToScaleAndPosition()
+        Main()
+        Dim start = NTMConstr.Parts.First.myline.Startpoint
+        Raise("OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 600, 400, 120))
+        Raise("OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 600, 400, 120))
+        Assert.Equal(1.5625, NTMConstr.DPanel.myOverallScale, 6)
+
+        NTMConstr.DPanel.UndoChange()
+        Assert.Equal(1.0, NTMConstr.DPanel.myOverallScale, 6)
+        Assert.Equal(start, NTMConstr.Parts.First.myline.Startpoint)
+    End Sub
+
+    <Fact>
+    Public Sub UndoingAPartSizeFromItsMenu_PutsTheChildPartBackAtItsEnd()
+        Dim f = Main()
+        Dim beam = NTMConstr.Parts.First
+        beam.AddPart()
+        selectedobject = beam
+        Call New SizeMenuItem(6, "m").PerformClick()
+        Update(f)
+        Assert.Equal(beam.myline.Endpoint, NTMConstr.Parts.Last.myline.Startpoint)
+
+        NTMConstr.DPanel.UndoChange()
+        Update(f)
+        Assert.Equal(5.0, beam.Size)
+        Assert.Equal(beam.myline.Endpoint, NTMConstr.Parts.Last.myline.Startpoint)
+    End Sub
+
+    <Fact>
+    Public Sub InputFormOk_AppliesNumbersAndIgnoresANonNumber()
+        Main()
+        Dim force = NTMConstr.Parts.First.objects.OfType(Of Puntkracht).First
+        selectedobject = force
+        Dim form = CType(DefaultForm("InputForm"), InputForm)
+        form.Show()
+        form.LoadObject(force)
+        form.TSize.Text = "abc"
+        Assert.True(form.ongeldig.Visible)
+        form.OKButton.PerformClick()
+        Assert.Equal(10.0, force.Size)
+
+        form.TSize.Text = "20"
+        form.OKButton.PerformClick()
+        Assert.Equal(20.0, force.Size)
+        NTMConstr.DPanel.UndoChange()
+        Assert.Equal(10.0, force.Size)
+    End Sub
+End Class
