@@ -6,26 +6,12 @@ Imports System.Reflection
 ''' </summary>
 Public Class EditingTests
 
-    Private Shared Function DefaultForm(name As String) As Form
-        Dim myProj = GetType(Reactiekrachten).Assembly.GetType("React__v04._00.My.MyProject")
-        Dim forms = myProj.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Return CType(forms.GetType().GetProperty(name).GetValue(forms), Form)
-    End Function
-
     ''' <summary>
     ''' The program's start behind the licence check (once per thread), without its redraw timer,
     ''' then a fresh start construction (beam 5 m, roller at 0, force 10 kN at 2.5, hinge at 5).
     ''' </summary>
     Private Shared Function Main() As Reactiekrachten
-        Dim f = CType(DefaultForm("Reactiekrachten"), Reactiekrachten)
-        If Not f.Visible Then
-            Dim key = GetType(Form).GetField("LoadEvent", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-            Dim ev = CType(GetType(ComponentModel.Component).GetProperty("Events", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), ComponentModel.EventHandlerList)
-            ev.RemoveHandler(key, ev(key))
-            f.ContinueLoading()
-            CType(GetType(Reactiekrachten).GetField("atimer", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), Timers.Timer).Stop()
-            f.Show()
-        End If
+        Dim f = MainForm()
         NTMConstr.CreateStartConstruction()
         closestObject = Nothing
         Update(f)

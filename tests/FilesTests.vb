@@ -6,25 +6,11 @@ Imports System.Reflection
 ''' </summary>
 Public Class FilesTests
 
-    Private Shared Function DefaultForm(name As String) As Form
-        Dim myProj = GetType(Reactiekrachten).Assembly.GetType("React__v04._00.My.MyProject")
-        Dim forms = myProj.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Return CType(forms.GetType().GetProperty(name).GetValue(forms), Form)
-    End Function
-
-    ' The default forms belong to the thread that uses them.
-    <ThreadStatic> Private Shared loaded As Boolean
-
     ''' <summary>
     ''' The program's start behind the licence check, once per thread.
     ''' </summary>
     Private Shared Function Main() As Reactiekrachten
-        Dim f = CType(DefaultForm("Reactiekrachten"), Reactiekrachten)
-        If Not loaded Then
-            f.ContinueLoading()
-            loaded = True
-        End If
-        Return f
+        Return MainForm()
     End Function
 
     Private Shared Function Fm() As Formulas

@@ -1,23 +1,15 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' The Formulas window (stresses, section and material tables, self-weight tool), driven through
 ''' its default instance as the program uses it. Needs a display (Xvfb).
 ''' </summary>
 Public Class FormulasTests
 
-    Private Shared Function DefaultForm(name As String) As Form
-        Dim myProj = GetType(Formulas).Assembly.GetType("React__v04._00.My.MyProject")
-        Dim forms = myProj.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Return CType(forms.GetType().GetProperty(name).GetValue(forms), Form)
-    End Function
-
     ''' <summary>
     ''' The program's start behind the licence check (once), then a rectangle 5 x 20 of the user's
     ''' own material, with the given maxima N, V (kN) and M (kNm).
     ''' </summary>
     Private Shared Function Window(N As Double, V As Double, M As Double) As Formulas
-        If NTMConstr Is Nothing Then CType(DefaultForm("Reactiekrachten"), Reactiekrachten).ContinueLoading()
+        MainForm()
         Dim f = CType(DefaultForm("Formulas"), Formulas)
         f.TabControl2.SelectedIndex = 0
         f.Radiospanning.Checked = True

@@ -6,22 +6,11 @@ Imports System.Reflection
 ''' </summary>
 Public Class InertiaTests
 
-    Private Shared Function DefaultForm(name As String) As Form
-        Dim myProj = GetType(TraagheidsmomentForm).Assembly.GetType("React__v04._00.My.MyProject")
-        Dim forms = myProj.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Return CType(forms.GetType().GetProperty(name).GetValue(forms), Form)
-    End Function
-
-    Private Shared loaded As Boolean
-
     ''' <summary>
     ''' The program's start behind the licence check, once: it loads the settings and pens.
     ''' </summary>
     Private Shared Function Calculator() As TraagheidsmomentForm
-        If Not loaded Then
-            CType(DefaultForm("Reactiekrachten"), Reactiekrachten).ContinueLoading()
-            loaded = True
-        End If
+        MainForm()
         Return CType(DefaultForm("TraagheidsmomentForm"), TraagheidsmomentForm)
     End Function
 

@@ -7,31 +7,13 @@ Imports System.Reflection
 ''' </summary>
 Public Class ReactionTests
 
-    Private Shared Function DefaultForm(name As String) As Form
-        Dim myProj = GetType(Reactiekrachten).Assembly.GetType("React__v04._00.My.MyProject")
-        Dim forms = myProj.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Return CType(forms.GetType().GetProperty(name).GetValue(forms), Form)
-    End Function
-
-    ' The default forms belong to the thread that uses them.
-    <ThreadStatic> Private Shared loaded As Boolean
-
     ''' <summary>
     ''' The program's start behind the licence check (once per thread), shown without its redraw
     ''' timer (the method boxes count only while visible), with Berekeningen and every method box
     ''' ticked.
     ''' </summary>
     Private Shared Function Main() As Reactiekrachten
-        Dim f = CType(DefaultForm("Reactiekrachten"), Reactiekrachten)
-        If Not loaded Then
-            Dim key = GetType(Form).GetField("LoadEvent", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-            Dim ev = CType(GetType(ComponentModel.Component).GetProperty("Events", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), ComponentModel.EventHandlerList)
-            ev.RemoveHandler(key, ev(key))
-            f.ContinueLoading()
-            CType(GetType(Reactiekrachten).GetField("atimer", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), Timers.Timer).Stop()
-            f.Show()
-            loaded = True
-        End If
+        Dim f = MainForm()
         f.Checkberekeningen.Checked = True
         For Each cb In {f.checkEvenwicht, f.checkScharnier, f.checkBresse, f.checkClapeyron, f.CheckC1C2}
             cb.Checked = True
