@@ -285,7 +285,13 @@ Public Class BackGroundTextBox
         Copy()
         parentTB.Clear()
         parentTB.ZoomFactor = savedzoomfactor
-        parentTB.Rtf = Rtf
+        ' Mono writes a character above 255 (σ, τ, ≤) as \' and its hex code, which it reads back
+        ' as \'XX plus text; the \u form reads back right.
+        Dim rtfText As String = Rtf
+        For Each c In Text.Where(Function(ch) AscW(ch) > 255).Distinct()
+            rtfText = rtfText.Replace("\'" & Hex(AscW(c)), "\u" & AscW(c) & "?")
+        Next
+        parentTB.Rtf = rtfText
         parentTB.Refresh()
         parentTB.Select(1, 0)
         parentTB.ZoomFactor = savedzoomfactor

@@ -42,6 +42,10 @@ Public Class FormulasTests
         Assert.Contains(CStr(10.5) & "kN/cm² ≤ toelaatbare spanning 16kN/cm²: voldoet", text)
         Assert.Contains(CStr(0.45) & "kN/cm²", text)
         Assert.Contains(CStr(0.5) & "kN/cm²", text)
+        ' The visible box shows the same text, its σ and ≤ intact.
+        Dim shown = Window(50, 30, 35).TabSpanningen.Controls.OfType(Of FrontTextBox)().First().Text
+        Assert.Contains("σ", shown)
+        Assert.Contains(CStr(10.5) & "kN/cm² ≤ toelaatbare spanning 16kN/cm²: voldoet", shown)
         ' 60 kNm gives 18 kN/cm² > 16.
         Assert.Contains("18kN/cm² > toelaatbare spanning 16kN/cm²: voldoet niet", Summary(Window(0, 0, 60)))
     End Sub
