@@ -42,8 +42,8 @@ Public Class ConstructionPartLine
                     DataManager.tooltipText = DataManager.tooltipText & "     Buigspanning: σ = " & Formulas.berekenMspanning(partfield.ValueAtDist(dist, 2), CDbl(Formulas.TI.Text), Formulas.h / 2) & "kN/cm²" & vbCrLf & vbCrLf
                     DataManager.tooltipText = DataManager.tooltipText & "Vervorming in profiel: (" & Formulas.ComboBox2.SelectedItem & ")" & vbCrLf
                     DataManager.tooltipText = DataManager.tooltipText & "     hoekverdraaiing: α = " & Math.Round(10000 * partfield.ValueAtDist(dist, 3) / (Formulas.TE.Text * Formulas.TI.Text), 5) _
-                                    & "RAD = " & Math.Round((parentConstr.c1 * 180) / (Math.PI * Formulas.TE.Text * Formulas.TI.Text), 5) & "°" & vbCrLf
-                    DataManager.tooltipText = DataManager.tooltipText & "     doorbuiging: z = " & Math.Round(10000 * partfield.ValueAtDist(dist, 4) / (Formulas.TE.Text * Formulas.TI.Text), 5) & "cm" & vbCrLf
+                                    & "RAD = " & Math.Round(10000 * partfield.ValueAtDist(dist, 3) * 180 / (Math.PI * Formulas.TE.Text * Formulas.TI.Text), 5) & "°" & vbCrLf
+                    DataManager.tooltipText = DataManager.tooltipText & "     doorbuiging: z = " & Math.Round(1000000 * partfield.ValueAtDist(dist, 4) / (Formulas.TE.Text * Formulas.TI.Text), 5) & "cm" & vbCrLf
                 Else
                     DataManager.tooltipText = DataManager.tooltipText & "Spanningen in rechthoek (" & Formulas.TBasis.Text & "x" & Formulas.THoogte.Text & "):" & vbCrLf
                     DataManager.tooltipText = DataManager.tooltipText & "     Normaalspanning: σ = " & Formulas.BerekenNspanning(partfield.ValueAtDist(dist, 0), Formulas.oppervlakte) & "kN/cm²" & vbCrLf
@@ -53,8 +53,8 @@ Public Class ConstructionPartLine
                     DataManager.tooltipText = DataManager.tooltipText & "     Buigspanning:  σ = " & Formulas.berekenMspanning(partfield.ValueAtDist(dist, 2), Formulas.traagheidsmoment, Formulas.THoogte.Text / 2) & "kN/cm²" & vbCrLf & vbCrLf
                     DataManager.tooltipText = DataManager.tooltipText & "Vervorming in rechthoek: (" & Formulas.ComboBox2.SelectedItem & ")" & vbCrLf
                     DataManager.tooltipText = DataManager.tooltipText & "     hoekverdraaiing: α = " & Math.Round(10000 * partfield.ValueAtDist(dist, 3) / (Formulas.TE.Text * Formulas.traagheidsmoment), 5) _
-                                    & "RAD = " & Math.Round((parentConstr.c1 * 180) / (Math.PI * Formulas.TE.Text * Formulas.traagheidsmoment), 5) & "°" & vbCrLf
-                    DataManager.tooltipText = DataManager.tooltipText & "     doorbuiging: z = " & Math.Round(10000 * partfield.ValueAtDist(dist, 4) / (Formulas.TE.Text * Formulas.traagheidsmoment), 5) & "cm" & vbCrLf
+                                    & "RAD = " & Math.Round(10000 * partfield.ValueAtDist(dist, 3) * 180 / (Math.PI * Formulas.TE.Text * Formulas.traagheidsmoment), 5) & "°" & vbCrLf
+                    DataManager.tooltipText = DataManager.tooltipText & "     doorbuiging: z = " & Math.Round(1000000 * partfield.ValueAtDist(dist, 4) / (Formulas.TE.Text * Formulas.traagheidsmoment), 5) & "cm" & vbCrLf
                 End If
             End If
 

@@ -10,8 +10,8 @@ Module Bresse
 
     ''' <summary>
     ''' Superposition applies to one horizontal part with one unknown too many: a clamp with one
-    ''' more support (TG3-TG5) or three supports (TG1-TG2). On failure the reason goes to bresseMsg
-    ''' and the tooltip, and checkBresse turns red.
+    ''' more support (TG3-TG5) or three supports placed as TG1-TG2 need. On failure the reason
+    ''' goes to bresseMsg and the tooltip, and checkBresse turns red.
     ''' </summary>
     Public Function IsBresse() As Boolean
         If Not HasOnlyOneHorizontalConstrPart() Then
@@ -20,12 +20,27 @@ Module Bresse
             bresseMsg = "De methode van superpositie kan enkel toegepast worden op een constructie die één keer hyperstatisch is"
         ElseIf NTMConstr.Parts.First.objects.OfType(Of Steunpunt).Count <> If(NTMConstr.Parts.First.objects.OfType(Of Inklemming).Count > 0, 2, 3) Then
             bresseMsg = "De methode van superpositie kan enkel toegepast worden met een inklemming en één steunpunt, of met drie steunpunten"
+        ElseIf NTMConstr.Parts.First.objects.OfType(Of Inklemming).Count = 0 AndAlso Not IsTG12() Then
+            bresseMsg = "Met drie steunpunten kan de methode van superpositie enkel toegepast worden met de steunpunten aan beide uiteinden en in het midden van de balk, puntlasten in het midden en gelijkmatig verdeelde lasten over de hele balk"
         Else
             Return True
         End If
         Reactiekrachten.CheckTooltip.SetToolTip(Reactiekrachten.checkBresse, bresseMsg)
         Reactiekrachten.checkBresse.ForeColor = Color.Red
         Return False
+    End Function
+
+    ''' <summary>
+    ''' TG1 and TG2 hold for supports at both ends and at mid-span, point loads at mid-span and
+    ''' uniform loads over the whole beam.
+    ''' </summary>
+    Private Function IsTG12() As Boolean
+        Dim part As ConstructionPart = NTMConstr.Parts.First
+        Dim L As Double = R3(part.Size)
+        Return part.objects.OfType(Of Steunpunt).Select(Function(sp) R3(sp.Distance)).OrderBy(Function(d) d).SequenceEqual({0, R3(L / 2), L}) AndAlso
+            part.objects.OfType(Of Puntkracht).All(Function(p) If(TypeOf p Is PuntkrachtVerdeeld,
+                (R3(p.Distance) = 0 Or R3(p.Distance) = L) And p.Size = DirectCast(p, PuntkrachtVerdeeld).anderePuntkracht.Size,
+                R3(p.Distance) = R3(L / 2)))
     End Function
 
     Public Sub ShowBressePanel(ByRef dpanel As ConstructionPanel)

@@ -190,12 +190,15 @@ Public Class CustomContextMenu
         DirectCast(selectedobject, ConstructionObject).Remove()
     End Sub
 
+    ''' <summary>
+    ''' The hinge moves as a distance menu item moves it: with a change record and a recalculation.
+    ''' </summary>
     Public Sub ScharnierNaarBeginBalk(ByVal sender As Object, ByVal e As EventArgs)
-        DirectCast(selectedobject, ScharnierPunt).Distance = 0
+        Call New DistanceMenuItem(0).ChangeDistance(sender, e)
     End Sub
 
     Public Sub ScharnierNaarEindeBalk(ByVal sender As Object, ByVal e As EventArgs)
-        DirectCast(selectedobject, ScharnierPunt).Distance = DirectCast(selectedobject, ScharnierPunt).parent.Size
+        Call New DistanceMenuItem(DirectCast(selectedobject, ScharnierPunt).parent.Size).ChangeDistance(sender, e)
     End Sub
 
 

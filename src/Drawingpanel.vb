@@ -143,7 +143,7 @@ Public MustInherit Class Drawingpanel
 
         ' Releasing a modifier or a number key resets the highlight. Only keys 1 to 7 are reset
         ' here, while key 8 is set on key down.
-        Select Case e.KeyValue
+        Select Case e.KeyCode
             Case Keys.ControlKey
                 'ctrl
                 currentScaleObj = -1
@@ -169,7 +169,7 @@ Public MustInherit Class Drawingpanel
     Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
         MyBase.OnKeyDown(e)
 
-        Select Case e.KeyValue
+        Select Case e.KeyCode
             Case Keys.ControlKey
                 'ctrl 
                 currentScaleObj = 9
@@ -181,13 +181,13 @@ Public MustInherit Class Drawingpanel
                     DrawInstructions()
                 End If
             Case Keys.NumPad1 To Keys.NumPad8
-                ' NumPad1 has key value 97, so 97 - 96 = 1. Keys 1 to 8 become currentScaleObj 1
+                ' NumPad1 has key code 97, so 97 - 96 = 1. Keys 1 to 8 become currentScaleObj 1
                 ' to 8.
-                currentScaleObj = e.KeyValue - 96
+                currentScaleObj = e.KeyCode - 96
                 DrawInstructions()
             Case Keys.D1 To Keys.D8
-                ' D1 has key value 49, so 49 - 48 = 1.
-                currentScaleObj = e.KeyValue - 48
+                ' D1 has key code 49, so 49 - 48 = 1.
+                currentScaleObj = e.KeyCode - 48
                 DrawInstructions()
             Case Keys.Enter
                 If Not IsNothing(closestObject) Then

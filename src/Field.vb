@@ -30,9 +30,9 @@ Public Class Field
             Case 0
                 Return ax
             Case 1
-                Return Mx
+                Return -Mx
             Case 2, 3, 4
-                Return Vx(xPow - 2)
+                Return -Vx(xPow - 2)
             Case Else
                 Return 0
         End Select
@@ -46,9 +46,9 @@ Public Class Field
             Case 1
                 Return ax
             Case 2
-                Return Mx
+                Return -Mx
             Case 3, 4, 5
-                Return Vx(xPow - 3)
+                Return -Vx(xPow - 3)
             Case Else
                 Return 0
         End Select

@@ -297,11 +297,10 @@ Partial Public Class Formulas
         ' The maxima are read by position: 0 is N in kN, 1 is V in kN and 2 is M in kNm.
         Dim U() As Double = NTMConstr.maxima
         RTBTensionCalculations.Clear()
-        ' With invalid beam data, the normal-force tab is shown with an error, and nothing is
-        ' calculated and Ready is not called. The boxes are read themselves: ongeldig is never
-        ' Visible here while its GroupBox4 is hidden on the calculation tabs.
+        ' With invalid beam data nothing is calculated: the error shows on the calculation tabs,
+        ' and the chosen tab stays, so the data can be mended. The boxes are read themselves:
+        ' ongeldig is never Visible here while its GroupBox4 is hidden on the calculation tabs.
         If Not New NumericTextBox() {TTau, TSigma, TE, TW, TI, Tb, TS, THoogte, TBasis, TA}.All(Function(vak) IsNumeric(vak.Text)) Then
-            TabControl2.SelectedIndex = 2
             RTBTensionCalculations.AddText("Ongeldige balkgegevens ingevoerd", Color.Red, False)
         Else
             If Radiospanning.Checked Then
@@ -447,9 +446,9 @@ Partial Public Class Formulas
                     End If
                 End If
             End If
-            ' Ready is called once, after all text for the chosen mode has been added.
-            RTBTensionCalculations.Ready()
         End If
+        ' Ready is called once, after all text for the chosen mode has been added.
+        RTBTensionCalculations.Ready()
     End Sub
     Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs)
         Update1()

@@ -231,9 +231,9 @@ Public MustInherit Class ITable
         Columns.Add("Shape", "Figuur")
         Columns.Add("A", "Ai (" & eenheid & "²)")
         Columns.Add("b", "b (" & eenheid & ")")
-        Columns.Add("Ab²", "Ai b² (" & eenheid & "³)")
+        Columns.Add("Ab²", "Ai b² (" & eenheid & "⁴)")
         SetVariables()
-        Columns.Add("I", "I" & Axis & "zi (" & eenheid & "³)")
+        Columns.Add("I", "I" & Axis & "zi (" & eenheid & "⁴)")
         For index = 0 To Columns.Count - 1
             Columns(index).SortMode = DataGridViewColumnSortMode.NotSortable
         Next

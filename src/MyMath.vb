@@ -32,17 +32,19 @@ Module MyMath
         ' string also gives 0.
         If tekst = "-" Then Return 0
         ' Either "." or "," counts as the decimal separator, and only the first one found is used.
-        ' The digits after it are divided by 10^count, e.g. "12.25" adds 25/100.
+        ' The digits after it are divided by 10^count and take the number's sign, e.g. "12.25"
+        ' adds 25/100 and "-2,5" gives -2 - 5/10.
+        Dim teken = If(Left(tekst, 1) = "-", -1, 1)
         If InStr(tekst, ".") > 0 Then
             resultaat = Left(tekst, InStr(tekst, "."))
             If Len(tekst) > InStr(tekst, ".") Then
-                resultaat += CDbl(Right(tekst, tekst.Length - InStr(tekst, "."))) / (10 ^ (tekst.Length - InStr(tekst, ".")))
+                resultaat += teken * CDbl(Right(tekst, tekst.Length - InStr(tekst, "."))) / (10 ^ (tekst.Length - InStr(tekst, ".")))
             End If
             Return resultaat
         ElseIf InStr(tekst, ",") > 0 Then
             resultaat = Left(tekst, InStr(tekst, ","))
             If Len(tekst) > InStr(tekst, ",") Then
-                resultaat += CDbl(Right(tekst, tekst.Length - InStr(tekst, ","))) / (10 ^ (tekst.Length - InStr(tekst, ",")))
+                resultaat += teken * CDbl(Right(tekst, tekst.Length - InStr(tekst, ","))) / (10 ^ (tekst.Length - InStr(tekst, ",")))
             End If
             Return resultaat
         ElseIf Len(tekst) > 0 Then

@@ -609,8 +609,8 @@ Public Class NTM
     End Function
     ''' <summary>
     ''' Flags and messages are cleared first, and the deformation box starts red. It turns green
-    ''' only after CalculateC12 succeeds. The equilibrium, superposition and Clapeyron boxes also
-    ''' start red, so a path that does not reach their checks leaves no stale colour.
+    ''' only after CalculateC12 succeeds. The equilibrium, hinge, superposition and Clapeyron
+    ''' boxes also start red, so a path that does not reach their checks leaves no stale colour.
     ''' </summary>
     Public Overrides Function CalculateReactions() As Boolean
         reactionsNeedRecalculation = False
@@ -619,6 +619,7 @@ Public Class NTM
         Bresse.bresseMsg = ""
         Reactiekrachten.CheckVervorming.ForeColor = Color.Red
         Reactiekrachten.checkEvenwicht.ForeColor = Color.Red
+        Reactiekrachten.checkScharnier.ForeColor = Color.Red
         Reactiekrachten.checkBresse.ForeColor = Color.Red
         Reactiekrachten.checkClapeyron.ForeColor = Color.Red
         If IsCalculatableWithC1C2() Then

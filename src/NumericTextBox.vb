@@ -10,7 +10,7 @@ Public MustInherit Class NumericTextBox
     End Sub
     Public MustOverride Function OngeldigLabel() As Label
     Public Sub AddTextChangedHandler()
-        AddHandler MyBase.TextChanged, AddressOf CheckInput
+        AddHandler MyBase.TextChanged, AddressOf CustomTextChanged
         AddHandler MyBase.Leave, AddressOf CheckNumeric
     End Sub
     Public Sub CustomTextChanged(sender As Object, e As EventArgs)
@@ -21,7 +21,6 @@ Public MustInherit Class NumericTextBox
         If PointLocation > 0 Then
             ' The decimal point is turned into a comma.
             Me.Text = Replace(Me.Text, ".", ",")
-            Me.Text = Replace(Me.Text, "-", "")
             ' InStr is 1-based, so PointLocation is the 0-based index just after the replaced
             ' separator. For "3.5", InStr gives 2 and the caret lands after the comma.
             Me.Select(PointLocation, 0)
@@ -224,11 +223,6 @@ Public Class DistanceTextBox : Inherits InputFormTextBox
         End If
 
     End Sub
-    Public Overrides Sub ExecuteChanges()
-        If CheckNumeric() Then
-            CheckDistance()
-        End If
-    End Sub
     Public Overrides Function CheckNumeric() As Boolean Handles Me.Leave
         SetWarningvisible(False)
         If Not IsReallyNumeric(Me.Text) Then
@@ -241,6 +235,8 @@ Public Class DistanceTextBox : Inherits InputFormTextBox
                 Return False
             End If
             Me.ForeColor = Color.Black
+            ' The length check runs on leaving the box too, so its warning stays until it is mended.
+            CheckDistance()
             Return True
         End If
     End Function
@@ -353,7 +349,7 @@ Public MustInherit Class SizeTextbox : Inherits ShapeTextbox
         If Val(Me.Text) > 1000 Then
             InvalidInput()
             ChangeSizeForm.ongeldig.Text = "De " & BreedHoog() & " van figuren is beperkt tot 1000"
-            Me.Text = -TraagheidsmomentForm.selectedShape.offset + 1
+            Me.Text = 1000
         End If
         Dim connectionSide = TraagheidsmomentForm.selectedShape.connection
         ' When the shape is attached along a side parallel to this dimension, a negative offset

@@ -226,6 +226,7 @@ Partial Class Reactiekrachten
         '
         Me.TutorialToolStripMenuItem.Name = "TutorialToolStripMenuItem"
         Me.TutorialToolStripMenuItem.ShortcutKeyDisplayString = "F1"
+        Me.TutorialToolStripMenuItem.ShortcutKeys = System.Windows.Forms.Keys.F1
         Me.TutorialToolStripMenuItem.Size = New System.Drawing.Size(173, 22)
         Me.TutorialToolStripMenuItem.Text = "Handleiding...  "
         '

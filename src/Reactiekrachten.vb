@@ -155,6 +155,7 @@ Partial Public Class Reactiekrachten
         ' Saves straight to savePath once that file exists. Otherwise it asks for a path first.
         If My.Computer.FileSystem.FileExists(savePath) Then
             Save(savePath, CurrentConstr())
+            CurrentConstr().hasChanged = False
         Else
             SaveAs(CurrentConstr())
         End If
@@ -494,6 +495,7 @@ Partial Public Class Reactiekrachten
         ' Remembering the path lets a later Save write straight to this file without asking again.
         savePath = SaveFileDialog1.FileName
         Save(savePath, NTMConstr)
+        NTMConstr.hasChanged = False
     End Sub
 
     Private Sub checkBresse_CheckedChanged(sender As Object, e As EventArgs) Handles checkBresse.CheckedChanged

@@ -58,6 +58,12 @@ Public Class EditingTests
         Update(f)
         Assert.Equal(2, NTMConstr.Parts.Count)
         Assert.Equal({10.0, 10.0}, Reactions())
+
+        ' Held with Ctrl, a number still picks its scale (Mono keeps the modifiers in KeyValue).
+        Raise("OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.D3))
+        Assert.Equal(3, NTMConstr.DPanel.currentScaleObj)
+        Raise("OnKeyUp", New KeyEventArgs(Keys.Control Or Keys.D3))
+        Assert.Equal(-1, NTMConstr.DPanel.currentScaleObj)
     End Sub
 
     <Fact>
@@ -95,6 +101,24 @@ Public Class EditingTests
     End Sub
 
     <Fact>
+    Public Sub HingeMenuMoveToTheBeamsStart_RecalculatesAndUndoesAsOneStep()
+        Main()
+        NTMConstr.CreateConstruction(1)
+        Dim hinge = NTMConstr.Parts.First.objects.OfType(Of ScharnierPunt).First
+        closestObject = hinge
+        NTMConstr.DPanel.myCustomContextMenu.GenerateRightClickScharnier(hinge)
+        Dim item = NTMConstr.DPanel.myCustomContextMenu.Items.OfType(Of ToolStripMenuItem).SelectMany(Function(m) m.DropDownItems.Cast(Of ToolStripItem)).First(Function(i) i.Text = "Maak begin balk scharnierend")
+        reactionsNeedRecalculation = False
+        item.PerformClick()
+        NTMConstr.DPanel.myCustomContextMenu.Close()
+        Assert.Equal(0.0, hinge.Distance)
+        Assert.True(reactionsNeedRecalculation)
+
+        NTMConstr.DPanel.UndoChange()
+        Assert.Equal(2.0, hinge.Distance)
+    End Sub
+
+    <Fact>
     Public Sub WheelZoomSteps_UndoAsOneStepToScaleAndPosition()
         Main()
         Dim start = NTMConstr.Parts.First.myline.Startpoint
@@ -124,21 +148,30 @@ Public Class EditingTests
     End Sub
 
     <Fact>
-    Public Sub InputFormOk_AppliesNumbersAndIgnoresANonNumber()
+    Public Sub InputFormOk_AppliesNumbersAndIgnoresANonNumberOrADistanceOffTheBeam()
         Main()
         Dim force = NTMConstr.Parts.First.objects.OfType(Of Puntkracht).First
         selectedobject = force
         Dim form = CType(DefaultForm("InputForm"), InputForm)
         form.Show()
         form.LoadObject(force)
+        form.TSize.Focus()
         form.TSize.Text = "abc"
         Assert.True(form.ongeldig.Visible)
         form.OKButton.PerformClick()
         Assert.Equal(10.0, force.Size)
 
-        form.TSize.Text = "20"
+        ' A distance beyond the 5 m beam keeps its warning after leaving the box.
+        form.TSize.Text = "-2.5"
+        form.TDistance.Focus()
+        form.TDistance.Text = "7"
+        form.TSize.Focus()
         form.OKButton.PerformClick()
-        Assert.Equal(20.0, force.Size)
+        Assert.Equal(2.5, force.Distance)
+
+        form.TDistance.Text = "2,5"
+        form.OKButton.PerformClick()
+        Assert.Equal(-2.5, force.Size)
         NTMConstr.DPanel.UndoChange()
         Assert.Equal(10.0, force.Size)
     End Sub

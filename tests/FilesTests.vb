@@ -51,6 +51,7 @@ Public Class FilesTests
         Settings.graphdx = 123
         Settings.graphdy = 45
         ChooseFile(f, f.SaveFileDialog1, "SaveFileDialog1_FileOk", path1)
+        Assert.False(NTMConstr.hasChanged)
         Dim saved = Records(path1)
         IO.File.Copy(path1, opened, True)
 
@@ -71,6 +72,7 @@ Public Class FilesTests
         NTMConstr.Parts.First.AddPuntkracht(1, 90, 7)
         f.MenuSave_Click(Nothing, Nothing)
         Assert.Contains("p;90;1;7;", IO.File.ReadAllLines(opened))
+        Assert.False(NTMConstr.hasChanged)
     End Sub
 
     <Fact>

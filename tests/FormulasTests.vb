@@ -92,6 +92,10 @@ Public Class FormulasTests
         f.TSigma.Text = "abc"
         Assert.Equal(Color.Red, f.TSigma.ForeColor)
         Assert.Contains("Ongeldige balkgegevens", Summary(f))
+        ' The chosen tab stays, and Gegevens balk can be reached to mend the value.
+        Assert.Equal(1, f.TabControl2.SelectedIndex)
+        f.TabControl2.SelectedIndex = 0
+        Assert.Equal(0, f.TabControl2.SelectedIndex)
     End Sub
 
     <Fact>
@@ -110,6 +114,9 @@ Public Class FormulasTests
         f.ComboNoemer.SelectedIndex = 8
         f.EGCustomTB.Text = "2"
         Assert.Contains("= 7 kN/m", f.LoadRT.Text)
+        ' Emptying a box that removes minus signs ends its own change.
+        f.o1Text.Text = ""
+        Assert.Equal("", f.o1Text.Text)
     End Sub
 
     <Fact>

@@ -110,7 +110,7 @@ Public Class InertiaTests
     End Sub
 
     <Fact>
-    Public Sub ChangeSizeForm_RefusesAnOffsetOffTheParentAndAcceptsTypingAMinus()
+    Public Sub ChangeSizeForm_RefusesOffsetsAndSizesOutOfRangeAndAcceptsTypingAMinus()
         Dim f = TSection()
         Dim c = CType(DefaultForm("ChangeSizeForm"), ChangeSizeForm)
         Try
@@ -121,6 +121,12 @@ Public Class InertiaTests
             c.TOffset.Text = "500"
             Assert.True(c.ongeldig.Visible)
             Assert.Equal(99.0, f.Shapes(1).offset)
+            ' A size over 1000 is set to that limit; an emptied box ends its own change and shows
+            ' the width again.
+            c.TWidth.Text = "1500"
+            Assert.Equal(1000, f.Shapes(1).width)
+            c.TWidth.Text = ""
+            Assert.Equal("1000", c.TWidth.Text)
         Finally
             c.Close()
             f.Close()

@@ -21,9 +21,11 @@ Public Class MathTests
     End Sub
 
     <Fact>
-    Public Sub StringToDouble_ReadsCommaOrPointAndALoneMinus()
+    Public Sub StringToDouble_ReadsCommaOrPointWithTheSignAndALoneMinus()
         Assert.Equal(12.25, StringToDouble("12,25"), 10)
         Assert.Equal(12.25, StringToDouble("12.25"), 10)
+        Assert.Equal(-2.5, StringToDouble("-2,5"), 10)
+        Assert.Equal(-0.5, StringToDouble("-0.5"), 10)
         Assert.Equal(0.0, StringToDouble("-"))
         Assert.Equal(0.0, StringToDouble(""))
     End Sub

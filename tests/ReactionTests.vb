@@ -92,6 +92,33 @@ Public Class ReactionTests
         Assert.Equal(Color.Green, f.checkScharnier.ForeColor)
         Assert.Contains("M-evenwicht links van scharnier a:   Va * 2m = 5kN/m*2m * 1m + 10kN * 1m", text)
         Assert.Contains("M-evenwicht rechts van scharnier a:", text)
+        ' Unstable once a support is gone: the hinge box loses its green.
+        NTMConstr.Parts.First.objects.OfType(Of Steunpunt).First.Remove()
+        Update(f)
+        Assert.Equal(Color.Red, f.checkScharnier.ForeColor)
+    End Sub
+
+    <Fact>
+    Public Sub NvmTooltip_GivesTheHandCalculatedRotationAndDeflection()
+        ' 6 m, 16 kN at mid-span, HEA 200 (I = 3692 cm⁴) of steel (E = 21000 kN/cm²):
+        ' α = F*L²/(16*E*I) = 0.004643 rad = 0.26604°; z = F*L³/(48*E*I) = 0.92865 cm.
+        Dim f = Main()
+        NTMConstr.CreateConstruction(0)
+        Dim beam = NTMConstr.Parts.First
+        beam.Size = 6
+        beam.AddRolOplegging(0, 0)
+        beam.AddScharnieroplegging(6, 0)
+        beam.AddPuntkracht(3, 90, 16)
+        Dim fm = CType(DefaultForm("Formulas"), Formulas)
+        fm.ProfielRadio.Checked = True
+        fm.ComboBox1.SelectedIndex = 6
+        fm.ComboBox2.SelectedIndex = 2
+        Update(f)
+        closestObject = beam
+        beam.myline.DrawLineValues(0)
+        Assert.Contains("α = " & CStr(0.00464) & "RAD = " & CStr(0.26604) & "°", tooltipText)
+        beam.myline.DrawLineValues(3)
+        Assert.Contains("z = " & CStr(0.92865) & "cm", tooltipText)
     End Sub
 
     <Fact>
@@ -108,19 +135,35 @@ Public Class ReactionTests
 
     <Fact>
     Public Sub ThreeSupports_SuperpositionAndClapeyronFollowTheirBoxes()
-        ' Example 8: span 8 m, support b at 4 m. Clapeyron: 16*Mb = -(2.472*2*(16-4)/4)*2 = -29.664.
+        ' Start construction (5 m, 10 kN at 2.5 m) with a roller at mid-span and 2 kN/m over the
+        ' beam: Vb*L³/48 = F*L³/48 + 5*q*L⁴/384 gives Vb = 10 + 5*2*5/8 = 16.25.
         Dim f = Main()
-        NTMConstr.CreateConstruction(8)
+        f.HerstartToolStripMenuItem.PerformClick()
+        Dim beam = NTMConstr.Parts.First
+        beam.AddRolOplegging(2.5)
+        beam.AddLoodrecht(2, 2)
         Dim text = Update(f)
         Assert.Equal(Color.Green, f.checkBresse.ForeColor)
-        Assert.Equal(Color.Green, f.checkClapeyron.ForeColor)
-        Assert.Contains("Vb*(8m)³/48 = " & CStr(1.236) & "*83/48", text)
-        Assert.Contains("16*Mb = " & CStr(-29.664), text)
-        Assert.Contains("Mb=" & CStr(-1.854) & "kNm", text)
+        Assert.Contains("Vb*(5m)³/48 = ", text)
+        Assert.Contains("=> Vb = " & CStr(16.25) & "kN", text)
         f.checkBresse.Checked = False
         text = Update(f)
         Assert.Equal(Color.Yellow, f.checkBresse.ForeColor)
         Assert.DoesNotContain("SUPERPOSITIE", text)
+        ' Off mid-span, TG1 no longer holds.
+        f.checkBresse.Checked = True
+        beam.objects.OfType(Of Rol).First(Function(r) r.Distance = 2.5).Distance = 2
+        text = Update(f)
+        Assert.Equal(Color.Red, f.checkBresse.ForeColor)
+        Assert.Contains("SUPERPOSITIE IS NIET MOGELIJK", text)
+        Assert.Contains("Met drie steunpunten", text)
+
+        ' Example 8: span 8 m, support b at 4 m. Clapeyron: 16*Mb = -(2.472*2*(16-4)/4)*2 = -29.664.
+        NTMConstr.CreateConstruction(8)
+        text = Update(f)
+        Assert.Equal(Color.Green, f.checkClapeyron.ForeColor)
+        Assert.Contains("16*Mb = " & CStr(-29.664), text)
+        Assert.Contains("Mb=" & CStr(-1.854) & "kNm", text)
         f.CheckC1C2.Checked = False
         text = Update(f)
         Assert.Equal(Color.Red, f.checkClapeyron.ForeColor)
