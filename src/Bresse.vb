@@ -37,10 +37,9 @@ Module Bresse
     Private Function IsTG12() As Boolean
         Dim part As ConstructionPart = NTMConstr.Parts.First
         Dim L As Double = R3(part.Size)
-        Return part.objects.OfType(Of Steunpunt).Select(Function(sp) R3(sp.Distance)).OrderBy(Function(d) d).SequenceEqual({0, R3(L / 2), L}) AndAlso
-            part.objects.OfType(Of Puntkracht).All(Function(p) If(TypeOf p Is PuntkrachtVerdeeld,
-                (R3(p.Distance) = 0 Or R3(p.Distance) = L) And p.Size = DirectCast(p, PuntkrachtVerdeeld).anderePuntkracht.Size,
-                R3(p.Distance) = R3(L / 2)))
+        Return VerdeeldekrachtenAreRectangular() AndAlso
+            part.objects.OfType(Of Steunpunt).Select(Function(sp) R3(sp.Distance)).OrderBy(Function(d) d).SequenceEqual({0, R3(L / 2), L}) AndAlso
+            part.objects.OfType(Of Puntkracht).All(Function(p) If(TypeOf p Is PuntkrachtVerdeeld, R3(p.Distance) = 0 Or R3(p.Distance) = L, R3(p.Distance) = R3(L / 2)))
     End Function
 
     Public Sub ShowBressePanel(ByRef dpanel As ConstructionPanel)

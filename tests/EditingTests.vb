@@ -18,12 +18,6 @@ Public Class EditingTests
         Return f
     End Function
 
-    ''' <summary>One pass of the form's timer-driven update (recalculate, solve, draw).</summary>
-    Private Shared Sub Update(f As Reactiekrachten)
-        f.FPStimer.Enabled = False
-        GetType(Reactiekrachten).GetMethod("updateUI", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
-    End Sub
-
     ''' <summary>Raises a protected event handler (OnKeyDown, OnMouseUp, ...) of the NTM panel.</summary>
     Private Shared Sub Raise(handler As String, e As EventArgs)
         NTMConstr.DPanel.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(NTMConstr.DPanel, {e})

@@ -31,4 +31,10 @@ Module Program
         End If
         Return f
     End Function
+
+    ''' <summary>One pass of the form's timer-driven update (recalculate, solve, draw, write).</summary>
+    Sub Update(f As Reactiekrachten)
+        f.FPStimer.Enabled = False
+        GetType(Reactiekrachten).GetMethod("updateUI", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+    End Sub
 End Module

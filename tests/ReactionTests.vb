@@ -27,9 +27,8 @@ Public Class ReactionTests
     ''' Returns the written calculation.
     ''' </summary>
     Private Shared Function Update(f As Reactiekrachten) As String
-        f.FPStimer.Enabled = False
         reactionsNeedRecalculation = True
-        GetType(Reactiekrachten).GetMethod("updateUI", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+        Program.Update(f)
         Return CType(DefaultForm("Formulas"), Formulas).RTBReactionCalculations.Text
     End Function
 
