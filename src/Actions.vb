@@ -45,15 +45,11 @@ Public Class SizeChange
     End Sub
 
     Public Overrides Sub Undo()
-        ' The test uses newvalue in both directions, so a change to a negative size calls Mirror
-        ' on undo as well as on redo.
-        If newvalue < 0.0 Then obj.Mirror()
         obj.Size = oldvalue
         partsNeedRecalculation = True
     End Sub
 
     Public Overrides Sub Redo()
-        If newvalue < 0.0 Then obj.Mirror()
         obj.Size = newvalue
         partsNeedRecalculation = True
     End Sub

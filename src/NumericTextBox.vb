@@ -357,7 +357,7 @@ Public MustInherit Class SizeTextbox : Inherits ShapeTextbox
         ' keep touching the parent.
         If connectionSide = ParallelSide1() OrElse connectionSide = ParallelSide2() Then
             If TraagheidsmomentForm.selectedShape.offset < 0 Then
-                If CDbl(Me.Text) < (-TraagheidsmomentForm.selectedShape.offset + 1) Then
+                If Val(Me.Text) < (-TraagheidsmomentForm.selectedShape.offset + 1) Then
                     InvalidInput()
                     ChangeSizeForm.ongeldig.Text = "De figuur moet minimaal " & (-TraagheidsmomentForm.selectedShape.offset + 1) & " " & BreedHoog() & " zijn, of ze hangt niet meer vast aan de hoofdfiguur."
                     Me.Text = -TraagheidsmomentForm.selectedShape.offset + 1

@@ -166,7 +166,10 @@ Public Class EditingTests
         form.TDistance.Text = "2,5"
         form.OKButton.PerformClick()
         Assert.Equal(-2.5, force.Size)
+        ' Undo and redo write the sizes back as they were set, with the force's direction kept.
         NTMConstr.DPanel.UndoChange()
-        Assert.Equal(10.0, force.Size)
+        Assert.Equal({10.0, 90.0}, {force.Size, force.Angle})
+        NTMConstr.DPanel.RedoChange()
+        Assert.Equal({-2.5, 90.0}, {force.Size, force.Angle})
     End Sub
 End Class

@@ -127,6 +127,10 @@ Public Class InertiaTests
             Assert.Equal(1000, f.Shapes(1).width)
             c.TWidth.Text = ""
             Assert.Equal("1000", c.TWidth.Text)
+            ' With a negative offset an emptied box shows the minimum width instead of throwing.
+            c.TOffset.Text = "-5"
+            c.TWidth.Text = ""
+            Assert.StartsWith("De figuur moet minimaal 6 breed", c.ongeldig.Text)
         Finally
             c.Close()
             f.Close()
