@@ -489,17 +489,21 @@ Public Class ConstructionPart
     Sub DrawWaarnemer()
         Dim kleur As Brush = New SolidBrush(Settings.constructionColor)
         Dim p1 As New Pen(kleur, Me.Scale(3))
+        Dim p2 As New Pen(kleur, Me.Scale(2))
         p1.EndCap = Drawing2D.LineCap.ArrowAnchor
-        Me.dGraphics.DrawLine(New Pen(kleur, Me.Scale(2)), CSng(myline.MiddleX),
+        Me.dGraphics.DrawLine(p2, CSng(myline.MiddleX),
                               CSng(myline.MiddleY), CSng(myline.MiddleX - Me.Scale(40) * Math.Sin(myline.AngleRAD)),
                               CSng(myline.MiddleY - Me.Scale(40) * Math.Cos(myline.AngleRAD)))
-        Me.dGraphics.DrawEllipse(New Pen(kleur, Me.Scale(2)), New RectangleF(myline.MiddleX - Me.Scale(40) * Math.Sin(myline.AngleRAD) - Me.Scale(6),
+        Me.dGraphics.DrawEllipse(p2, New RectangleF(myline.MiddleX - Me.Scale(40) * Math.Sin(myline.AngleRAD) - Me.Scale(6),
                               myline.MiddleY - Me.Scale(40) * Math.Cos(myline.AngleRAD) - Me.Scale(6), Me.Scale(12), Me.Scale(12)))
 
         Me.dGraphics.DrawLine(p1, New PointF(myline.MiddleX - Me.Scale(25) * Math.Sin(myline.AngleRAD) - Me.Scale(15) * Math.Cos(myline.AngleRAD),
                               myline.MiddleY - Me.Scale(25) * Math.Cos(myline.AngleRAD) + Me.Scale(15) * Math.Sin(myline.AngleRAD)),
                               New PointF(myline.MiddleX - Me.Scale(25) * Math.Sin(myline.AngleRAD) + Me.Scale(20) * Math.Cos(myline.AngleRAD),
                               myline.MiddleY - Me.Scale(25) * Math.Cos(myline.AngleRAD) - Me.Scale(20) * Math.Sin(myline.AngleRAD)))
+        p1.Dispose()
+        p2.Dispose()
+        kleur.Dispose()
     End Sub
 
     ''' <summary>
@@ -529,7 +533,7 @@ Public Class ConstructionPart
                         ' startDistance + maxMDist. The peak also raises the moment maximum used
                         ' for scaling.
                         Dim maxM As Double = ValueAtX(field.maxMDist, 0, field.MCoeffx(0), field.MCoeffx(1), field.MCoeffx(2), 0, 0, 0)
-                        ParentConstr.DPanel.DrawstringAtAngleDist("max @" & MyMath.R3((field.startDistance + field.maxMDist)) & "m:" & vbCrLf & MyMath.R3(maxM) & Settings.Unit(2), MyMath.GetPointAtDistanceAndAngleFromPoint(myline.lines(2).Startpoint, myline.AngleRAD, Me.ScaleConstr(field.startDistance + field.maxMDist)), myline.angle + 90 * Settings.PosUp(2), ScaleLine(maxM), Settings.graphColors(2), 0, 0, False)
+                        ParentConstr.DPanel.DrawstringAtAngleDist("max @" & MyMath.R3((field.startDistance + field.maxMDist)) & "m:" & vbCrLf & MyMath.R3(maxM) & Settings.Unit(2), MyMath.GetPointAtDistanceAndAngleFromPoint(myline.lines(2).Startpoint, myline.AngleRAD, Me.ScaleConstr(field.startDistance + field.maxMDist)), myline.AngleRAD() + (Math.PI / 2) * Settings.PosUp(2), ScaleLine(maxM), Settings.graphColors(2), 0, 0, False)
                         ParentConstr.maxima(2) = Math.Max(Math.Abs(maxM), ParentConstr.maxima(2))
                     End If
                 Next

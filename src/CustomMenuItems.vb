@@ -259,6 +259,7 @@ Public Class BackGroundTextBox
             SelectionFont = titlefont
             AppendText(text)
             SelectionColor = ForeColor
+            SelectionFont = standardfont
         End If
     End Sub
 

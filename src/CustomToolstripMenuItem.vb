@@ -23,6 +23,7 @@ Public Class CustomToolstripMenuItem
         Dim b = New Bitmap(20, 20)
         Dim g = Graphics.FromImage(b)
         g.DrawLine(pen, New Point(10 - 10 * Math.Cos(ToRAD(angle)), 10 + 10 * Math.Sin(ToRAD(angle))), New Point(10 + 10 * Math.Cos(ToRAD(angle)), 10 - 10 * Math.Sin(ToRAD(angle))))
+        g.Dispose()
         Return b
     End Function
     Public Function CreateSteunpuntImage(angle, pen) As Image
@@ -46,6 +47,7 @@ Public Class CustomToolstripMenuItem
                                       10 - Math.Sin(ToRAD(angle) + Math.Atan2(-8, 6)) * Math.Sqrt(100)),
                                       New Point(10 + Math.Cos(ToRAD(angle) + Math.Atan2(0, 10)) * Math.Sqrt(100),
                                                 10 - Math.Sin(ToRAD(angle) + Math.Atan2(0, 10)) * Math.Sqrt(100)))
+        g.Dispose()
         Return b
     End Function
 End Class

@@ -4,8 +4,8 @@ Public Class DebugForm
         tb.SelectionTabs = {100, 200, 300, 400}
     End Sub
     Public Sub Print(ByRef debug As Boolean, ByRef text As String)
-        ' Only buffers text. The next Println or PrintMatrix flushes it.
-        t += " - " & text
+        ' Only buffers text, and only with debug set. The next Println or PrintMatrix flushes it.
+        If debug Then t += " - " & text
     End Sub
     Public Sub Println(ByRef debug As Boolean, Optional ByRef text As String = "", Optional append As Boolean = True)
         If debug Then
@@ -40,6 +40,7 @@ Public Class DebugForm
         If Settings.debugMatrix Then
             If t.Length > 0 Then
                 AddFront(t)
+                t = ""
             End If
             For Each St As Steunpunt In DataManager.NTMConstr.Parts.First.objects.OfType(Of Steunpunt)
                 St.AddNamesToMatrix(t)
@@ -56,9 +57,9 @@ Public Class DebugForm
             For i = 0 To MyMath.matrix.Count - 1
                 For j = 0 To MyMath.matrix(0).Count - 1
                     t &= Math.Round(MyMath.matrix(i)(j), 5)
-                    ' Pads to the next multiple of 15 characters in the whole buffer, which keeps
-                    ' values in fixed-width columns.
-                    While t.Length Mod 15 <> 0
+                    ' Pads to the next multiple of 15 characters from the start of the current line,
+                    ' which keeps values in fixed-width columns under the headers.
+                    While (t.Length - t.LastIndexOf(vbLf) - 1) Mod 15 <> 0
                         t &= " "
                     End While
                 Next

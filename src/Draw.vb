@@ -19,25 +19,37 @@ Module Draw
         If thickness = 0 Then
             ' straal is used as the diameter. Centre (100,50) with straal 20 gives the box (90,40)
             ' of 20 by 20. A thickness of 0 fills the shape, and any other value outlines it.
-            dpanel.dgraphics.FillEllipse(New SolidBrush(color), New RectangleF(centerPoint.X - straal / 2, centerPoint.Y - straal / 2, straal, straal))
+            Using b As New SolidBrush(color)
+                dpanel.dgraphics.FillEllipse(b, New RectangleF(centerPoint.X - straal / 2, centerPoint.Y - straal / 2, straal, straal))
+            End Using
         Else
-            dpanel.dgraphics.DrawEllipse(New Pen(color, thickness), New RectangleF(centerPoint.X - straal / 2, centerPoint.Y - straal / 2, straal, straal))
+            Using p As New Pen(color, thickness)
+                dpanel.dgraphics.DrawEllipse(p, New RectangleF(centerPoint.X - straal / 2, centerPoint.Y - straal / 2, straal, straal))
+            End Using
         End If
     End Sub
 
     Public Sub DrawSquare(ByRef dpanel As Drawingpanel, ByRef color As Color, ByRef centerPoint As Point, ByRef size As Integer, Optional ByRef thickness As Integer = 0)
         If thickness = 0 Then
-            dpanel.dgraphics.FillRectangle(New SolidBrush(color), New RectangleF(centerPoint.X - size / 2, centerPoint.Y - size / 2, size, size))
+            Using b As New SolidBrush(color)
+                dpanel.dgraphics.FillRectangle(b, New RectangleF(centerPoint.X - size / 2, centerPoint.Y - size / 2, size, size))
+            End Using
         Else
-            dpanel.dgraphics.DrawRectangle(New Pen(color, thickness), CSng(centerPoint.X - size / 2), CSng(centerPoint.Y - size / 2), size, size)
+            Using p As New Pen(color, thickness)
+                dpanel.dgraphics.DrawRectangle(p, CSng(centerPoint.X - size / 2), CSng(centerPoint.Y - size / 2), size, size)
+            End Using
         End If
     End Sub
 
     Public Sub DrawRectangle(ByRef dpanel As Drawingpanel, ByRef color As Color, ByRef startpoint As Point, ByRef width As Integer, ByRef height As Integer, Optional ByRef thickness As Integer = 0)
         If thickness = 0 Then
-            dpanel.dgraphics.FillRectangle(New SolidBrush(color), startpoint.X, startpoint.Y, width, height)
+            Using b As New SolidBrush(color)
+                dpanel.dgraphics.FillRectangle(b, startpoint.X, startpoint.Y, width, height)
+            End Using
         Else
-            dpanel.dgraphics.DrawRectangle(New Pen(color, thickness), startpoint.X, startpoint.Y, width, height)
+            Using p As New Pen(color, thickness)
+                dpanel.dgraphics.DrawRectangle(p, startpoint.X, startpoint.Y, width, height)
+            End Using
         End If
     End Sub
 
@@ -97,6 +109,7 @@ Module Draw
             b = New SolidBrush(color)
         End If
         dpanel.dgraphics.DrawString(text, f, b, rect)
+        b.Dispose()
     End Sub
 
     <Runtime.CompilerServices.Extension>
@@ -116,6 +129,7 @@ Module Draw
         solidbrush.Color = color
 
         dpanel.dgraphics.FillPath(solidbrush, mypath)
+        mypath.Dispose()
     End Sub
 
 
@@ -133,12 +147,15 @@ Module Draw
         ' length 100 and hatchOffset 10, lines are drawn at 0.1 to 0.9, nine in all, and none at
         ' the ends. With a zero-length first edge and a positive hatchOffset, i starts at infinity
         ' and nothing is drawn.
+        Dim n As Integer = 1
         i = hatchOffset / lengthbottom
         Do While i < 1
             ' Each hatch line joins the points at the same fraction along both edges, so the two
             ' edges may differ in length and direction.
             DrawLine(dPanel, color, startPointLeft.X + dxBL * i, startPointLeft.Y + dyBL * i, endPointLeft.X + dxBR * i, endPointLeft.Y + dyBR * i)
-            i += hatchOffset / lengthbottom
+            ' i is worked out from the line count, so no rounding builds up over the steps.
+            n += 1
+            i = n * hatchOffset / lengthbottom
         Loop
     End Sub
 

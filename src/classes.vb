@@ -307,6 +307,7 @@ Public Class LReaction
         Else
             DrawstringAtAngleDist(NTMConstr.DPanel, text, Startpoint, AngleRAD - Math.PI, ScaleObj(-Size), reactionColor, 0, 0, False)
         End If
+        b.Dispose()
     End Sub
 End Class
 Public Class EReaction
@@ -338,5 +339,6 @@ Public Class EReaction
         Dim b = New SolidBrush(c)
         Dim text = Name() & "=" & Math.Abs(R3(Size)) & eenheid
         DrawstringAtAngleDist(NTMConstr.DPanel, text, Startpoint, AngleRAD, ScaleObj(Size), reactionColor, 0, 0, False)
+        b.Dispose()
     End Sub
 End Class

@@ -215,7 +215,9 @@ Public MustInherit Class myPanel
         ' Invoke runs the blit on the UI thread, so Render can be called from another thread.
         Invoke(
             Sub()
-                drawingGraphics.Render(Graphics.FromHwnd(Handle))
+                Using g = Graphics.FromHwnd(Handle)
+                    drawingGraphics.Render(g)
+                End Using
             End Sub)
     End Sub
     Public Overridable Sub ClearDrawing()
