@@ -26,6 +26,7 @@ Public Class ClapeyronPopUpPanel
             'check to see if the object is fully horizontal
             If First(sps).parent.Angle = 0 Then
                 clapeyronDPanel.Left = First(NTMConstr.Parts).myline.X1 - ScaleConstr(0.5) - 100
+                clapeyronDPanel.Width = First(NTMConstr.Parts).myline.X2 - clapeyronDPanel.Left + 100
             Else
                 ' On a sloped first part the width follows its on-screen horizontal span plus 200
                 ' pixels of margin.

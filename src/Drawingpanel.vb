@@ -141,8 +141,8 @@ Public MustInherit Class Drawingpanel
     Protected Overrides Sub OnKeyUp(e As KeyEventArgs)
         MyBase.OnKeyUp(e)
 
-        ' Releasing a modifier or a number key resets the highlight. Only keys 1 to 7 are reset
-        ' here, while key 8 is set on key down.
+        ' Releasing a modifier or a number key resets the highlight. Releasing ALT while CTRL is
+        ' still held goes back to the CTRL row.
         Select Case e.KeyCode
             Case Keys.ControlKey
                 'ctrl
@@ -151,7 +151,7 @@ Public MustInherit Class Drawingpanel
             Case Keys.Menu
                 'Alt
                 If CTRL() Then
-                    currentScaleObj = 8
+                    currentScaleObj = 9
                 Else
                     currentScaleObj = -1
                 End If
@@ -180,12 +180,12 @@ Public MustInherit Class Drawingpanel
                     currentScaleObj = 8
                     DrawInstructions()
                 End If
-            Case Keys.NumPad1 To Keys.NumPad8
-                ' NumPad1 has key code 97, so 97 - 96 = 1. Keys 1 to 8 become currentScaleObj 1
-                ' to 8.
+            Case Keys.NumPad1 To Keys.NumPad7
+                ' NumPad1 has key code 97, so 97 - 96 = 1. Keys 1 to 7 become currentScaleObj 1
+                ' to 7.
                 currentScaleObj = e.KeyCode - 96
                 DrawInstructions()
-            Case Keys.D1 To Keys.D8
+            Case Keys.D1 To Keys.D7
                 ' D1 has key code 49, so 49 - 48 = 1.
                 currentScaleObj = e.KeyCode - 48
                 DrawInstructions()

@@ -25,7 +25,11 @@ Module FileManager
                     If IsNothing(Settings.fileName) Then
                         SaveAs(NTMConstr)
                     Else
-                        Save(Settings.savePath, NTMConstr)
+                        Try
+                            Save(Settings.savePath, NTMConstr)
+                        Catch
+                            MsgBox("Het bestand kon niet opgeslagen worden", , "Opslaan mislukt")
+                        End Try
                     End If
                 End If
             End If
@@ -37,7 +41,11 @@ Module FileManager
                               MsgBoxStyle.YesNo, "Wijzigingen opslaan?") = MsgBoxResult.Yes) Then
 
                     ' The truss is always saved to savePath, with no file name check.
-                    Save(Settings.savePath, vakwerkConstr)
+                    Try
+                        Save(Settings.savePath, vakwerkConstr)
+                    Catch
+                        MsgBox("Het bestand kon niet opgeslagen worden", , "Opslaan mislukt")
+                    End Try
                 End If
             End If
         End If
@@ -74,7 +82,7 @@ Module FileManager
         Openfile(path)
     End Sub
     Public Sub Save(ByRef fileName As String, ByRef constr As Construction)
-        ' Any failure while deleting or writing ends the save without a message.
+        ' Any failure while deleting or writing is passed on to the caller.
         Try
             ' The writer appends, so the old file is removed first; otherwise the new save would
             ' follow the previous contents.
@@ -83,17 +91,18 @@ Module FileManager
             End If
 
             If Not IsNothing(fileName) Then
-                Dim writer = My.Computer.FileSystem.OpenTextFileWriter(fileName, True)
-                constr.Save(writer)
+                Using writer = My.Computer.FileSystem.OpenTextFileWriter(fileName, True)
+                    constr.Save(writer)
 
-                writer.Close()
+                    writer.Close()
+                End Using
             Else
                 'first let user decide where to save the file, thus
                 SaveAs(NTMConstr)
             End If
 
         Catch
-
+            Throw
         End Try
 
     End Sub
@@ -107,33 +116,34 @@ Module FileManager
     End Sub
     Public Sub Openfile(ByRef filePath As String)
         Try
-            Dim reader = My.Computer.FileSystem.OpenTextFileReader(filePath)
-            ' The first line must be "NTM". Otherwise the current construction is kept and is only
-            ' replaced by the start construction if it has no parts.
-            If reader.ReadLine = "NTM" Then
-                'delete all current objects
-                NTMConstr.Reset()
-                NTMConstr.Open(reader)
-                reader.Close()
-                ' The title shows the path only after the header was accepted and the file was
-                ' read; Opslaan then writes to this file.
-                Reactiekrachten.Text = "React! - " & filePath
-                savePath = filePath
-                If IsNothing(NTMConstr.Parts) Then
-                    'if for some reason something goes wrong 
-                    'put in already defined contruction
-                    'of only one part
-                    NTMConstr.CreateStartConstruction()
+            Using reader = My.Computer.FileSystem.OpenTextFileReader(filePath)
+                ' The first line must be "NTM". Otherwise the current construction is kept and is only
+                ' replaced by the start construction if it has no parts.
+                If reader.ReadLine = "NTM" Then
+                    'delete all current objects
+                    NTMConstr.Reset()
+                    NTMConstr.Open(reader)
+                    reader.Close()
+                    ' The title shows the path only after the header was accepted and the file was
+                    ' read; Opslaan then writes to this file.
+                    Reactiekrachten.Text = "React! - " & filePath
+                    savePath = filePath
+                    If IsNothing(NTMConstr.Parts) Then
+                        'if for some reason something goes wrong 
+                        'put in already defined contruction
+                        'of only one part
+                        NTMConstr.CreateStartConstruction()
 
-                    MsgBox("Fout in opgeslagen gegevens")
-                End If
-            Else
-                If NTMConstr.Parts.Count = 0 Then
-                    NTMConstr.CreateStartConstruction()
+                        MsgBox("Fout in opgeslagen gegevens")
+                    End If
+                Else
+                    If NTMConstr.Parts.Count = 0 Then
+                        NTMConstr.CreateStartConstruction()
 
-                    MsgBox("Fout in opgeslagen gegevens")
+                        MsgBox("Fout in opgeslagen gegevens")
+                    End If
                 End If
-            End If
+            End Using
         Catch
             Formulas.Hide()
             MsgBox("Het bestand kon niet ingeladen worden", , "Bestand onleesbaar")

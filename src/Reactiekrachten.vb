@@ -5,6 +5,7 @@ Partial Public Class Reactiekrachten
     ''' </summary>
     Dim atimer As Timers.Timer
     Dim prevTime As Long
+    Dim isClosing As Boolean
 
 
     Private Sub Reactiekrachten_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -136,6 +137,7 @@ Partial Public Class Reactiekrachten
 
         Try
             If Not IsNothing(atimer) Then
+                isClosing = True
                 atimer.Stop()
                 CheckIfChanged()
 
@@ -154,8 +156,12 @@ Partial Public Class Reactiekrachten
 
         ' Saves straight to savePath once that file exists. Otherwise it asks for a path first.
         If My.Computer.FileSystem.FileExists(savePath) Then
-            Save(savePath, CurrentConstr())
-            CurrentConstr().hasChanged = False
+            Try
+                Save(savePath, CurrentConstr())
+                CurrentConstr().hasChanged = False
+            Catch
+                MsgBox("Het bestand kon niet opgeslagen worden", , "Opslaan mislukt")
+            End Try
         Else
             SaveAs(CurrentConstr())
         End If
@@ -325,7 +331,6 @@ Partial Public Class Reactiekrachten
     Private Sub RedrawTimer_Tick(sender As Object, e As EventArgs)
         atimer.Stop()
 
-        atimer.Start()
         Try
             Me.Invoke(New Action(Sub()
                                      updateUI()
@@ -334,7 +339,8 @@ Partial Public Class Reactiekrachten
 
         End Try
 
-        atimer.Start()
+        ' Restarted only once updateUI is done, and not after closing has stopped it.
+        If Not isClosing Then atimer.Start()
 
 
     End Sub
@@ -494,8 +500,12 @@ Partial Public Class Reactiekrachten
     Private Sub SaveFileDialog1_FileOk(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles SaveFileDialog1.FileOk
         ' Remembering the path lets a later Save write straight to this file without asking again.
         savePath = SaveFileDialog1.FileName
-        Save(savePath, NTMConstr)
-        NTMConstr.hasChanged = False
+        Try
+            Save(savePath, NTMConstr)
+            NTMConstr.hasChanged = False
+        Catch
+            MsgBox("Het bestand kon niet opgeslagen worden", , "Opslaan mislukt")
+        End Try
     End Sub
 
     Private Sub checkBresse_CheckedChanged(sender As Object, e As EventArgs) Handles checkBresse.CheckedChanged

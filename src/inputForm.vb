@@ -12,7 +12,8 @@ Public Class InputForm
         TAngle.Visible = True
         Label3.Visible = True
         Label1.Visible = True
-        TAngle.Visible = True
+        TSize.Visible = True
+        Label2.Visible = True
         Label4.Visible = False
         Label5.Visible = False
         TDistance2.Visible = False

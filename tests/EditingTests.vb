@@ -148,6 +148,8 @@ Public Class EditingTests
         selectedobject = force
         Dim form = CType(DefaultForm("InputForm"), InputForm)
         form.Show()
+        ' The dialog loaded for a support first still shows the force's size box.
+        form.LoadObject(NTMConstr.Parts.First.objects.OfType(Of Steunpunt).First)
         form.LoadObject(force)
         form.TSize.Focus()
         form.TSize.Text = "abc"

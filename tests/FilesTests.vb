@@ -103,6 +103,14 @@ Public Class FilesTests
         f.openBackup.PerformClick()
         Assert.Equal(3, NTMConstr.Parts.Count)
         Assert.Equal(count, ObjectCount())
+        ' A backup that cannot be written stops the backups and disables opening one.
+        IO.File.Delete(folder & "/auto_backup.react")
+        IO.Directory.CreateDirectory(folder & "/auto_backup.react")
+        FileManager.SaveBackup()
+        Dim backups = Settings.CIsAccessible
+        Settings.CIsAccessible = True
+        Assert.False(backups)
+        Assert.False(f.openBackup.Enabled)
     End Sub
 
     <Fact>

@@ -210,6 +210,45 @@ Public Class ReactionTests
     End Sub
 
     <Fact>
+    Public Sub RedrawTimerTick_WritesTheCalculationWhileTheTimerIsStopped()
+        Dim f = Main()
+        f.HerstartToolStripMenuItem.PerformClick()
+        Dim timer = CType(GetType(Reactiekrachten).GetField("atimer", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), Timers.Timer)
+        Dim rtb = CType(DefaultForm("Formulas"), Formulas).RTBReactionCalculations
+        Dim running As New List(Of Boolean)
+        Dim handler As EventHandler = Sub() running.Add(timer.Enabled)
+        AddHandler rtb.TextChanged, handler
+        reactionsNeedRecalculation = True
+        f.FPStimer.Enabled = False
+        GetType(Reactiekrachten).GetMethod("RedrawTimer_Tick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {timer, EventArgs.Empty})
+        timer.Stop()
+        RemoveHandler rtb.TextChanged, handler
+        Assert.NotEmpty(running)
+        Assert.DoesNotContain(True, running)
+    End Sub
+
+    <Fact>
+    Public Sub ClampedStart_ClapeyronPanelReachesPastTheBeamEnd()
+        ' The panel shown for a 1 m beam, then, once hidden, for a 5 m beam clamped at its start.
+        Dim f = Main()
+        NTMConstr.CreateConstruction(0)
+        NTMConstr.Parts.First.Size = 1
+        NTMConstr.Parts.First.AddRolOplegging(0, 0)
+        Update(f)
+        clapeyronDPanel.ShowPanel(NTMConstr.DPanel)
+        clapeyronDPanel.Visible = False
+        NTMConstr.CreateConstruction(0)
+        Dim beam = NTMConstr.Parts.First
+        beam.Size = 5
+        beam.Addinklemmingbegin()
+        beam.AddRolOplegging(5, 0)
+        Update(f)
+        clapeyronDPanel.ShowPanel(NTMConstr.DPanel)
+        clapeyronDPanel.Visible = False
+        Assert.Equal(CInt(beam.myline.X2) + 100, clapeyronDPanel.Right)
+    End Sub
+
+    <Fact>
     Public Sub TwoPartStructure_NamesEverySupportOnce()
         Dim f = Main()
         NTMConstr.CreateConstruction(3)
