@@ -60,7 +60,7 @@ End Class
 Public Class ChangeSiseFormRect
     Inherits ChangeSizeForm
 
-    Public Overrides Sub InputForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Public Overrides Sub InputForm_Load(sender As Object, e As EventArgs)
         MyBase.InputForm_Load(sender, e)
     End Sub
 

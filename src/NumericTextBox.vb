@@ -28,10 +28,12 @@ Public MustInherit Class NumericTextBox
     End Sub
     Sub CheckInput()
         ' CustomTextChanged is detached while Cleanup rewrites Text, so that rewrite does not run
-        ' it again.
+        ' it again. ExecuteChanges can attach it itself (OffsetTextbox.CheckDistance), so it is
+        ' detached once more before it is attached, and stays attached once.
         RemoveHandler Me.TextChanged, AddressOf CustomTextChanged
         Cleanup()
         ExecuteChanges()
+        RemoveHandler Me.TextChanged, AddressOf CustomTextChanged
         AddHandler Me.TextChanged, AddressOf CustomTextChanged
     End Sub
     ''' <summary>
@@ -159,7 +161,7 @@ Public Class NumericTextBoxSpanningen : Inherits NumericTextBox
             ' position.
             If Not newselection = selectionbegin Then
                 Me.SelectionLength = Math.Abs(newselection - selectionbegin)
-                Me.SelectionStart = newselection
+                Me.SelectionStart = Math.Min(newselection, selectionbegin)
             End If
         End If
     End Sub
@@ -287,8 +289,8 @@ Public Class OffsetTextbox : Inherits ShapeTextbox
     Public Sub New()
     End Sub
     Public Overrides Sub ExecuteChanges()
-        ' The offset is only stored when it lies within the allowed range.
-        If CheckDistance() Then
+        ' The offset is only stored when it is a number within the allowed range.
+        If CheckNumeric() AndAlso CheckDistance() Then
             If Me.Text = "" Then Me.Text = selectedShape.width
             selectedShape.offset = Val(Me.Text)
             TraagheidsmomentForm.MoveBackWithinDrawingArea()
@@ -368,7 +370,8 @@ Public MustInherit Class SizeTextbox : Inherits ShapeTextbox
             InvalidInput()
             ChangeSizeForm.ongeldig.Text = "De figuur moet minimaal 1 " & BreedHoog() & " zijn."
             ok = False
-        ElseIf CDbl(Me.Text) < 1 Then
+        End If
+        If Me.Text <> "" AndAlso CDbl(Me.Text) < 1 Then
             InvalidInput()
             ChangeSizeForm.ongeldig.Text = "De figuur moet minimaal 1 " & BreedHoog() & " zijn."
             ok = False
@@ -379,8 +382,9 @@ Public MustInherit Class SizeTextbox : Inherits ShapeTextbox
 
     Public Overrides Sub ExecuteChanges()
 
-        ' Size, position and child attachment are only updated after CheckSize accepts the value.
-        If CheckSize() Then
+        ' Size, position and child attachment are only updated after CheckNumeric and CheckSize
+        ' accept the value.
+        If CheckNumeric() AndAlso CheckSize() Then
 
             If Me.Text = "" Then Me.Text = CStr(TraagheidsmomentForm.selectedShape.width)
             SetSize(CInt(Me.Text))

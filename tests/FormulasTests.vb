@@ -1,3 +1,4 @@
+Imports System.Reflection
 ''' <summary>
 ''' The Formulas window (stresses, section and material tables, self-weight tool), driven through
 ''' its default instance as the program uses it. Needs a display (Xvfb).
@@ -96,6 +97,24 @@ Public Class FormulasTests
         Assert.Equal(1, f.TabControl2.SelectedIndex)
         f.TabControl2.SelectedIndex = 0
         Assert.Equal(0, f.TabControl2.SelectedIndex)
+    End Sub
+
+    <Fact>
+    Public Sub DraggingRightInABox_SelectsFromTheClickToThePointer()
+        Dim f = Window(10, 10, 10)
+        Dim main = CType(DefaultForm("Reactiekrachten"), Reactiekrachten)
+        main.Checkberekeningen.Checked = True
+        Try
+            f.TabControl1.SelectedTab = f.TabSpanningen
+            f.TE.Text = "21000"
+            Dim x1 = f.TE.GetPositionFromCharIndex(1).X + 1, x3 = f.TE.GetPositionFromCharIndex(3).X + 1
+            Dim mouse = Function(name As String) GetType(NumericTextBoxSpanningen).GetMethod("NumericTextBoxSpanningen_" & name, BindingFlags.NonPublic Or BindingFlags.Instance)
+            mouse("MouseDown").Invoke(f.TE, {f.TE, New MouseEventArgs(MouseButtons.Left, 1, x1, 5, 0)})
+            mouse("MouseMove").Invoke(f.TE, {f.TE, New MouseEventArgs(MouseButtons.Left, 0, x3, 5, 0)})
+            Assert.Equal("10", f.TE.SelectedText)
+        Finally
+            main.Checkberekeningen.Checked = False
+        End Try
     End Sub
 
     <Fact>

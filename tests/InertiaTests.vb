@@ -113,6 +113,7 @@ Public Class InertiaTests
     Public Sub ChangeSizeForm_RefusesOffsetsAndSizesOutOfRangeAndAcceptsTypingAMinus()
         Dim f = TSection()
         Dim c = CType(DefaultForm("ChangeSizeForm"), ChangeSizeForm)
+        Dim lostFocus = GetType(Control).GetMethod("OnLostFocus", BindingFlags.NonPublic Or BindingFlags.Instance)
         Try
             f.selectedShape = f.Shapes(1)
             c.Show()
@@ -120,13 +121,24 @@ Public Class InertiaTests
             Assert.False(c.ongeldig.Visible)
             c.TOffset.Text = "500"
             Assert.True(c.ongeldig.Visible)
+            ' The box shows the limit, which the shape takes once the box is left; a letter is refused.
+            Assert.Equal(0.0, f.Shapes(1).offset)
+            lostFocus.Invoke(c.TOffset, {EventArgs.Empty})
             Assert.Equal(99.0, f.Shapes(1).offset)
+            c.TOffset.Text = "4a"
+            Assert.Equal(99.0, f.Shapes(1).offset)
+            c.THeight.Text = "8a"
+            Assert.Equal("Geen geldige invoer.", c.ongeldig.Text)
+            Assert.Equal(80, f.Shapes(1).height)
             ' A size over 1000 is set to that limit; an emptied box ends its own change and shows
             ' the width again.
             c.TWidth.Text = "1500"
             Assert.Equal(1000, f.Shapes(1).width)
             c.TWidth.Text = ""
             Assert.Equal("1000", c.TWidth.Text)
+            c.TWidth.Text = "0"
+            Assert.Equal(1000, f.Shapes(1).width)
+            Assert.StartsWith("De figuur moet minimaal 1 breed", c.ongeldig.Text)
             ' With a negative offset an emptied box shows the minimum width instead of throwing.
             c.TOffset.Text = "-5"
             c.TWidth.Text = ""
