@@ -225,7 +225,7 @@ Public Class ArrowLine
     End Sub
 
     Function ValueLocation() As Point
-        ValueLocation = New Point(X2() + (5 + (X1() - X2())) / 10, Y2() + 5 + (Y1() - Y2()) / 10)
+        ValueLocation = New Point(X2() + 5 + (X1() - X2()) / 10, Y2() + 5 + (Y1() - Y2()) / 10)
     End Function
 
 

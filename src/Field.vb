@@ -143,9 +143,9 @@ Public Class Field
     End Sub
 
     Public Function DetermineMaxM() As Boolean
-        ' MCoeffx(2) is Vx(1). When it is zero, this method reports no maximum and resets
-        ' maxMDist.
-        If MCoeffx(2) = 0 Then
+        ' MCoeffx(2) is Vx(1). When it and Vx(2) are zero, the shear is constant and this method
+        ' reports no maximum and resets maxMDist.
+        If MCoeffx(2) = 0 And Vx(2) = 0 Then
             maxMDist = 0
             Return False
         End If

@@ -56,7 +56,7 @@ Public Class Mobiel
                 If anderePuntkracht.Size > Size Then
                     Return R3(Size) & "kN/m*" & vbCrLf & "(" & Math.Abs(R3((anderePuntkracht.Distance - Distance))) & "m*cos(" & R3(AngleToXAxis(parent.Angle)) & "°))"
                 Else
-                    Return R3(Size - anderePuntkracht.Size) & "kN/m(*" & vbCrLf & Math.Abs(Math.Round((anderePuntkracht.Distance - Distance), 5)) & "m*cos(" & R3(AngleToXAxis(parent.Angle)) & "°))/2"
+                    Return R3(Size - anderePuntkracht.Size) & "kN/m*" & vbCrLf & "(" & Math.Abs(Math.Round((anderePuntkracht.Distance - Distance), 5)) & "m*cos(" & R3(AngleToXAxis(parent.Angle)) & "°))/2"
                 End If
             End If
         End If

@@ -69,7 +69,7 @@ Module MyMath
             ' An x2 that rounds to zero is treated as linear, since dividing by it would give
             ' huge, unstable roots.
             If Math.Round(x2, 3) = 0 Then
-                If -x2 / x1 > 0.001 And -x0 / x1 < length Then
+                If -x0 / x1 > 0.001 And -x0 / x1 < length Then
                     Return -x0 / x1
                 Else
                     Return 0

@@ -507,7 +507,7 @@ Public Class NTM
             ' too.
             For Each field In part.fields.Where(Function(x) x.startDistance >= dist)
                 field.ax += da
-                field.zx += c1 * field.startDistance
+                field.zx += da * (field.startDistance - dist)
             Next
         Next
     End Sub

@@ -39,6 +39,7 @@ Public Class Scharnier
 
     Public Sub New(ByRef _parent As ConstructionPart, ByRef _distance As Double, Optional ByRef _angle As Double = 0)
         MyBase.New(_parent, _distance, _angle)
+        myAngle = _angle
         EReact = New EReaction(Me)
         ParentConstr.unknowns.Add(EReact.unknown)
     End Sub
@@ -93,13 +94,13 @@ Public Class Scharnier
 #Region "berekenen"
 
     Public Function MHESign(ByRef baseMPoint) As Integer
-        ' The product is converted to Integer and is not limited to ±1. A zero result becomes 1.
-        MHESign = EReact.XComp * (Y() - baseMPoint.y)
+        ' Only the sign of the product is kept. A zero result becomes 1.
+        MHESign = Math.Sign(EReact.XComp * (Y() - baseMPoint.y))
         If MHESign = 0 Then MHESign = 1
     End Function
 
     Public Function MVESign(ByRef baseMPoint) As Integer
-        MVESign = EReact.YComp * (X() - baseMPoint.x)
+        MVESign = Math.Sign(EReact.YComp * (X() - baseMPoint.x))
         If MVESign = 0 Then MVESign = 1
     End Function
 

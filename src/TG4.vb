@@ -73,7 +73,7 @@ Public Class TG4
             DrawKwispel(k, eindF, dist, posup, dy)
             React__v04._00.Draw.DrawstringVarSize(DataManager.bresseDPanel, "TG4+K", New Point(10, myLine.y - 10), True, False, Color.Yellow)
         Else
-            React__v04._00.Draw.DrawstringVarSize(DataManager.bresseDPanel, "TG4", New Point(10, myLine.y - 10), False, True, Color.Yellow)
+            React__v04._00.Draw.DrawstringVarSize(DataManager.bresseDPanel, "TG4", New Point(10, myLine.y - 10), True, False, Color.Yellow)
         End If
         ' Moves dy past the arrows plus a 20 px gap, so the next drawable starts below this one.
         dy += Math.Max(beginF.DeltayOnScreen, 0) + 20
@@ -84,7 +84,7 @@ Public Class TG4
     ''' <param name="posup">The upwards factor: 1 - up   -1 - down</param>
     Public Overrides Sub DrawKwispel(ByRef endvalue As Double, ByRef Fline As ArrowLine, ByRef dist As Double, ByRef posup As Integer, ByRef highestY As Integer)
         Dim p1, p2 As Point
-        p1 = Fline.Startpoint.MovePoint(0, -DataManager.bresseDPanel.ScaleLine(endvalue))
+        p1 = Fline.Startpoint.MovePoint(0, -DataManager.bresseDPanel.ScaleVervorming(endvalue))
         ' Horizontal dashed line from the load end to the beam end, at the height of the previous
         ' curve's end value.
         p2 = p1.MovePoint(myLine.X2 - Fline.X1, 0)

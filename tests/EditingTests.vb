@@ -78,6 +78,15 @@ Public Class EditingTests
     End Sub
 
     <Fact>
+    Public Sub HingeSupportFromTheMenuOnASlopedPart_TakesThePartsSlope()
+        Main()
+        Dim beam = NTMConstr.Parts.First
+        beam.Angle = 30
+        beam.AddScharnieroplegging(Nothing, EventArgs.Empty)
+        Assert.Equal(30.0, beam.objects.OfType(Of Scharnier).First(Function(s) s.Distance = 2.5).Angle)
+    End Sub
+
+    <Fact>
     Public Sub RemovingADistributedLoadFromItsMenu_RemovesBothEndsAndUndoPutsThemBack()
         Main()
         Dim beam = NTMConstr.Parts.First

@@ -29,4 +29,17 @@ Public Class MathTests
         Assert.Equal(0.0, StringToDouble("-"))
         Assert.Equal(0.0, StringToDouble(""))
     End Sub
+
+    <Fact>
+    Public Sub MaxMDistance_FindsWhereTheShearIsZero()
+        ' V = 2 - x with a quadratic term that rounds to zero: zero at 2 m of 5 m.
+        Assert.Equal(2.0, MaxMDistance(0.0001, -1, 2, 5), 10)
+        ' Load rising from 0 to 6 kN/m over 6 m: V = 6 - x²/2 is zero at 6/√3 m.
+        Dim f As New Field(0)
+        f.EndDistance = 6
+        f.Vx(0) = 6
+        f.Vx(2) = -1
+        Assert.True(f.DetermineMaxM())
+        Assert.Equal(6 / Math.Sqrt(3), f.maxMDist, 10)
+    End Sub
 End Class

@@ -121,6 +121,19 @@ Public Class ReactionTests
     End Sub
 
     <Fact>
+    Public Sub RotationAddedAtADistance_ShiftsLaterDeflectionsByTheirLeverArm()
+        ' Start construction: fields [0, 2.5] and [2.5, 5]. A rotation of 0.01 from 1 m on adds
+        ' 0.01 * (2.5 - 1) = 0.015 to the deflection at the start of the second field.
+        Dim f = Main()
+        f.HerstartToolStripMenuItem.PerformClick()
+        Update(f)
+        Dim second = NTMConstr.Parts.First.fields(1)
+        Dim zx = second.zx
+        CType(NTMConstr, NTM).AddDaToStartAxOfFields(0.01D, 1)
+        Assert.Equal(zx + 0.015, second.zx, 10)
+    End Sub
+
+    <Fact>
     Public Sub HoveredObject_HasItsTermsInTheMiddleColumn()
         Dim f = Main()
         f.HerstartToolStripMenuItem.PerformClick()
