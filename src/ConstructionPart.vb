@@ -532,7 +532,7 @@ Public Class ConstructionPart
                         ' maxMDist is measured from the field start, so the label sits at
                         ' startDistance + maxMDist. The peak also raises the moment maximum used
                         ' for scaling.
-                        Dim maxM As Double = ValueAtX(field.maxMDist, 0, field.MCoeffx(0), field.MCoeffx(1), field.MCoeffx(2), 0, 0, 0)
+                        Dim maxM As Double = ValueAtX(field.maxMDist, 0, field.MCoeffx(0), field.MCoeffx(1), field.MCoeffx(2), field.MCoeffx(3), 0, 0)
                         ParentConstr.DPanel.DrawstringAtAngleDist("max @" & MyMath.R3((field.startDistance + field.maxMDist)) & "m:" & vbCrLf & MyMath.R3(maxM) & Settings.Unit(2), MyMath.GetPointAtDistanceAndAngleFromPoint(myline.lines(2).Startpoint, myline.AngleRAD, Me.ScaleConstr(field.startDistance + field.maxMDist)), myline.AngleRAD() + (Math.PI / 2) * Settings.PosUp(2), ScaleLine(maxM), Settings.graphColors(2), 0, 0, False)
                         ParentConstr.maxima(2) = Math.Max(Math.Abs(maxM), ParentConstr.maxima(2))
                     End If
@@ -881,7 +881,7 @@ Public Class ConstructionPart
             constrmax(2) = Math.Max(Math.Abs(field.Mx), constrmax(2))
 
             If field.DetermineMaxM() = True Then
-                Dim maxM As Double = ValueAtX(field.maxMDist, 0, field.MCoeffx(0), field.MCoeffx(1), field.MCoeffx(2), 0, 0, 0)
+                Dim maxM As Double = ValueAtX(field.maxMDist, 0, field.MCoeffx(0), field.MCoeffx(1), field.MCoeffx(2), field.MCoeffx(3), 0, 0)
                 ParentConstr.maxima(2) = Math.Max(Math.Abs(maxM), ParentConstr.maxima(2))
             End If
 
