@@ -455,6 +455,8 @@ Partial Public Class Formulas
     End Sub
     Sub Update1()
         Dim N As Integer = ComboBox1.SelectedIndex
+        ' Locked boxes show a table profile, whose values are not the user's to save.
+        Dim ownValues As Boolean = TA.Enabled
         ' The boxes are enabled first so that index 0 always leaves them editable, whatever the
         ' earlier choice was.
         TA.Enabled = True
@@ -464,17 +466,18 @@ Partial Public Class Formulas
         ' SelectedIndex is -1 when nothing is selected, so that case takes the restore branch just
         ' like index 0.
         If N > 0 Then
-            ' Saves what the boxes hold before ShowprofileData fills them, so that choosing index
-            ' 0 later can put those values back. CDbl throws InvalidCastException if any box is
-            ' not numeric, and then the profile is not shown.
-            specialb = CDbl(Tb.Text)
-            specialI = CDbl(TI.Text)
-            specialW = CDbl(TW.Text)
-            specialA = CDbl(TA.Text)
-            specialBBuiten = CDbl(TBBuiten.Text)
-            specialHBuiten = CDbl(THBuiten.Text)
-            specialcy = CDbl(TCY.Text)
-            specialcz = CDbl(TCZ.Text)
+            ' Saves what the user's boxes hold before ShowprofileData fills them, so that choosing
+            ' index 0 later can put those values back. A box that holds no number is saved as 0.
+            If ownValues Then
+                Double.TryParse(Tb.Text, specialb)
+                Double.TryParse(TI.Text, specialI)
+                Double.TryParse(TW.Text, specialW)
+                Double.TryParse(TA.Text, specialA)
+                Double.TryParse(TBBuiten.Text, specialBBuiten)
+                Double.TryParse(THBuiten.Text, specialHBuiten)
+                Double.TryParse(TCY.Text, specialcy)
+                Double.TryParse(TCZ.Text, specialcz)
+            End If
             GroupBox5.Visible = False
             ShowprofileData(N)
             ' Disabling happens after ShowprofileData so that the table values are already in

@@ -306,7 +306,7 @@ Public MustInherit Class ITable
     Public Function TotalAb2Calculation() As String
         Dim result As String = "= "
         For Each r As DataGridViewRow In Rows
-            result &= r.Cells(0).Value & "x" & r.Cells(4).Value & "² "
+            result &= r.Cells(0).Value & "x" & r.Cells(4).Value & " "
         Next
         Return result
     End Function

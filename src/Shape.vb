@@ -124,15 +124,15 @@ Public MustInherit Class Shape
     Public Sub CheckIfStillOnParent()
         Select Case connection
             Case Side.up, Side.down
-                If offset > parent.width Then
+                If offset >= parent.width Then
                     offset = parent.width - 1
-                ElseIf offset < -width Then
+                ElseIf offset <= -width Then
                     offset = -width + 1
                 End If
             Case Side.right, Side.left
-                If offset > parent.height Then
+                If offset >= parent.height Then
                     offset = parent.height - 1
-                ElseIf offset < -height Then
+                ElseIf offset <= -height Then
                     offset = -height + 1
                 End If
         End Select
@@ -359,12 +359,12 @@ Public MustInherit Class Shape
                         ' that edge shifts the offset by the opposite amount, so the child stays
                         ' where it was.
                         ch.offset -= movedDistance
-                        If ch.offset + ch.width < 0 Then
-                            ch.offset = -ch.width + 1
+                        If ch.offset + ch.ConnectionLength <= 0 Then
+                            ch.offset = -ch.ConnectionLength + 1
                         End If
                 End Select
-                If ch.offset > width Then
-                    ch.offset = width - 1
+                If ch.offset >= GetLength(ch.connection) Then
+                    ch.offset = GetLength(ch.connection) - 1
                 End If
             End If
         Next
@@ -387,6 +387,7 @@ Public MustInherit Class Shape
                 Else
                     dimension = 5
                 End If
+                adjust = prevDimension - dimension
             End If
         End If
         Return prevDimension <> dimension
@@ -475,10 +476,14 @@ Public MustInherit Class Shape
         End If
         If selectedSide = connection Then
             Select Case connection
-                Case Side.up, Side.down
+                Case Side.up
+                    TraagheidsmomentForm.Shapes.First.startpoint.Y += adjust
+                Case Side.down
                     TraagheidsmomentForm.Shapes.First.startpoint.Y -= adjust
-                Case Side.left, Side.right
+                Case Side.left
                     TraagheidsmomentForm.Shapes.First.startpoint.X += adjust
+                Case Side.right
+                    TraagheidsmomentForm.Shapes.First.startpoint.X -= adjust
             End Select
         End If
 
@@ -498,8 +503,8 @@ Public MustInherit Class Shape
 
                 Case Side.right
                     'connectie aan de rechterkant
-                    t = Scaledpoint(Right, parent.Bottom)
-                    p = Scaledpoint(Right, Bottom)
+                    t = Scaledpoint(Right, parent.Top)
+                    p = Scaledpoint(Right, Top)
                     dpanel.DrawVertDistanceLine(t, p, Math.Abs(offset) & "mm")
 
                 Case Side.up

@@ -86,9 +86,11 @@ Public Class TraagheidsmomentForm
             If MsgBox("Er hangen andere figuren vast aan deze figuur. Deze worden ook verwijderd. Ben je zeker dat je wil doorgaan?", MsgBoxStyle.YesNo, "Figuren verwijderen?") = 6 Then
                 RemoveChildren(s)
                 Shapes.Remove(s)
+                If Not IsNothing(s.parent) Then s.parent.children.Remove(s)
             End If
         Else
             Shapes.Remove(s)
+            If Not IsNothing(s.parent) Then s.parent.children.Remove(s)
         End If
 
     End Sub
@@ -192,8 +194,9 @@ Public Class TraagheidsmomentForm
 
     Sub GetBounds()
 
-        ' Needs at least one shape: on an empty list Shapes(0) throws. The loop starts at 1
-        ' because index 0 seeds the bounds.
+        ' With no shapes left the bounds stay as they were. The loop starts at 1 because index 0
+        ' seeds the bounds.
+        If Shapes.Count = 0 Then Return
         minx = Shapes(0).Left
         maxx = Shapes(0).Right
         miny = Shapes(0).Top
@@ -387,7 +390,8 @@ Public Class TraagheidsmomentForm
 
     Sub GetFreeSpace(ByRef connection As Side, ByRef freeSpaceStart As Double, ByRef freeSpaceEnd As Double)
 
-        For Each s As Shape In Shapes
+        ' In order of offset, so the first free range from the start of the side is found.
+        For Each s As Shape In Shapes.OrderBy(Function(c) c.offset)
 
             If ReferenceEquals(s.parent, selectedShape) And connection = s.Mirror(s.connection) Then
 

@@ -54,6 +54,9 @@ Public Class FormulasTests
     Public Sub ChosenProfileAndMaterial_FillTheirBoxesAndGiveTheShear()
         Dim f = Window(0, 37.5, 0)
         f.ProfielRadio.Checked = True
+        ' The user's own section, with an emptied box, comes back after two table profiles.
+        f.TI.Text = "1234"
+        f.TA.Text = ""
         f.ComboBox1.SelectedIndex = 5
         f.ComboBox2.SelectedIndex = 2
         Assert.Equal("HEA 180", f.ComboBox1.Text)
@@ -66,6 +69,9 @@ Public Class FormulasTests
         ' Index 50 (set by the examples) exists.
         f.ComboBox1.SelectedIndex = 50
         Assert.True(StringToDouble(f.TW.Text) > 0)
+        f.ComboBox1.SelectedIndex = 0
+        Assert.Equal("1234", f.TI.Text)
+        Assert.Equal("0", f.TA.Text)
     End Sub
 
     <Fact>

@@ -104,6 +104,27 @@ Public Class InertiaTests
             Dim h = r.height
             onMove.Invoke(f.dPanel, {New MouseEventArgs(MouseButtons.Left, 0, bottom.X, bottom.Y + 20, 0)})
             Assert.Equal(h + 20, r.height)
+            ' A child on my right side, 50 down, stays on me when my bottom edge comes up 40.
+            f.selectedShape = r
+            f.AddRect(Side.right)
+            Dim c = f.Shapes(1)
+            c.height = 10
+            c.offset = 50
+            bottom.Offset(0, 20)
+            onMove.Invoke(f.dPanel, {New MouseEventArgs(MouseButtons.None, 0, bottom.X, bottom.Y, 0)})
+            f.dPanel.RememberMousePosition()
+            onMove.Invoke(f.dPanel, {New MouseEventArgs(MouseButtons.Left, 0, bottom.X, bottom.Y - 40, 0)})
+            Assert.Equal(29.0, c.offset)
+            ' Dragging the top edge of a child below me down 10 keeps its bottom edge in place.
+            f.selectedShape = r
+            f.AddRect(Side.down)
+            Dim b = f.Shapes(2)
+            b.selectedSide = Side.up
+            Dim bb = b.Bottom
+            f.dPanel.RememberMousePosition()
+            onMove.Invoke(f.dPanel, {New MouseEventArgs(MouseButtons.Left, 0, bottom.X, bottom.Y - 30, 0)})
+            Assert.Equal(40.0, b.height)
+            Assert.Equal(bb, b.Bottom)
         Finally
             f.Close()
         End Try
@@ -133,6 +154,23 @@ Public Class InertiaTests
             Assert.StartsWith("De figuur moet minimaal 6 breed", c.ongeldig.Text)
         Finally
             c.Close()
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RemovedShapes_LeaveTheirParentAndTheLastOneLeavesAnEmptyCalculator()
+        Dim f = TSection()
+        Try
+            f.selectedShape = f.Shapes(1)
+            f.RemoveSelectedShape()
+            Assert.Empty(f.Shapes(0).children)
+            f.selectedShape = f.Shapes(0)
+            f.RemoveSelectedShape()
+            f.selectedShape = Nothing
+            f.UpdateUI()
+            Assert.Empty(f.Shapes)
+        Finally
             f.Close()
         End Try
     End Sub
