@@ -121,6 +121,20 @@ Public Class ReactionTests
     End Sub
 
     <Fact>
+    Public Sub RisingLoad_MomentPeakIsTheHandCalculatedOne()
+        ' 6 m, load rising from 0 to 6 kN/m: the peak M = q*L²/(9*√3) = 13.8564 kNm.
+        Dim f = Main()
+        NTMConstr.CreateConstruction(0)
+        Dim beam = NTMConstr.Parts.First
+        beam.Size = 6
+        beam.AddRolOplegging(0, 0)
+        beam.AddScharnieroplegging(6, 0)
+        beam.AddLoodrecht(0, 6)
+        Update(f)
+        Assert.Equal(13.8564, NTMConstr.maxima(2), 4)
+    End Sub
+
+    <Fact>
     Public Sub RotationAddedAtADistance_ShiftsLaterDeflectionsByTheirLeverArm()
         ' Start construction: fields [0, 2.5] and [2.5, 5]. A rotation of 0.01 from 1 m on adds
         ' 0.01 * (2.5 - 1) = 0.015 to the deflection at the start of the second field.
