@@ -250,8 +250,8 @@ Public MustInherit Class Construction
     End Function
     ''' <summary>
     ''' The first support found becomes the base. A later Inklemming replaces it and ends the search
-    ''' at once. A later Scharnier replaces any base that is not a Scharnier. With no supports,
-    ''' baseMPoint stays Nothing, and the distance functions below read its X and Y.
+    ''' at once. A later Scharnier replaces any base that is not a Scharnier or an Inklemming. With
+    ''' no supports, baseMPoint stays Nothing, and the distance functions below read its X and Y.
     ''' </summary>
     Sub SetBaseMPoint() 'locking intial point => first point (most left) has priority, Inklemming has priority over scharnier over  steunpunt, first steunpunt is possibly changed in later steps
         baseMPoint = Nothing
@@ -259,13 +259,13 @@ Public MustInherit Class Construction
             For Each s As Steunpunt In part.objects.OfType(Of Steunpunt)()
                 If IsNothing(baseMPoint) Then
                     baseMPoint = s
-                ElseIf s.GetType = GetType(Inklemming) Then
-                    If Not baseMPoint.GetType = GetType(Inklemming) Then
+                ElseIf TypeOf s Is Inklemming Then
+                    If Not TypeOf baseMPoint Is Inklemming Then
                         baseMPoint = s
                     End If
                     Exit Sub
                 ElseIf s.GetType = GetType(Scharnier) Then
-                    If Not baseMPoint.GetType = GetType(Scharnier) Then
+                    If Not TypeOf baseMPoint Is Scharnier Then
                         baseMPoint = s
                     End If
                 End If

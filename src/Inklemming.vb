@@ -103,7 +103,7 @@ Public Class InklemmingEind
 
 
         For p = 0 To unknownCount - 4
-            ' Example: Distance 4, row entry 1, row-1 entry 3 gives -(4-1)^2/2*3 = -13.5.
+            ' Example: Distance 4, row entry 1, row 1 (vertical) entry 3 gives -(4-1)^2/2*3 = -13.5.
             MyMath.matrix(MyMath.matrix.Count - 1)(p) = -(Distance() - MyMath.matrix(row)(p)) ^ 2 / 2 * MyMath.matrix(1)(p)
         Next
 

@@ -191,7 +191,7 @@ Public MustInherit Class PuntkrachtVerdeeld
                     Typegevallen.Add(New TG5(New TGMOment(parent, Bresse.spafstand, (anderePuntkracht.Distance - Bresse.spafstand) ^ 2 * Size / 2, inklemmingOnTheLeft), parent.objects.OfType(Of InklemmingBegin).First))
                 End If
             Else
-                Typegevallen.Add(New TG3(New Puntkracht(parent, Bresse.spafstand, Angle, ResultRect() + ResultTriangle()), parent.objects.OfType(Of InklemmingBegin).First))
+                Typegevallen.Add(New TG3(New Puntkracht(parent, Bresse.spafstand, Angle, ResultRect() - ResultTriangle()), parent.objects.OfType(Of InklemmingBegin).First))
                 ' The moment about spafstand treats the trapezium as two triangles, one for each
                 ' end intensity, with centroids at a third and two thirds of the length from the
                 ' begin. Example: 2 kN/m at 4 m to 5 kN/m at 6 m with spafstand 3 m give
@@ -433,8 +433,8 @@ Public MustInherit Class PuntkrachtVerdeeld
 
     ''' <summary>
     ''' The partner is swapped for a temporary Eigengewicht at the hinge, so the base code sees only
-    ''' the stretch between this end and the hinge. The partner and R references are put back
-    ''' afterwards.
+    ''' the stretch between this end and the hinge. The partner is put back afterwards and R,
+    ''' which the shortened load changed, is computed again for the whole load.
     ''' </summary>
     Private Sub AppendToScharnierEquationPartial(ByRef scharnier As Object, ByRef volgnr As Object)
 
@@ -450,6 +450,7 @@ Public MustInherit Class PuntkrachtVerdeeld
         anderePuntkracht.MyBaseAppendToScharnierEquation(scharnier, volgnr)
         anderePuntkracht = a
         R = b
+        GetResultante()
     End Sub
     Public Overrides Sub AddToBresseEquationTG12()
 
@@ -578,14 +579,14 @@ Public MustInherit Class PuntkrachtVerdeeld
 
     ''' <summary>
     ''' This gives the moment at endDistance from a load to its left, with a negative sign, and only
-    ''' the begin point answers. When the load ends before endDistance, the begin resultant's lever
-    ''' arm is used. Otherwise the stretch from Distance is taken as uniform at this intensity: Size
-    ''' 2 over 3 m gives -9.
+    ''' the begin point answers. When the load ends before endDistance, the resultants of both ends
+    ''' are used with their lever arms. Otherwise the stretch from Distance is taken as uniform at
+    ''' this intensity: Size 2 over 3 m gives -9.
     ''' </summary>
     Public Overrides Function GetUitkragingLinks(ByRef endDistance As Double) As Decimal
         If IsBeginKracht() Then
             If EindKracht.Distance < endDistance Then
-                Return -R.Size * (endDistance - R.Distance)
+                Return -R.Size * (endDistance - R.Distance) - EindKracht.R.Size * (endDistance - EindKracht.R.Distance)
             Else
                 Return -Size * (endDistance - Distance) ^ 2 / 2
             End If
@@ -595,14 +596,14 @@ Public MustInherit Class PuntkrachtVerdeeld
 
     ''' <summary>
     ''' This mirrors GetUitkragingLinks for a load to the right of startDistance. Only the end point
-    ''' answers, and the sign is positive.
+    ''' answers, and the sign is negative as well.
     ''' </summary>
     Public Overrides Function GetUitkragingRechts(ByRef startDistance As Double) As Decimal
         If Not IsBeginKracht() Then
             If BeginKracht.Distance > startDistance Then
-                Return R.Size * (R.Distance - startDistance)
+                Return -R.Size * (R.Distance - startDistance) - BeginKracht.R.Size * (BeginKracht.R.Distance - startDistance)
             Else
-                Return Size * (Distance - startDistance) ^ 2 / 2
+                Return -Size * (Distance - startDistance) ^ 2 / 2
             End If
         End If
         Return 0

@@ -91,6 +91,8 @@ Public Class ReactionTests
         Assert.Equal(Color.Green, f.checkScharnier.ForeColor)
         Assert.Contains("M-evenwicht links van scharnier a:   Va * 2m = 5kN/m*2m * 1m + 10kN * 1m", text)
         Assert.Contains("M-evenwicht rechts van scharnier a:", text)
+        ' Writing the load's part on each side leaves its resultant whole: 5 kN/m over 5 m.
+        Assert.Equal(25.0, NTMConstr.Parts.First.objects.OfType(Of PuntkrachtVerdeeld).First.R.Size)
         ' Unstable once a support is gone: the hinge box loses its green.
         NTMConstr.Parts.First.objects.OfType(Of Steunpunt).First.Remove()
         Update(f)
@@ -163,11 +165,42 @@ Public Class ReactionTests
         Assert.Equal(Color.Green, f.checkClapeyron.ForeColor)
         Assert.Contains("16*Mb = " & CStr(-29.664), text)
         Assert.Contains("Mb=" & CStr(-1.854) & "kNm", text)
+        ' 2 kN/m on the overhang past c at 8 m of a 10 m beam: from 9 m, Mc = -2*1*1.5 = -3; from
+        ' 8 m, Mc = -2*2²/2 = -4.
+        NTMConstr.CreateConstruction(0)
+        beam = NTMConstr.Parts.First
+        beam.Size = 10
+        beam.AddScharnieroplegging(0, 0)
+        beam.AddRolOplegging(4, 0)
+        beam.AddRolOplegging(8, 0)
+        beam.AddLoodrecht(2, 2)
+        beam.objects.OfType(Of PuntkrachtVerdeeld).First.Distance = 9
+        Assert.Contains("Mc=-3kNm", Update(f))
+        beam.objects.OfType(Of PuntkrachtVerdeeld).First.Distance = 8
+        Assert.Contains("Mc=-4kNm", Update(f))
         f.CheckC1C2.Checked = False
         text = Update(f)
         Assert.Equal(Color.Red, f.checkClapeyron.ForeColor)
         Assert.Equal(Color.Red, f.checkBresse.ForeColor)
         Assert.Contains("Niet te berekenen", text)
+    End Sub
+
+    <Fact>
+    Public Sub ClampedBeam_ForceCaseCarriesTheWholeLoadPastTheSupport()
+        ' Clamp, roller at 3 m, 2 kN/m at 4 m to 5 kN/m at 6 m: the force case at the roller
+        ' carries (2 + 5)*2/2 = 7 kN.
+        Dim f = Main()
+        NTMConstr.CreateConstruction(0)
+        Dim beam = NTMConstr.Parts.First
+        beam.Size = 6
+        beam.Addinklemmingbegin()
+        beam.AddRolOplegging(3, 0)
+        beam.AddLoodrecht(2, 5)
+        Dim q = beam.objects.OfType(Of PuntkrachtVerdeeld).First
+        q.Distance = 4
+        Update(f)
+        q.CreateTypegevallenInklemming(True)
+        Assert.Equal(7.0, CType(q.Typegevallen.First, TG3).Fline.Size)
     End Sub
 
     <Fact>
