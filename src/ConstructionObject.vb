@@ -237,7 +237,7 @@ Public MustInherit Class ConstructionObject
     End Sub
 
     Overrides Sub RightmouseUp()
-        If BlipIsActive() Then
+        If BlipIsActive() And Angle <> oldangle Then
             Dim anglechange As New AngleChange(Me, oldangle, Angle)
             DataManager.closestObject.ParentConstr.DPanel.AddChange(anglechange)
         End If

@@ -379,7 +379,7 @@ Public Class ConstructionPart
     End Sub
     ''' <summary>
     ''' Records one change per object whose distance moved during the drag, an angle change if the
-    ''' angle differs, and always a size change.
+    ''' angle differs, and a size change if the size differs.
     ''' </summary>
     Sub SaveSizeChanges()
         'Steunpunten
@@ -391,7 +391,9 @@ Public Class ConstructionPart
         If oldangle <> Me.Angle Then
             ParentConstr.DPanel.AddChange(New AngleChange(Me, oldangle, Angle))
         End If
-        ParentConstr.DPanel.AddChange(New SizeChange(Me, oldsize, Me.size))
+        If oldsize <> Me.size Then
+            ParentConstr.DPanel.AddChange(New SizeChange(Me, oldsize, Me.size))
+        End If
     End Sub
     Public Overrides Sub RightmouseUp()
         If BlipIsActive() = True Then

@@ -38,6 +38,13 @@ Public Class EditingTests
         Raise("OnKeyDown", New KeyEventArgs(Keys.C)) ' new part at the end
         ' A mouse release without an edit opens no undo step of its own.
         Raise("OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        ' Nor does a press and release on the beam's end that changes nothing.
+        Dim newPart = NTMConstr.Parts.Last
+        closestObject = newPart
+        newPart.myline.closeToEndblip = True
+        newPart.LeftClick()
+        Raise("OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        newPart.myline.closeToEndblip = False
 
         f.Button1.PerformClick()
         Assert.Equal(1, NTMConstr.Parts.Count)
