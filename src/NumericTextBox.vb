@@ -386,7 +386,7 @@ Public MustInherit Class SizeTextbox : Inherits ShapeTextbox
         ' accept the value.
         If CheckNumeric() AndAlso CheckSize() Then
 
-            If Me.Text = "" Then Me.Text = CStr(TraagheidsmomentForm.selectedShape.width)
+            If Me.Text = "" Then Me.Text = CStr(TraagheidsmomentForm.selectedShape.GetLength(ParallelSide1()))
             SetSize(CInt(Me.Text))
             TraagheidsmomentForm.MoveBackWithinDrawingArea()
             ' Runs after the move, because resizing can leave attached child shapes no longer

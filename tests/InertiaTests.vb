@@ -164,6 +164,11 @@ Public Class InertiaTests
             c.TOffset.Text = "-5"
             c.TWidth.Text = ""
             Assert.StartsWith("De figuur moet minimaal 6 breed", c.ongeldig.Text)
+            ' Hung on a side, an emptied height box shows the height again.
+            f.Shapes(1).connection = Side.right
+            c.TOffset.Text = "0"
+            c.THeight.Text = ""
+            Assert.Equal("80", c.THeight.Text)
         Finally
             c.Close()
             f.Close()
