@@ -100,7 +100,7 @@ Public Class ReactionTests
     End Sub
 
     <Fact>
-    Public Sub NvmTooltip_GivesTheHandCalculatedRotationAndDeflection()
+    Public Sub NvmLines_GiveTheHandCalculatedRotationDeflectionAndMomentPeak()
         ' 6 m, 16 kN at mid-span, HEA 200 (I = 3692 cm⁴) of steel (E = 21000 kN/cm²):
         ' α = F*L²/(16*E*I) = 0.004643 rad = 0.26604°; z = F*L³/(48*E*I) = 0.92865 cm.
         Dim f = Main()
@@ -120,17 +120,8 @@ Public Class ReactionTests
         Assert.Contains("α = " & CStr(0.00464) & "RAD = " & CStr(0.26604) & "°", tooltipText)
         beam.myline.DrawLineValues(3)
         Assert.Contains("z = " & CStr(0.92865) & "cm", tooltipText)
-    End Sub
-
-    <Fact>
-    Public Sub RisingLoad_MomentPeakIsTheHandCalculatedOne()
-        ' 6 m, load rising from 0 to 6 kN/m: the peak M = q*L²/(9*√3) = 13.8564 kNm.
-        Dim f = Main()
-        NTMConstr.CreateConstruction(0)
-        Dim beam = NTMConstr.Parts.First
-        beam.Size = 6
-        beam.AddRolOplegging(0, 0)
-        beam.AddScharnieroplegging(6, 0)
+        ' The force swapped for a load rising from 0 to 6 kN/m: the peak M = q*L²/(9*√3) = 13.8564 kNm.
+        beam.objects.OfType(Of Puntkracht).First.Remove()
         beam.AddLoodrecht(0, 6)
         Update(f)
         Assert.Equal(13.8564, NTMConstr.maxima(2), 4)
