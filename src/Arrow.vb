@@ -255,7 +255,7 @@ Public Class Resultanteline
 
 End Class
 
-Public MustInherit Class componentLine
+Public MustInherit Class ComponentLine
     Inherits ArrowLine
     'arrow wordt door parent getekend
 
@@ -315,7 +315,7 @@ Public MustInherit Class componentLine
 End Class
 
 Public Class VertComponentLine
-    Inherits componentLine
+    Inherits ComponentLine
 
     Sub New(ByRef _parent As ArrowLine)
         MyBase.New(_parent)
@@ -368,7 +368,7 @@ Public Class VertComponentLine
 End Class
 
 Public Class HorizComponentLine
-    Inherits componentLine
+    Inherits ComponentLine
 
     Sub New(ByRef _parent As ArrowLine)
         MyBase.New(_parent)

@@ -4,7 +4,7 @@ Public Class ChangeSizeForm
 
     Public obj As SelectableObject
 
-    Public Overridable Sub InputForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Public Overridable Sub ChangeSizeForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Only NumericTextBox controls placed directly on the form get the handler. Controls
         ' inside containers are not reached.
         For Each v As NumericTextBox In Me.Controls.OfType(Of NumericTextBox)()
@@ -43,7 +43,7 @@ Public Class ChangeSizeForm
         Me.Close()
     End Sub
 
-    Private Sub InputForm_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ChangeSizeForm_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         TraagheidsmomentForm.Enabled = True
         ' The boxes change the shape while typing, so the drawing and the tables follow on closing.
         TraagheidsmomentForm.isChanged = True
@@ -57,11 +57,11 @@ Public Class ChangeSizeForm
     End Sub
 End Class
 
-Public Class ChangeSiseFormRect
+Public Class ChangeSizeFormRect
     Inherits ChangeSizeForm
 
-    Public Overrides Sub InputForm_Load(sender As Object, e As EventArgs)
-        MyBase.InputForm_Load(sender, e)
+    Public Overrides Sub ChangeSizeForm_Load(sender As Object, e As EventArgs)
+        MyBase.ChangeSizeForm_Load(sender, e)
     End Sub
 
 End Class

@@ -5,7 +5,7 @@ Module Clapeyron
     Public needsInitiation As Boolean
 
     Public sps As New List(Of Rol)
-    Public momenten As New List(Of ClapMOment)
+    Public momenten As New List(Of ClapMoment)
     ''' <summary>
     ''' This holds whatever NTMConstr was when the module was first used. ShowClapeyronPanel reads
     ''' NTMConstr directly.
@@ -64,7 +64,7 @@ Module Clapeyron
     ''' exactly on a support. With no such loads this returns True. The first part needs at least
     ''' one Steunpunt, or First throws.
     ''' </summary>
-    Function VerdeedelastenFillBetweenSteunpunten() As Boolean
+    Function VerdeeldelastenFillBetweenSteunpunten() As Boolean
 
         Dim found As Boolean
 
@@ -103,7 +103,7 @@ Module Clapeyron
             clapMsg = "Er moet exact één horizontale reactiekracht in de constructie aanwezig zijn voor de methode van Clapeyron"
         ElseIf Not VerdeeldekrachtenAreRectangular() Then
             clapMsg = "Er mogen enkel rechthoekig verdeelde lasten gebruikt worden voor de methode van Clapeyron, geen driehoeks- of trapeziumlasten"
-        ElseIf Not VerdeedelastenFillBetweenSteunpunten() Then
+        ElseIf Not VerdeeldelastenFillBetweenSteunpunten() Then
             Reactiekrachten.CheckTooltip.SetToolTip(Reactiekrachten.checkClapeyron, "Verdeelde lasten dienen steeds het volledig gebied tussen twee steunpunten te overspannen")
             clapMsg = "Verdeelde lasten dienen steeds het volledig gebied tussen twee steunpunten te overspannen voor de methode van Clapeyron"
         Else

@@ -476,7 +476,7 @@ Public MustInherit Class Construction
             Clapeyron.HideClapeyronPanel()
         End If
     End Sub
-    Sub CycleThrougObjects() 'when the user clicks, while another object is overlapping the same points
+    Sub CycleThroughObjects() 'when the user clicks, while another object is overlapping the same points
         If Not IsNothing(closestObject) Then
             ' The current object is skipped and the hover is recomputed, so the next-closest
             ' object under the mouse is picked.

@@ -27,7 +27,7 @@ Public MustInherit Class ConstructionLine
         Return NTMConstr.DPanel.ScaleObj(value)
     End Function
 
-    Public Function overallscale(value As Double) As Double
+    Public Function OverallScale(value As Double) As Double
         Return NTMConstr.DPanel.OverallScale(value)
     End Function
 
@@ -43,7 +43,7 @@ Public MustInherit Class ConstructionLine
         Dim formerValue As Boolean = closeToEndblip
         ' Near the end blip, the distance counts as 0, so the blip wins over any other line.
         ' redrawIsNeeded is set only when closeToEndblip actually changes.
-        If currentDistance < overallscale(hoverRadius) Then
+        If currentDistance < OverallScale(hoverRadius) Then
             If Not formerValue Then
                 closeToEndblip = True
                 redrawIsNeeded = True

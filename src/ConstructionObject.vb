@@ -236,15 +236,15 @@ Public MustInherit Class ConstructionObject
         End If
     End Sub
 
-    Overrides Sub RightmouseUp()
+    Overrides Sub RightMouseUp()
         If BlipIsActive() And Angle <> oldangle Then
             Dim anglechange As New AngleChange(Me, oldangle, Angle)
             DataManager.closestObject.ParentConstr.DPanel.AddChange(anglechange)
         End If
     End Sub
 
-    Overrides Sub leftclick()
-        MyBase.leftclick()
+    Overrides Sub LeftClick()
+        MyBase.LeftClick()
         If Not BlipIsActive() Then
             ' Baseline for the move's undo entry, recorded in LeftMouseUp.
             oldDistance = Distance

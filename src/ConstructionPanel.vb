@@ -125,11 +125,11 @@ Public Class ConstructionPanel
     End Sub
 
     Public Overrides Sub CycleThroughObjects()
-        parentConstr.CycleThrougObjects()
+        parentConstr.CycleThroughObjects()
     End Sub
 End Class
 
-Public Class NMTPanel
+Public Class NTMPanel
     Inherits ConstructionPanel
     Public Sub New(ByRef constr As Construction)
         MyBase.New(constr)

@@ -395,7 +395,7 @@ Public Class ConstructionPart
             ParentConstr.DPanel.AddChange(New SizeChange(Me, oldsize, Me.size))
         End If
     End Sub
-    Public Overrides Sub RightmouseUp()
+    Public Overrides Sub RightMouseUp()
         If BlipIsActive() = True Then
             If angle <> oldangle Then
                 ParentConstr.DPanel.AddChange(New AngleChange(Me, oldangle, angle))
@@ -667,7 +667,7 @@ Public Class ConstructionPart
             areas.Add(New Area(i, sps(i)))
         Next
         For i = 0 To sps.Count - 1
-            momenten.Add(New ClapMOment(sps(i), (i = 0) Or (i = sps.Count - 1)))
+            momenten.Add(New ClapMoment(sps(i), (i = 0) Or (i = sps.Count - 1)))
         Next
 
         'vervolgens gaan we alleen de puntkrachten toevoegen aan de gebieden

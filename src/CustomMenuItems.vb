@@ -332,7 +332,7 @@ Public Class CustomToolTip
         MyBase.Show(text, parent, DataManager.Mouse.X + 20, DataManager.Mouse.Y)
     End Sub
 
-    Public Overloads Sub hide()
+    Public Overloads Sub Hide()
         Active = False
     End Sub
 End Class

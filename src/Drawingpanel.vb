@@ -488,7 +488,7 @@ Public MustInherit Class Drawingpanel
                 ' Each left or right release on an object closes one undo step.
                 EndChange()
             ElseIf e.Button = Windows.Forms.MouseButtons.Right Then
-                closestObject.RightmouseUp()
+                closestObject.RightMouseUp()
                 EndChange()
             End If
         End If

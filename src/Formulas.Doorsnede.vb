@@ -37,7 +37,7 @@ Partial Public Class Formulas
         TTau.Text = materialen.Rows(j).Item(4)
     End Sub
 
-    Private Sub TabControl2_TabIndexChanged(sender As Object, e As EventArgs)
+    Private Sub TabControl2_SelectedIndexChanged(sender As Object, e As EventArgs)
         UpdateTabControl2()
     End Sub
 

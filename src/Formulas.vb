@@ -203,7 +203,7 @@ Partial Public Class Formulas
         RTBTensionCalculations.Hide()
         AddHandler ComboBox1.SelectedIndexChanged, AddressOf ComboBox1_SelectedIndexChanged
         AddHandler ComboBox2.SelectedIndexChanged, AddressOf ComboBox2_SelectedIndexChanged
-        AddHandler TabControl2.SelectedIndexChanged, AddressOf TabControl2_TabIndexChanged
+        AddHandler TabControl2.SelectedIndexChanged, AddressOf TabControl2_SelectedIndexChanged
         AddHandler ComboTeller.SelectedIndexChanged, AddressOf EGCustomTB.ExecuteChanges
         AddHandler ComboNoemer.SelectedIndexChanged, AddressOf EGCustomTB.ExecuteChanges
         For Each radio In New RadioButton() {Radiospanning, RadioKrachten, Radiodims, Radiobreedte, Radiohoogte, RechthoekRadio, ProfielRadio}

@@ -143,7 +143,7 @@ Public MustInherit Class GTable
         Rows.Add(row)
     End Sub
     ''' <summary>
-    ''' This row must stay last, with the centroid in column 3. IxTable and IYTable read it from
+    ''' This row must stay last, with the centroid in column 3. IxTable and IyTable read it from
     ''' there.
     ''' </summary>
     Public Sub AddZRow()
@@ -356,7 +356,7 @@ Public Class IxTable
     End Function
 End Class
 
-Public Class IYTable
+Public Class IyTable
     Inherits ITable
     Public Overrides Sub SetVariables()
         myaxis = "Y"

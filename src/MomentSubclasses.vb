@@ -18,7 +18,7 @@ Public Class SelectableMoment
     End Sub
 
 End Class
-Public Class TGMOment
+Public Class TGMoment
     Inherits Moment
     ''' <summary>
     ''' Position is taken from the end point of this line instead of the distance along the parent.
@@ -43,7 +43,7 @@ Public Class TGMOment
         DrawMoment(bresseDPanel, Size, parent.Angle + 180, Settings.forceColor, Y, "")
     End Sub
 End Class
-Public Class ClapMOment
+Public Class ClapMoment
     Inherits Moment
     Dim sp As Steunpunt
     Public beginOrEnd As Boolean

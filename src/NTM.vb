@@ -2,7 +2,7 @@ Public Class NTM
     Inherits Construction
 
     Public Overrides Sub CreatePanel()
-        DPanel = New NMTPanel(Me)
+        DPanel = New NTMPanel(Me)
     End Sub
 
 

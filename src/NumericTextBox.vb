@@ -53,13 +53,13 @@ Public MustInherit Class NumericTextBox
             Return True
         End If
     End Function
-    Sub SetWarningvisible(ByRef visible As Boolean)
+    Sub SetWarningVisible(ByRef visible As Boolean)
         OngeldigLabel.Visible = visible
     End Sub
 
     Overridable Function CheckNumeric() As Boolean Handles Me.Leave
         ' The warning is hidden first, so an earlier warning clears once the text is valid again.
-        SetWarningvisible(False)
+        SetWarningVisible(False)
         If Not IsReallyNumeric(Me.Text) Then
             InvalidInput()
             Return False
@@ -69,7 +69,7 @@ Public MustInherit Class NumericTextBox
         End If
     End Function
     Overridable Sub InvalidInput()
-        SetWarningvisible(True)
+        SetWarningVisible(True)
         Me.ForeColor = Color.Red
         ' Focus returns to the box and all text is selected, so the next keystroke replaces the
         ' invalid entry.
@@ -226,7 +226,7 @@ Public Class DistanceTextBox : Inherits InputFormTextBox
 
     End Sub
     Public Overrides Function CheckNumeric() As Boolean Handles Me.Leave
-        SetWarningvisible(False)
+        SetWarningVisible(False)
         If Not IsReallyNumeric(Me.Text) Then
             InvalidInput()
             Return False

@@ -107,7 +107,7 @@ Public Class Puntkracht
     Overridable Sub AddToClapArea(ByRef areaIndex As Integer)
         ' An area starting at a FictionalRol is skipped, so the search begins one index further.
         If TypeOf sps(areaIndex) Is FictionalRol Then areaIndex += 1
-        Dim newmoment As ClapMOment
+        Dim newmoment As ClapMoment
         ' Forces outside the outer supports join no area; their overhang moment is added to the
         ' first or last support moment.
         If Distance < sps.First.Distance Then
@@ -197,7 +197,7 @@ Public Class Puntkracht
             ' Past spafstand the force is split into a force case at the clamp and a moment case
             ' of -YComp*(xDistanceToBasePoint - spafstand) at spafstand. Example: YComp -10 at 5 m
             ' with spafstand 3 m gives a moment of 20.
-            Typegevallen.Add(New TG5(New TGMOment(parent, spafstand, -myArrow.YComp * (xDistanceToBasePoint - spafstand), inklemmingleft), parent.objects.OfType(Of InklemmingBegin).First))
+            Typegevallen.Add(New TG5(New TGMoment(parent, spafstand, -myArrow.YComp * (xDistanceToBasePoint - spafstand), inklemmingleft), parent.objects.OfType(Of InklemmingBegin).First))
         End If
 
 

@@ -188,7 +188,7 @@ Public MustInherit Class PuntkrachtVerdeeld
                     ' both taken with this begin intensity. Example: Size 2, end at 5 m and
                     ' spafstand 3 m give a force of 4 and a moment of 2² * 2 / 2 = 4.
                     Typegevallen.Add(New TG3(New Puntkracht(parent, Bresse.spafstand, Angle, (anderePuntkracht.Distance - Bresse.spafstand) * Size), parent.objects.OfType(Of InklemmingBegin).First))
-                    Typegevallen.Add(New TG5(New TGMOment(parent, Bresse.spafstand, (anderePuntkracht.Distance - Bresse.spafstand) ^ 2 * Size / 2, inklemmingOnTheLeft), parent.objects.OfType(Of InklemmingBegin).First))
+                    Typegevallen.Add(New TG5(New TGMoment(parent, Bresse.spafstand, (anderePuntkracht.Distance - Bresse.spafstand) ^ 2 * Size / 2, inklemmingOnTheLeft), parent.objects.OfType(Of InklemmingBegin).First))
                 End If
             Else
                 Typegevallen.Add(New TG3(New Puntkracht(parent, Bresse.spafstand, Angle, ResultRect() - ResultTriangle()), parent.objects.OfType(Of InklemmingBegin).First))
@@ -196,7 +196,7 @@ Public MustInherit Class PuntkrachtVerdeeld
                 ' end intensity, with centroids at a third and two thirds of the length from the
                 ' begin. Example: 2 kN/m at 4 m to 5 kN/m at 6 m with spafstand 3 m give
                 ' 2*2*(1+0.667)/2 + 5*2*(1+1.333)/2 = 3.33 + 11.67 = 15.
-                Typegevallen.Add(New TG5(New TGMOment(parent, Bresse.spafstand, (Size * DistanceVerdeeld() * (-Bresse.spafstand + Distance + DistanceVerdeeld() / 3)) / 2 + (anderePuntkracht.Size * DistanceVerdeeld() * (-Bresse.spafstand + Distance + DistanceVerdeeld() * 2 / 3)) / 2, inklemmingOnTheLeft), parent.objects.OfType(Of InklemmingBegin).First))
+                Typegevallen.Add(New TG5(New TGMoment(parent, Bresse.spafstand, (Size * DistanceVerdeeld() * (-Bresse.spafstand + Distance + DistanceVerdeeld() / 3)) / 2 + (anderePuntkracht.Size * DistanceVerdeeld() * (-Bresse.spafstand + Distance + DistanceVerdeeld() * 2 / 3)) / 2, inklemmingOnTheLeft), parent.objects.OfType(Of InklemmingBegin).First))
             End If
 
         End If

@@ -117,7 +117,7 @@ Public MustInherit Class SelectableObject
     Public Overridable Sub LeftMouseUp()
 
     End Sub
-    Public Overridable Sub RightmouseUp()
+    Public Overridable Sub RightMouseUp()
 
     End Sub
     Public Overridable Sub RightClick()

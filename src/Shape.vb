@@ -285,7 +285,7 @@ Public MustInherit Class Shape
     ''' </summary>
     Public Sub MoveBackWithinDrawingArea()
         Dim minx, miny, maxx, maxy As Integer
-        MoveChildBackWithinDrawingArea(minx, miny, maxx, maxy)
+        ExtendBounds(minx, miny, maxx, maxy)
         Dim dist As Double
         If minx < 0 Or miny < 0 Then
             dist = -Math.Min(minx, miny)
@@ -300,14 +300,14 @@ Public MustInherit Class Shape
     ''' Widens the given bounds to include this shape and all its descendants. Callers start from
     ''' zeros, so minx and miny never end above 0, and maxx and maxy never end below 0.
     ''' </summary>
-    Public Sub MoveChildBackWithinDrawingArea(ByRef minx As Integer, ByRef miny As Integer, ByRef maxx As Integer, ByRef maxy As Integer)
+    Public Sub ExtendBounds(ByRef minx As Integer, ByRef miny As Integer, ByRef maxx As Integer, ByRef maxy As Integer)
         minx = Math.Min(minx, Left)
         miny = Math.Min(miny, Top)
         maxx = Math.Max(maxx, Right)
         maxy = Math.Max(maxy, Bottom)
 
         For Each ch As Shape In children
-            ch.MoveChildBackWithinDrawingArea(minx, miny, maxx, maxy)
+            ch.ExtendBounds(minx, miny, maxx, maxy)
         Next
     End Sub
     Public Overridable Sub Stretch(ByRef prevx As Double, ByRef prevy As Double)
@@ -346,13 +346,13 @@ Public MustInherit Class Shape
     ''' Uses the same numbering as Mirror. Sides whose values differ by an even amount are opposite
     ''' or equal, so a side counts as parallel to itself.
     ''' </summary>
-    Public Function IsParalllel(ByRef side1 As Side, side2 As Side) As Boolean
+    Public Function IsParallel(ByRef side1 As Side, side2 As Side) As Boolean
         Dim diff As Integer = side1 - side2
         Return diff Mod 2 = 0
     End Function
     Public Sub CheckIfChildrenStillOnMe(ByRef movedDistance As Integer)
         For Each ch As Shape In children
-            If Not IsParalllel(ch.connection, selectedSide) Then
+            If Not IsParallel(ch.connection, selectedSide) Then
                 Select Case selectedSide
                     Case Side.up, Side.left
                         ' The offset of such a child is measured from my top or left edge. Moving

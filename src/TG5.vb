@@ -1,7 +1,7 @@
 Public Class TG5
     Inherits TG345
-    Public M As TGMOment
-    Public Sub New(_M As TGMOment, ByRef inkl As InklemmingBegin)
+    Public M As TGMoment
+    Public Sub New(_M As TGMoment, ByRef inkl As InklemmingBegin)
         MyBase.New(_M.parent, inkl)
         M = _M
         M.myline = myLine

@@ -32,7 +32,7 @@ Partial Class TraagheidsmomentForm
         Me.TabPage3 = New System.Windows.Forms.TabPage()
         Me.IxTable1 = New React__v04._00.IxTable()
         Me.TabPage4 = New System.Windows.Forms.TabPage()
-        Me.IyTable1 = New React__v04._00.IYTable()
+        Me.IyTable1 = New React__v04._00.IyTable()
         Me.dPanel.SuspendLayout()
         Me.TableTabs.SuspendLayout()
         Me.TabPage1.SuspendLayout()
@@ -204,5 +204,5 @@ Partial Class TraagheidsmomentForm
     Friend WithEvents GxTable1 As GxTable
     Friend WithEvents GyTable1 As GyTable
     Friend WithEvents IxTable1 As IxTable
-    Friend WithEvents IyTable1 As IYTable
+    Friend WithEvents IyTable1 As IyTable
 End Class

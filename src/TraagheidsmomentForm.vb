@@ -275,7 +275,7 @@ Public Class TraagheidsmomentForm
 
         ' The four values start at 0 and come back as the extent of the composition. Anything
         ' below 0 or above 1000 is pushed back inside the drawing area.
-        Shapes.First.MoveChildBackWithinDrawingArea(xx, yy, xxx, yyy)
+        Shapes.First.ExtendBounds(xx, yy, xxx, yyy)
 
         If xx < 0 Then Shapes.First.startpoint.X -= xx
         If yy < 0 Then Shapes.First.startpoint.Y -= yy
