@@ -270,7 +270,7 @@ Public MustInherit Class ConstructionObject
     End Sub
 
     Sub ShowTypegevallenIfNecessary()
-        Dim y As Integer = 30
+        Dim starty As Integer = 30
         If DataManager.BresseHasSolution And Reactiekrachten.checkBresse.Checked And Reactiekrachten.checkBresse.Visible Then
             If Not DataManager.bresseDPanel.Visible And Not IsNothing(DataManager.closestObject) And Not TypeOf Me Is Inklemming Then Bresse.ShowBressePanel(ParentConstr.DPanel)
             ' Redraws when flagged, or when a different object is selected; currentObj is set
@@ -280,11 +280,11 @@ Public MustInherit Class ConstructionObject
                 If Reactiekrachten.checkClapeyron.ForeColor = Color.Green And Reactiekrachten.checkClapeyron.Checked Then
                     DrawStringFixedSize(DataManager.bresseDPanel, "Methode van superpositie / Bresse (Methode van Clapeyron ook mogelijk, vink methode van Superpositie uit om die te zien)", New Rectangle(10, 0, DataManager.bresseDPanel.Width, 60), Color.Yellow)
                     ' The long heading takes 60 px, so drawing starts lower.
-                    y = 60
+                    starty = 60
                 Else
                     DrawStringFixedSize(DataManager.bresseDPanel, "Methode van superpositie / Bresse", New Rectangle(10, 0, 300, 20), Color.Yellow)
                 End If
-                DrawTypegevallen(y)
+                DrawTypegevallen(starty)
                 DataManager.bresseDPanel.currentObj = Me
             End If
         Else

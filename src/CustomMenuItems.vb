@@ -33,11 +33,11 @@ Partial Public Class AngleMenuItem
 End Class
 Public Class SizeMenuItem
     Inherits CustomToolstripMenuItem
-    Private Length As Double
+    Private newSize As Double
 
     Public Sub New(ByRef _size As Double, ByRef eenheid As String)
         MyBase.New(_size & eenheid)
-        Me.Length = _size
+        Me.newSize = _size
         AddHandler Click, AddressOf ChangeSize
     End Sub
 
@@ -45,16 +45,16 @@ Public Class SizeMenuItem
         ' Take a snapshot of the size and every child's distance before Resize changes them.
         ' Afterwards these fields still hold the values from before the resize.
         If TypeOf (DataManager.selectedobject) Is ConstructionPart Then
-            Dim T As ConstructionPart = DataManager.selectedobject
-            T.oldSize = T.Size
-            For Each o In T.objects
+            Dim part As ConstructionPart = DataManager.selectedobject
+            part.oldSize = part.Size
+            For Each o In part.objects
                 o.oldDistance = o.Distance
             Next
-            CType(DataManager.selectedobject, ConstructionPart).Resize(Me.Length)
-            CType(DataManager.selectedobject, ConstructionPart).SaveSizeChanges()
+            part.Resize(Me.newSize)
+            part.SaveSizeChanges()
         Else
-            DataManager.selectedobject.ParentConstr.DPanel.AddChange(New SizeChange(DataManager.selectedobject, DataManager.selectedobject.Size, Length))
-            DataManager.selectedobject.Size = Length
+            DataManager.selectedobject.ParentConstr.DPanel.AddChange(New SizeChange(DataManager.selectedobject, DataManager.selectedobject.Size, newSize))
+            DataManager.selectedobject.Size = newSize
         End If
         ' This runs for both branches and closes whichever change was recorded above.
         DataManager.selectedobject.ParentConstr.DPanel.EndChange()
@@ -225,11 +225,11 @@ End Class
 ''' </summary>
 Public Class BackGroundTextBox
     Inherits CustomRichTextbox
-    Private parentTB As FrontTextBox
+    Private frontTB As FrontTextBox
     Public Sub New(ByRef parentcontrol As TabPage)
         Visible = False
-        parentTB = New FrontTextBox
-        parentcontrol.Controls.Add(parentTB)
+        frontTB = New FrontTextBox
+        parentcontrol.Controls.Add(frontTB)
     End Sub
 
     Public Sub AddText(ByVal text As String, ByRef Color As Color, Optional ByRef title As Boolean = False)
@@ -279,23 +279,23 @@ Public Class BackGroundTextBox
     End Sub
     Public Sub Ready()
         ' Clear and Paste can change the zoom, so it is saved first and set again after pasting.
-        Dim savedzoomfactor As Double = parentTB.ZoomFactor
+        Dim savedzoomfactor As Double = frontTB.ZoomFactor
         SetSuperScripts()
         SelectAll()
         ' Copy overwrites whatever the user had on the system clipboard.
         Copy()
-        parentTB.Clear()
-        parentTB.ZoomFactor = savedzoomfactor
+        frontTB.Clear()
+        frontTB.ZoomFactor = savedzoomfactor
         ' Mono writes a character above 255 (σ, τ, ≤) as \' and its hex code, which it reads back
         ' as \'XX plus text; the \u form reads back right.
         Dim rtfText As String = Rtf
         For Each c In Text.Where(Function(ch) AscW(ch) > 255).Distinct()
             rtfText = rtfText.Replace("\'" & Hex(AscW(c)), "\u" & AscW(c) & "?")
         Next
-        parentTB.Rtf = rtfText
-        parentTB.Refresh()
-        parentTB.Select(1, 0)
-        parentTB.ZoomFactor = savedzoomfactor
+        frontTB.Rtf = rtfText
+        frontTB.Refresh()
+        frontTB.Select(1, 0)
+        frontTB.ZoomFactor = savedzoomfactor
         Reactiekrachten.CurrentConstr.DPanel.Focus()
         ' Clipboard.Clear throws ExternalException if another process holds the clipboard; that is
         ' ignored here.
@@ -305,10 +305,10 @@ Public Class BackGroundTextBox
         End Try
     End Sub
     Public Sub Hide()
-        parentTB.Visible = False
+        frontTB.Visible = False
     End Sub
     Public Sub Show()
-        parentTB.Visible = True
+        frontTB.Visible = True
     End Sub
 End Class
 Public Class FrontTextBox

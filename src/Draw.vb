@@ -15,16 +15,16 @@ Module Draw
 
 
     <Runtime.CompilerServices.Extension>
-    Public Sub DrawCircle(ByRef dpanel As Drawingpanel, ByRef color As Color, ByRef centerPoint As Point, ByRef straal As Integer, Optional ByRef thickness As Integer = 0)
+    Public Sub DrawCircle(ByRef dpanel As Drawingpanel, ByRef color As Color, ByRef centerPoint As Point, ByRef diameter As Integer, Optional ByRef thickness As Integer = 0)
         If thickness = 0 Then
-            ' straal is used as the diameter. Centre (100,50) with straal 20 gives the box (90,40)
-            ' of 20 by 20. A thickness of 0 fills the shape, and any other value outlines it.
+            ' Centre (100,50) with diameter 20 gives the box (90,40) of 20 by 20. A thickness of 0
+            ' fills the shape, and any other value outlines it.
             Using b As New SolidBrush(color)
-                dpanel.dgraphics.FillEllipse(b, New RectangleF(centerPoint.X - straal / 2, centerPoint.Y - straal / 2, straal, straal))
+                dpanel.dgraphics.FillEllipse(b, New RectangleF(centerPoint.X - diameter / 2, centerPoint.Y - diameter / 2, diameter, diameter))
             End Using
         Else
             Using p As New Pen(color, thickness)
-                dpanel.dgraphics.DrawEllipse(p, New RectangleF(centerPoint.X - straal / 2, centerPoint.Y - straal / 2, straal, straal))
+                dpanel.dgraphics.DrawEllipse(p, New RectangleF(centerPoint.X - diameter / 2, centerPoint.Y - diameter / 2, diameter, diameter))
             End Using
         End If
     End Sub

@@ -21,7 +21,7 @@ Public Class Eigengewicht
         End If
     End Function
 
-    Public Overrides Sub Paste(ByRef parent As ConstructionPart)
-        parent.AddEigengewicht(DataManager.copiedobject)
+    Public Overrides Sub Paste(ByRef target As ConstructionPart)
+        target.AddEigengewicht(DataManager.copiedobject)
     End Sub
 End Class

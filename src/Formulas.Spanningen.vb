@@ -295,7 +295,7 @@ Partial Public Class Formulas
     ''' </summary>
     Public Sub CalculateTensions()
         ' The maxima are read by position: 0 is N in kN, 1 is V in kN and 2 is M in kNm.
-        Dim U() As Double = NTMConstr.maxima
+        Dim maxima() As Double = NTMConstr.maxima
         RTBTensionCalculations.Clear()
         ' With invalid beam data nothing is calculated: the error shows on the calculation tabs,
         ' and the chosen tab stays, so the data can be mended. The boxes are read themselves:
@@ -308,102 +308,102 @@ Partial Public Class Formulas
                     If ProfielRadio.Checked Then
                         ' If ComboBox1 has no selection, SelectedIndex is -1 and this lookup
                         ' throws.
-                        RTBTensionCalculations.AddText("BEREKENING SPANNINGEN IN PROFIEL " & CStr(ComboBox1.Items(ComboBox1.SelectedIndex)) & " MET N=" & CStr(R3(U(0))) & "kN, V=" & CStr(R3(U(1))) & "kN, M=" & CStr(R3(U(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
-                        N(U(0), True, False)
-                        Vprofile(U(1), False)
-                        MProfile(U(2), False)
+                        RTBTensionCalculations.AddText("BEREKENING SPANNINGEN IN PROFIEL " & CStr(ComboBox1.Items(ComboBox1.SelectedIndex)) & " MET N=" & CStr(R3(maxima(0))) & "kN, V=" & CStr(R3(maxima(1))) & "kN, M=" & CStr(R3(maxima(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
+                        N(maxima(0), True, False)
+                        Vprofile(maxima(1), False)
+                        MProfile(maxima(2), False)
                     Else
-                        RTBTensionCalculations.AddText("BEREKENING SPANNINGEN IN RECHTHOEKIGE BALK MET N=" & CStr(R3(U(0))) & "kN, V=" & CStr(R3(U(1))) & "kN, M=" & CStr(R3(U(2))) & "kNm, b=" & TBasis.Text & "cm, h=" & THoogte.Text & "cm" & ControlChars.CrLf, Color.Pink, True)
-                        N(U(0), False, False)
-                        VRectangle(U(1), False)
-                        MRectangle(U(2), False)
+                        RTBTensionCalculations.AddText("BEREKENING SPANNINGEN IN RECHTHOEKIGE BALK MET N=" & CStr(R3(maxima(0))) & "kN, V=" & CStr(R3(maxima(1))) & "kN, M=" & CStr(R3(maxima(2))) & "kNm, b=" & TBasis.Text & "cm, h=" & THoogte.Text & "cm" & ControlChars.CrLf, Color.Pink, True)
+                        N(maxima(0), False, False)
+                        VRectangle(maxima(1), False)
+                        MRectangle(maxima(2), False)
                     End If
                 ElseIf TabControl2.SelectedIndex = 2 Then
                     If ProfielRadio.Checked Then
-                        RTBTensionCalculations.AddText("BEREKENING NORMAALSPANNING IN PROFIEL " & CStr(ComboBox1.Items(ComboBox1.SelectedIndex)) & " MET N= " & CStr(R3(U(0))) & "kN" & ControlChars.CrLf, Color.Pink, True)
-                        N(U(0), True, True)
+                        RTBTensionCalculations.AddText("BEREKENING NORMAALSPANNING IN PROFIEL " & CStr(ComboBox1.Items(ComboBox1.SelectedIndex)) & " MET N= " & CStr(R3(maxima(0))) & "kN" & ControlChars.CrLf, Color.Pink, True)
+                        N(maxima(0), True, True)
                     Else
-                        RTBTensionCalculations.AddText("BEREKENING NORMAALSPANNING IN RECHTHOEKIGE BALK MET N= " & CStr(R3(U(0))) & "kN, b=" & TBasis.Text & "cm, h=" & THoogte.Text & "cm" & ControlChars.CrLf, Color.Pink, True)
-                        N(U(0), False, True)
+                        RTBTensionCalculations.AddText("BEREKENING NORMAALSPANNING IN RECHTHOEKIGE BALK MET N= " & CStr(R3(maxima(0))) & "kN, b=" & TBasis.Text & "cm, h=" & THoogte.Text & "cm" & ControlChars.CrLf, Color.Pink, True)
+                        N(maxima(0), False, True)
                     End If
                 ElseIf TabControl2.SelectedIndex = 3 Then
                     If ProfielRadio.Checked Then
-                        RTBTensionCalculations.AddText("BEREKENING SCHUIFSPANNING IN PROFIEL " & CStr(ComboBox1.Items(ComboBox1.SelectedIndex)) & " MET V= " & CStr(R3(U(1))) & "kN" & ControlChars.CrLf, Color.Pink, True)
-                        Vprofile(U(1), True)
+                        RTBTensionCalculations.AddText("BEREKENING SCHUIFSPANNING IN PROFIEL " & CStr(ComboBox1.Items(ComboBox1.SelectedIndex)) & " MET V= " & CStr(R3(maxima(1))) & "kN" & ControlChars.CrLf, Color.Pink, True)
+                        Vprofile(maxima(1), True)
                     Else
-                        RTBTensionCalculations.AddText("BEREKENING SCHUIFSPANNING IN RECHTHOEKIGE BALK MET V= " & CStr(R3(U(1))) & "kN, b=" & TBasis.Text & "cm, h=" & THoogte.Text & "cm" & ControlChars.CrLf, Color.Pink, True)
-                        VRectangle(U(1), True)
+                        RTBTensionCalculations.AddText("BEREKENING SCHUIFSPANNING IN RECHTHOEKIGE BALK MET V= " & CStr(R3(maxima(1))) & "kN, b=" & TBasis.Text & "cm, h=" & THoogte.Text & "cm" & ControlChars.CrLf, Color.Pink, True)
+                        VRectangle(maxima(1), True)
                     End If
                 ElseIf TabControl2.SelectedIndex = 4 Then
                     If ProfielRadio.Checked Then
-                        RTBTensionCalculations.AddText("BEREKENING BUIGSPANNING IN PROFIEL " & CStr(ComboBox1.Items(ComboBox1.SelectedIndex)) & " MET  M= " & CStr(R3(U(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
-                        MProfile(U(2), True)
+                        RTBTensionCalculations.AddText("BEREKENING BUIGSPANNING IN PROFIEL " & CStr(ComboBox1.Items(ComboBox1.SelectedIndex)) & " MET  M= " & CStr(R3(maxima(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
+                        MProfile(maxima(2), True)
                     Else
-                        RTBTensionCalculations.AddText("BEREKENING BUIGSPANNING IN RECHTHOEKIGE BALK MET M= " & CStr(R3(U(2))) & "kNm, b=" & TBasis.Text & "cm, h=" & THoogte.Text & "cm" & ControlChars.CrLf, Color.Pink, True)
-                        MRectangle(U(2), True)
+                        RTBTensionCalculations.AddText("BEREKENING BUIGSPANNING IN RECHTHOEKIGE BALK MET M= " & CStr(R3(maxima(2))) & "kNm, b=" & TBasis.Text & "cm, h=" & THoogte.Text & "cm" & ControlChars.CrLf, Color.Pink, True)
+                        MRectangle(maxima(2), True)
                     End If
                 End If
             ElseIf Radiodims.Checked Then
                 If TabControl2.SelectedIndex = 1 Then
                     If ProfielRadio.Checked Then
-                        RTBTensionCalculations.AddText("BEREKENING MINIMUM HEA-PROFIEL MET N=" & CStr(R3(U(0))) & "kN, V=" & CStr(R3(U(1))) & "kN, M=" & CStr(R3(U(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
+                        RTBTensionCalculations.AddText("BEREKENING MINIMUM HEA-PROFIEL MET N=" & CStr(R3(maxima(0))) & "kN, V=" & CStr(R3(maxima(1))) & "kN, M=" & CStr(R3(maxima(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
                         ' In the combined tab, N, V and M are each worked out separately without
                         ' detail, one after the other.
-                        minN(U(0), False, False, False)
-                        minVprofiel(U(1), False)
-                        minMprofiel(U(2), False)
+                        minN(maxima(0), False, False, False)
+                        minVprofiel(maxima(1), False)
+                        minMprofiel(maxima(2), False)
                     Else
                         If Radiobreedte.Checked Then
-                            RTBTensionCalculations.AddText("BEREKENING MINIMUM BREEDTE IN RECHTHOEKIGE BALK MET EEN HOOGTE VAN " & THoogte.Text & "cm EN N=" & CStr(R3(U(0))) & "kN, V=" & CStr(R3(U(1))) & "kN, M=" & CStr(R3(U(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
+                            RTBTensionCalculations.AddText("BEREKENING MINIMUM BREEDTE IN RECHTHOEKIGE BALK MET EEN HOOGTE VAN " & THoogte.Text & "cm EN N=" & CStr(R3(maxima(0))) & "kN, V=" & CStr(R3(maxima(1))) & "kN, M=" & CStr(R3(maxima(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
                             ' The breedte and hoogte arguments follow Radiobreedte, so exactly one
                             ' of them is True for a rectangular beam.
-                            minN(U(0), True, False, False)
-                            minVbalk(U(1), False, False)
-                            minMbalk(U(2), False, False)
+                            minN(maxima(0), True, False, False)
+                            minVbalk(maxima(1), False, False)
+                            minMbalk(maxima(2), False, False)
                         Else
-                            RTBTensionCalculations.AddText("BEREKENING MINIMUM HOOGTE IN RECHTHOEKIGE BALK MET EEN BREEDTE VAN " & TBasis.Text & "cm EN N=" & CStr(R3(U(0))) & "kN, V=" & CStr(R3(U(1))) & "kN, M=" & CStr(R3(U(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
-                            minN(U(0), False, True, False)
-                            minVbalk(U(1), True, False)
-                            minMbalk(U(2), True, False)
+                            RTBTensionCalculations.AddText("BEREKENING MINIMUM HOOGTE IN RECHTHOEKIGE BALK MET EEN BREEDTE VAN " & TBasis.Text & "cm EN N=" & CStr(R3(maxima(0))) & "kN, V=" & CStr(R3(maxima(1))) & "kN, M=" & CStr(R3(maxima(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
+                            minN(maxima(0), False, True, False)
+                            minVbalk(maxima(1), True, False)
+                            minMbalk(maxima(2), True, False)
                         End If
                     End If
                 ElseIf TabControl2.SelectedIndex = 2 Then
                     If ProfielRadio.Checked Then
-                        RTBTensionCalculations.AddText("BEREKENING MINIMUM HEA-PROFIEL MET N= " & CStr(R3(U(0))) & "kN" & ControlChars.CrLf, Color.Pink, True)
-                        minN(U(0), False, False, True)
+                        RTBTensionCalculations.AddText("BEREKENING MINIMUM HEA-PROFIEL MET N= " & CStr(R3(maxima(0))) & "kN" & ControlChars.CrLf, Color.Pink, True)
+                        minN(maxima(0), False, False, True)
                     Else
                         If Radiobreedte.Checked Then
-                            RTBTensionCalculations.AddText("BEREKENING MINIMUM BREEDTE IN RECHTHOEKIGE BALK MET EEN HOOGTE VAN " & THoogte.Text & "cm EN N= " & CStr(R3(U(0))) & "kN" & ControlChars.CrLf, Color.Pink, True)
-                            minN(U(0), True, False, True)
+                            RTBTensionCalculations.AddText("BEREKENING MINIMUM BREEDTE IN RECHTHOEKIGE BALK MET EEN HOOGTE VAN " & THoogte.Text & "cm EN N= " & CStr(R3(maxima(0))) & "kN" & ControlChars.CrLf, Color.Pink, True)
+                            minN(maxima(0), True, False, True)
                         Else
-                            RTBTensionCalculations.AddText("BEREKENING MINIMUM HOOGTE IN RECHTHOEKIGE BALK MET EEN BREEDTE VAN " & TBasis.Text & "cm EN N= " & CStr(R3(U(0))) & "kN" & ControlChars.CrLf, Color.Pink, True)
-                            minN(U(0), False, True, True)
+                            RTBTensionCalculations.AddText("BEREKENING MINIMUM HOOGTE IN RECHTHOEKIGE BALK MET EEN BREEDTE VAN " & TBasis.Text & "cm EN N= " & CStr(R3(maxima(0))) & "kN" & ControlChars.CrLf, Color.Pink, True)
+                            minN(maxima(0), False, True, True)
                         End If
                     End If
                 ElseIf TabControl2.SelectedIndex = 3 Then
                     If ProfielRadio.Checked Then
-                        RTBTensionCalculations.AddText("BEREKENING MINIMUM HEA-PROFIEL MET V= " & CStr(R3(U(1))) & "kN" & ControlChars.CrLf, Color.Pink, True)
-                        minVprofiel(U(1), True)
+                        RTBTensionCalculations.AddText("BEREKENING MINIMUM HEA-PROFIEL MET V= " & CStr(R3(maxima(1))) & "kN" & ControlChars.CrLf, Color.Pink, True)
+                        minVprofiel(maxima(1), True)
                     Else
                         If Radiobreedte.Checked Then
-                            RTBTensionCalculations.AddText("BEREKENING MINIMUM BREEDTE IN RECHTHOEKIGE BALK MET EEN HOOGTE VAN " & THoogte.Text & "cm EN V= " & CStr(R3(U(1))) & "kN" & ControlChars.CrLf, Color.Pink, True)
-                            minVbalk(U(1), False, True)
+                            RTBTensionCalculations.AddText("BEREKENING MINIMUM BREEDTE IN RECHTHOEKIGE BALK MET EEN HOOGTE VAN " & THoogte.Text & "cm EN V= " & CStr(R3(maxima(1))) & "kN" & ControlChars.CrLf, Color.Pink, True)
+                            minVbalk(maxima(1), False, True)
                         Else
-                            RTBTensionCalculations.AddText("BEREKENING MINIMUM HOOGTE IN RECHTHOEKIGE BALK MET EEN BREEDTE VAN " & TBasis.Text & "cm EN V= " & CStr(R3(U(1))) & "kN" & ControlChars.CrLf, Color.Pink, True)
-                            minVbalk(U(1), True, True)
+                            RTBTensionCalculations.AddText("BEREKENING MINIMUM HOOGTE IN RECHTHOEKIGE BALK MET EEN BREEDTE VAN " & TBasis.Text & "cm EN V= " & CStr(R3(maxima(1))) & "kN" & ControlChars.CrLf, Color.Pink, True)
+                            minVbalk(maxima(1), True, True)
                         End If
                     End If
                 ElseIf TabControl2.SelectedIndex = 4 Then
                     If ProfielRadio.Checked Then
-                        RTBTensionCalculations.AddText("BEREKENING MINIMUM HEA-PROFIEL MET M = " & CStr(R3(U(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
-                        minMprofiel(U(2), True)
+                        RTBTensionCalculations.AddText("BEREKENING MINIMUM HEA-PROFIEL MET M = " & CStr(R3(maxima(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
+                        minMprofiel(maxima(2), True)
                     Else
                         If Radiobreedte.Checked Then
-                            RTBTensionCalculations.AddText("BEREKENING MINIMUM BREEDTE IN RECHTHOEKIGE BALK MET EEN HOOGTE VAN " & THoogte.Text & "cm EN M= " & CStr(R3(U(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
-                            minMbalk(U(2), False, True)
+                            RTBTensionCalculations.AddText("BEREKENING MINIMUM BREEDTE IN RECHTHOEKIGE BALK MET EEN HOOGTE VAN " & THoogte.Text & "cm EN M= " & CStr(R3(maxima(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
+                            minMbalk(maxima(2), False, True)
                         Else
-                            RTBTensionCalculations.AddText("BEREKENING MINIMUM HOOGTE IN RECHTHOEKIGE BALK MET EEN BREEDTE VAN " & TBasis.Text & "cm EN M= " & CStr(R3(U(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
-                            minMbalk(U(2), True, True)
+                            RTBTensionCalculations.AddText("BEREKENING MINIMUM HOOGTE IN RECHTHOEKIGE BALK MET EEN BREEDTE VAN " & TBasis.Text & "cm EN M= " & CStr(R3(maxima(2))) & "kNm" & ControlChars.CrLf, Color.Pink, True)
+                            minMbalk(maxima(2), True, True)
                         End If
                     End If
                 End If
@@ -454,7 +454,7 @@ Partial Public Class Formulas
         Update1()
     End Sub
     Sub Update1()
-        Dim N As Integer = ComboBox1.SelectedIndex
+        Dim index As Integer = ComboBox1.SelectedIndex
         ' Locked boxes show a table profile, whose values are not the user's to save.
         Dim ownValues As Boolean = TA.Enabled
         ' The boxes are enabled first so that index 0 always leaves them editable, whatever the
@@ -465,7 +465,7 @@ Partial Public Class Formulas
         LinkLabel1.Visible = True
         ' SelectedIndex is -1 when nothing is selected, so that case takes the restore branch just
         ' like index 0.
-        If N > 0 Then
+        If index > 0 Then
             ' Saves what the user's boxes hold before ShowprofileData fills them, so that choosing
             ' index 0 later can put those values back. A box that holds no number is saved as 0.
             If ownValues Then
@@ -479,7 +479,7 @@ Partial Public Class Formulas
                 Double.TryParse(TCZ.Text, specialcz)
             End If
             GroupBox5.Visible = False
-            ShowprofileData(N)
+            ShowprofileData(index)
             ' Disabling happens after ShowprofileData so that the table values are already in
             ' place when the boxes are locked.
             TA.Enabled = False
@@ -512,15 +512,15 @@ Partial Public Class Formulas
     ''' values stay in the boxes after switching back to index 0.
     ''' </summary>
     Sub Update2()
-        Dim N As Integer = ComboBox2.SelectedIndex
+        Dim index As Integer = ComboBox2.SelectedIndex
         ' The boxes are enabled first so that index 0, or no selection, always leaves them
         ' editable.
         TG.Enabled = True
         TE.Enabled = True
         TSigma.Enabled = True
         TTau.Enabled = True
-        If N > 0 Then
-            ShowMaterial(N)
+        If index > 0 Then
+            ShowMaterial(index)
             TG.Enabled = False
             TE.Enabled = False
             TSigma.Enabled = False

@@ -54,7 +54,7 @@ Public Class Loodrecht
         End If
     End Function
 
-    Public Overrides Sub Paste(ByRef parent As ConstructionPart)
-        parent.AddLoodrecht(DataManager.copiedobject)
+    Public Overrides Sub Paste(ByRef target As ConstructionPart)
+        target.AddLoodrecht(DataManager.copiedobject)
     End Sub
 End Class

@@ -62,7 +62,7 @@ Public Class Mobiel
         End If
     End Function
 
-    Public Overrides Sub Paste(ByRef parent As ConstructionPart)
-        parent.AddMobiel(DataManager.copiedobject)
+    Public Overrides Sub Paste(ByRef target As ConstructionPart)
+        target.AddMobiel(DataManager.copiedobject)
     End Sub
 End Class

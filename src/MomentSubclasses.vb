@@ -91,28 +91,28 @@ Public Class ClapMoment
 
         Dim basePoint As Point
         basePoint = New Point(X(), starty)
-        Const BordenStraal As Integer = 100
+        Const BoogDiameter As Integer = 100
         Dim p As New Pen(Color.Pink)
         Select Case index
             Case 0
                 React__v04._00.Draw.DrawstringVarSize(clapeyronDPanel, text, MovePoint(basePoint, -150, 0), True, False, Color.Pink)
-                ' The rectangle starts Losseruimte left of X and is BordenStraal wide, so at unit
+                ' The rectangle starts Losseruimte left of X and is BoogDiameter wide, so at unit
                 ' scale its centre is X+30. The 150 to 210 degree arc then passes 20 left of the
                 ' support.
-                clapeyronDPanel.dgraphics.DrawArc(p, New Rectangle(X() - Scale(Losseruimte), starty - Scale(BordenStraal / 2), Scale(BordenStraal), Scale(BordenStraal)), 150, 60)
+                clapeyronDPanel.dgraphics.DrawArc(p, New Rectangle(X() - Scale(Losseruimte), starty - Scale(BoogDiameter / 2), Scale(BoogDiameter), Scale(BoogDiameter)), 150, 60)
                 basePoint = GetPointAtDistanceAndAngleFromPoint(basePoint, ToRAD(100), Scale(35))
                 React__v04._00.Draw.DrawTriangle(clapeyronDPanel, basePoint, ToRAD(-125), Color.Pink, ParentConstr.DPanel.ArrowHeadSize * 2 / 3)
             Case 1
                 React__v04._00.Draw.DrawstringVarSize(clapeyronDPanel, text, MovePoint(basePoint, -40, 0), True, False, Color.Pink)
-                clapeyronDPanel.dgraphics.DrawArc(p, New Rectangle(X() - Scale(Losseruimte), starty - Scale(BordenStraal / 2), Scale(BordenStraal), Scale(BordenStraal)), 150, 60)
+                clapeyronDPanel.dgraphics.DrawArc(p, New Rectangle(X() - Scale(Losseruimte), starty - Scale(BoogDiameter / 2), Scale(BoogDiameter), Scale(BoogDiameter)), 150, 60)
                 React__v04._00.Draw.DrawTriangle(clapeyronDPanel, GetPointAtDistanceAndAngleFromPoint(basePoint, ToRAD(100), Scale(35)), ToRAD(-125), Color.Pink, ParentConstr.DPanel.ArrowHeadSize * 2 / 3)
                 ' Mirror of the left arc: the rectangle ends Losseruimte right of X, so the 330 to
                 ' 30 degree arc passes 20 right of the support.
-                clapeyronDPanel.dgraphics.DrawArc(p, New Rectangle(X() + Scale(-BordenStraal + Losseruimte), starty - Scale(BordenStraal / 2), Scale(BordenStraal), Scale(BordenStraal)), 330, 60)
+                clapeyronDPanel.dgraphics.DrawArc(p, New Rectangle(X() + Scale(-BoogDiameter + Losseruimte), starty - Scale(BoogDiameter / 2), Scale(BoogDiameter), Scale(BoogDiameter)), 330, 60)
                 React__v04._00.Draw.DrawTriangle(clapeyronDPanel, GetPointAtDistanceAndAngleFromPoint(basePoint, ToRAD(80), Scale(35)), ToRAD(305), Color.Pink, ParentConstr.DPanel.ArrowHeadSize * 2 / 3)
             Case 2
                 React__v04._00.Draw.DrawstringVarSize(clapeyronDPanel, text, MovePoint(basePoint, 0, 0), True, False, Color.Pink)
-                clapeyronDPanel.dgraphics.DrawArc(p, New Rectangle(X() + Scale(-BordenStraal + Losseruimte), starty - Scale(BordenStraal / 2), Scale(BordenStraal), Scale(BordenStraal)), 330, 60)
+                clapeyronDPanel.dgraphics.DrawArc(p, New Rectangle(X() + Scale(-BoogDiameter + Losseruimte), starty - Scale(BoogDiameter / 2), Scale(BoogDiameter), Scale(BoogDiameter)), 330, 60)
                 React__v04._00.Draw.DrawTriangle(clapeyronDPanel, GetPointAtDistanceAndAngleFromPoint(basePoint, ToRAD(80), Scale(35)), ToRAD(305), Color.Pink, ParentConstr.DPanel.ArrowHeadSize * 2 / 3)
         End Select
         p.Dispose()

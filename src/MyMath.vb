@@ -188,15 +188,15 @@ Module MyMath
     End Function
     Function TryToSolveMatrix() As Boolean
         Dim oldvalue As Double
-        Dim rowCount As Integer = matrix.Count - 1
-        Dim colCount As Integer = matrix(0).Count - 1
+        Dim lastRow As Integer = matrix.Count - 1
+        Dim lastCol As Integer = matrix(0).Count - 1
         ' Forward elimination. A zero pivot is swapped with the first row below whose entry in
         ' that column exceeds 1e-11.
-        For column = 0 To rowCount - 1
+        For column = 0 To lastRow - 1
             If matrix(column)(column) = 0 Then
-                For row = column + 1 To rowCount
+                For row = column + 1 To lastRow
                     If Math.Abs(matrix(row)(column)) > 0.00000000001 Then
-                        For col = 0 To colCount
+                        For col = 0 To lastCol
                             oldvalue = matrix(column)(col)
                             matrix(column)(col) = (matrix(row)(col))
                             matrix(row)(col) = oldvalue
@@ -206,10 +206,10 @@ Module MyMath
                 Next
             End If
             If Math.Abs(matrix(column)(column)) > 0.00000000001 Then
-                For row = column + 1 To rowCount
+                For row = column + 1 To lastRow
                     ' Columns run right to left, so matrix(row)(column), the factor for the other
                     ' columns, stays unchanged until it is set to 0 last.
-                    For col = colCount To column Step -1
+                    For col = lastCol To column Step -1
                         If col = column Then
                             matrix(row)(col) = 0
                         Else
@@ -223,18 +223,18 @@ Module MyMath
             End If
         Next
         ' Back-substitution writes each solution into the last column in place. It expects one row
-        ' per unknown, so colCount = rowCount + 1.
-        For row = rowCount To 0 Step -1
-            oldvalue = matrix(row)(colCount)
-            For col = row + 1 To rowCount
-                oldvalue -= matrix(row)(col) * matrix(col)(colCount)
+        ' per unknown, so lastCol = lastRow + 1.
+        For row = lastRow To 0 Step -1
+            oldvalue = matrix(row)(lastCol)
+            For col = row + 1 To lastRow
+                oldvalue -= matrix(row)(col) * matrix(col)(lastCol)
             Next
             ' The last pivot is not checked during elimination, so it is tested here.
             If matrix(row)(row) = 0 Then
                 DebugForm.PrintMatrix(True)
                 Return False
             Else
-                matrix(row)(colCount) = oldvalue / matrix(row)(row)
+                matrix(row)(lastCol) = oldvalue / matrix(row)(row)
             End If
         Next
         Return True

@@ -442,9 +442,9 @@ Public Class NTM
     Public Function CalculateC12() As Boolean
 
         ExpandMatrixWithC1C2()
-        ' The C1 column sits after the first three columns and one column per internal hinge.
-        Dim column_c1 As Integer = 3 + scharnierCount
-        Dim column_c2 As Integer
+        ' The C1/C2 rows start after the three equilibrium rows and one row per internal hinge.
+        Dim firstC1C2Row As Integer = 3 + scharnierCount
+        Dim unknownColumn As Integer
 
         Parts.First.fields.Clear()
         Parts.First.fields.Add(New Field(0))
@@ -465,7 +465,7 @@ Public Class NTM
             ElseIf r.Distance <> Parts.First.Size Then
                 r.AddToField(Parts.First.fields.Last)
             End If
-            r.AddToC1C2Matrix(column_c1, column_c2, UnknownCount, scharnierCount)
+            r.AddToC1C2Matrix(firstC1C2Row, unknownColumn, UnknownCount, scharnierCount)
 
         Next
         ' With a fixed start, the last row keeps only columns UnknownCount and UnknownCount+1 and
@@ -799,7 +799,7 @@ Public Class NTM
                     CType(Parts.Last.objects.Last, Steunpunt).Angle = properties(1)
 
                 Case "b"
-                    Parts.Last.addinklemmingbegin()
+                    Parts.Last.Addinklemmingbegin()
                 Case "e"
                     Parts.Last.AddInklemmingEind()
                 Case "i"

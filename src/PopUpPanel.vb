@@ -85,8 +85,8 @@ Public Class PopUpPanel
     Public Overridable Sub ShowPanel(ByRef dpanel As ConstructionPanel)
         ' Parts.First throws when the construction has no parts. The top stays at least 40 px
         ' below the start of the first part and 40 px below the pointer.
-        Dim minheigth As Integer = dpanel.parentConstr.Parts.First.myline.Y1 + 40
-        Me.Top = Math.Max(Mouse.Y + 40, minheigth)
+        Dim minHeight As Integer = dpanel.parentConstr.Parts.First.myline.Y1 + 40
+        Me.Top = Math.Max(Mouse.Y + 40, minHeight)
         Me.Visible = True
     End Sub
 

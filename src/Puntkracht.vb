@@ -314,10 +314,10 @@ Public Class Puntkracht
         f.Vx(0) += MyMath.TComp(Size, part.myline.AngleRAD, AngleRAD)
         f.Mx += myArrow.Moment(xDistanceToPoint(part.myline.x), yDistanceToPoint(part.myline.y))
     End Sub
-    Overrides Sub Paste(ByRef parent As ConstructionPart)
+    Overrides Sub Paste(ByRef target As ConstructionPart)
         ' Angle and size come from the copied force; the position comes from the target line, not
         ' the copied distance.
-        parent.AddPuntkracht(parent.Line.DistanceOnLine(False), copiedobject.Angle, copiedobject.Size)
+        target.AddPuntkracht(target.Line.DistanceOnLine(False), copiedobject.Angle, copiedobject.Size)
     End Sub
 
 End Class

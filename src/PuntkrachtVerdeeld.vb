@@ -438,8 +438,8 @@ Public MustInherit Class PuntkrachtVerdeeld
     ''' </summary>
     Private Sub AppendToScharnierEquationPartial(ByRef scharnier As Object, ByRef volgnr As Object)
 
-        Dim a As Puntkracht = anderePuntkracht
-        Dim b As Resultante = R
+        Dim savedPartner As PuntkrachtVerdeeld = anderePuntkracht
+        Dim savedR As Resultante = R
 
         TemporaryMoveForce(scharnier)
 
@@ -448,8 +448,8 @@ Public MustInherit Class PuntkrachtVerdeeld
         ' This computes the temporary partner's resultant first and then calls the base version
         ' directly, skipping this class's hinge branching.
         anderePuntkracht.MyBaseAppendToScharnierEquation(scharnier, volgnr)
-        anderePuntkracht = a
-        R = b
+        anderePuntkracht = savedPartner
+        R = savedR
         GetResultante()
     End Sub
     Public Overrides Sub AddToBresseEquationTG12()

@@ -346,7 +346,7 @@ Partial Public Class Reactiekrachten
     End Sub
 
 #End Region
-#Region "BericbtUI"
+#Region "BerichtUI"
     ''' <summary>
     ''' Passing False changes nothing, so the colours and tooltips stay as the last call left them.
     ''' </summary>
@@ -418,8 +418,8 @@ Partial Public Class Reactiekrachten
     ''' <summary>
     ''' Passing False leaves everything unchanged.
     ''' </summary>
-    Public Sub SetUnstable(ByRef isUnStable As Boolean)
-        If isUnStable Then
+    Public Sub SetUnstable(ByRef isUnstable As Boolean)
+        If isUnstable Then
             CheckTooltip.SetToolTip(checkBresse, "De constructie heeft te weinig steunpunten")
             CheckTooltip.SetToolTip(checkClapeyron, "De constructie heeft te weinig steunpunten")
             If NTMConstr.scharnierCount > 0 Then

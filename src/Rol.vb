@@ -64,15 +64,15 @@ Public Class Rol
         ElseIf orderNumber = 2 Then
             ' The array holds three supports, indices 0 to 2, filled in the order they appear in
             ' parent.objects.
-            Dim temp(2) As Steunpunt
+            Dim steunpunten(2) As Steunpunt
             Dim j As Integer
             For i = 0 To parent.objects.Count - 1
                 If TypeOf parent.objects.Item(i) Is Steunpunt Then
-                    temp(j) = parent.objects(i)
+                    steunpunten(j) = parent.objects(i)
                     j += 1
                 End If
             Next i
-            tg = New TG1(temp)
+            tg = New TG1(steunpunten)
         End If
         MyBase.DrawTypegevallen(starty)
         ' tg stays Nothing when neither case applies, and then only the base drawing is done.
@@ -90,11 +90,11 @@ Public Class Rol
 
 #Region "berekenen"
 
-    Public Overrides Sub Paste(ByRef parent As ConstructionPart)
-        parent.AddRolOplegging(parent.Line.DistanceOnLine(False), 0)
+    Public Overrides Sub Paste(ByRef target As ConstructionPart)
+        target.AddRolOplegging(target.Line.DistanceOnLine(False), 0)
         ' objects.Last is taken to be the support just added, so this copies the angle onto the
         ' pasted roller.
-        parent.objects.Last.Angle = Angle
+        target.objects.Last.Angle = Angle
     End Sub
 
 #End Region

@@ -229,9 +229,9 @@ Public Class Scharnier
 
 #End Region
 
-    Public Overrides Sub Paste(ByRef parent As ConstructionPart)
-        parent.AddScharnieroplegging(parent.Line.DistanceOnLine(False), 0)
-        parent.objects.Last.Angle = Angle
+    Public Overrides Sub Paste(ByRef target As ConstructionPart)
+        target.AddScharnieroplegging(target.Line.DistanceOnLine(False), 0)
+        target.objects.Last.Angle = Angle
     End Sub
 End Class
 

@@ -167,10 +167,9 @@ Public Class ScharnierPunt
     Overrides Sub AddToScharnierMatrix(ByRef scharnier As ScharnierPunt)
 
     End Sub
-    Overrides Sub Paste(ByRef parent As ConstructionPart)
-        ' The argument hides this object's own parent, so the copy goes onto the part it is pasted
-        ' to.
-        parent.AddScharnierPunt(parent.Line.DistanceOnLine(False))
+    Overrides Sub Paste(ByRef target As ConstructionPart)
+        ' The copy goes onto the target part, not onto this object's own parent.
+        target.AddScharnierPunt(target.Line.DistanceOnLine(False))
     End Sub
     Function MatrixLine() As Integer
         Return 2 + orderNumber

@@ -76,13 +76,13 @@ Public MustInherit Class SelectableLine
         End If
 
         If pixelFormat Then
-            Dim theta As Double = Math.Abs(Math.Cos(angleBegin))
-            Return theta * DistanceBetweenPoints(X1, Y1, Mouse.X, Mouse.Y)
+            Dim cosFactor As Double = Math.Abs(Math.Cos(angleBegin))
+            Return cosFactor * DistanceBetweenPoints(X1, Y1, Mouse.X, Mouse.Y)
         Else
-            Dim theta As Double = Math.Abs(Math.Cos(angleBegin))
+            Dim cosFactor As Double = Math.Abs(Math.Cos(angleBegin))
             ' Dividing by ScaleConstr(1), the pixels per unit, converts pixels back to
             ' construction units.
-            Return theta * DistanceBetweenPoints(X1, Y1, Mouse.X, Mouse.Y) / DataManager.NTMConstr.DPanel.ScaleConstr(1)
+            Return cosFactor * DistanceBetweenPoints(X1, Y1, Mouse.X, Mouse.Y) / DataManager.NTMConstr.DPanel.ScaleConstr(1)
         End If
     End Function
 
@@ -126,22 +126,22 @@ Public MustInherit Class SelectableLine
     Public Function GetAngleRADFromBeginOfLineToPoint(ByRef px As Integer, ByRef py As Integer) As Double
         ' Atan2 returns values in (-PI, PI]. After shifting into [0, 2PI) and subtracting the line
         ' angle, the result can still be negative.
-        Dim angle = Math.Atan2(y1 - py, px - x1) 'delta is calculated y1-py instead of vice versa, as the screen flips the y axis, but the line it self does not.
-        If angle < 0 Then
-            angle += 2 * Math.PI
+        Dim relAngle = Math.Atan2(y1 - py, px - x1) 'delta is calculated y1-py instead of vice versa, as the screen flips the y axis, but the line it self does not.
+        If relAngle < 0 Then
+            relAngle += 2 * Math.PI
         End If
-        angle -= AngleRAD()
-        Return angle
+        relAngle -= AngleRAD()
+        Return relAngle
     End Function
 
     Public Function GetAngleRADFromEndOfLineToPoint(ByRef px As Integer, ByRef py As Integer) As Double
-        Dim angle = Math.Atan2(Y2() - py, px - X2())
-        If angle < 0 Then
-            angle += 2 * Math.PI
+        Dim relAngle = Math.Atan2(Y2() - py, px - X2())
+        If relAngle < 0 Then
+            relAngle += 2 * Math.PI
         End If
         ' The end angle is measured against the reversed direction, angle plus 180 degrees.
-        angle -= AngleRAD() + Math.PI
-        Return angle
+        relAngle -= AngleRAD() + Math.PI
+        Return relAngle
     End Function
 
     'Draws a blip at the end of the line.

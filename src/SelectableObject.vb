@@ -29,7 +29,7 @@ Public MustInherit Class SelectableObject
 
         End Set
     End Property
-    Public Overridable Sub Paste(ByRef parent As ConstructionPart)
+    Public Overridable Sub Paste(ByRef target As ConstructionPart)
 
     End Sub
 

@@ -1,13 +1,13 @@
 Public Class TG2
     Inherits TG12
     Public eindF As ArrowLine
-    Public Sub New(ByRef s() As steunpunt, ByRef Q As PuntkrachtVerdeeld)
+    Public Sub New(ByRef s() As Steunpunt, ByRef Q As PuntkrachtVerdeeld)
         MyBase.New(Q.parent)
-        CreateLines(sps, Q)
+        CreateLines(Q)
         sps = s
     End Sub
 
-    Sub CreateLines(ByRef sps() As steunpunt, ByRef Q As PuntkrachtVerdeeld)
+    Sub CreateLines(ByRef Q As PuntkrachtVerdeeld)
         Fline = CreateFline(Q)
         eindF = CreateFline(Q.anderePuntkracht)
         myText = Q.Size & "kN/m"
@@ -17,11 +17,11 @@ Public Class TG2
     Public Overrides Function ymax() As Double
         ' Midspan deflection of a simply supported beam under uniform load, 5·q·L⁴/384, with EI
         ' left out.
-        Return 5 * Fline.Size * (MyLine.Size ^ 4) / 384
+        Return 5 * Fline.Size * (myLine.Size ^ 4) / 384
     End Function
 
     Public Overrides Function yTekst() As String
-        Return "5*" & Fline.Size & "*" & MyLine.Size & "^4/384"
+        Return "5*" & Fline.Size & "*" & myLine.Size & "^4/384"
     End Function
     Public Overrides Sub DrawSpecial(ByRef dy As Integer)
         Fline.y = dy
@@ -40,13 +40,13 @@ Public Class TG2
         React__v04._00.Draw.HatchArea(DataManager.bresseDPanel, Settings.forceColor, Fline.Startpoint(), Fline.Endpoint(), eindF.Startpoint(), eindF.Endpoint())
 
 
-        React__v04._00.Draw.DrawCurve(DataManager.bresseDPanel, Settings.graphColors(4), 1, MyLine, 0, MyLine.DeltaxOnScreen / 2, 0, 0, -ScaleVervorming(Fline.Size) * MyLine.Size ^ 3 / 24, 0, ScaleVervorming(Fline.Size) * MyLine.Size / 2, -ScaleVervorming(Fline.Size), 0, 0, dy, ScaleVervorming(1))
+        React__v04._00.Draw.DrawCurve(DataManager.bresseDPanel, Settings.graphColors(4), 1, myLine, 0, myLine.DeltaxOnScreen / 2, 0, 0, -ScaleVervorming(Fline.Size) * myLine.Size ^ 3 / 24, 0, ScaleVervorming(Fline.Size) * myLine.Size / 2, -ScaleVervorming(Fline.Size), 0, 0, dy, ScaleVervorming(1))
 
-        DrawYAtX(0, New Point(MyLine.MiddleX, MyLine.MiddleY))
+        DrawYAtX(0, New Point(myLine.MiddleX, myLine.MiddleY))
 
-        React__v04._00.Draw.DrawCurve(DataManager.bresseDPanel, Settings.graphColors(4), 1, MyLine, MyLine.DeltaxOnScreen / 2, MyLine.DeltaxOnScreen, 0, 0, -ScaleVervorming(Fline.Size) * MyLine.Size ^ 3 / 24, 0, ScaleVervorming(Fline.Size) * MyLine.Size / 2, -ScaleVervorming(Fline.Size), 0, 0, dy, ScaleVervorming(1))
+        React__v04._00.Draw.DrawCurve(DataManager.bresseDPanel, Settings.graphColors(4), 1, myLine, myLine.DeltaxOnScreen / 2, myLine.DeltaxOnScreen, 0, 0, -ScaleVervorming(Fline.Size) * myLine.Size ^ 3 / 24, 0, ScaleVervorming(Fline.Size) * myLine.Size / 2, -ScaleVervorming(Fline.Size), 0, 0, dy, ScaleVervorming(1))
 
-        React__v04._00.Draw.DrawstringVarSize(DataManager.bresseDPanel, "TG2", New Point(10, MyLine.y - 10), True, False, Color.Yellow)
+        React__v04._00.Draw.DrawstringVarSize(DataManager.bresseDPanel, "TG2", New Point(10, myLine.y - 10), True, False, Color.Yellow)
         ' Leaves room for an arrow reaching below the line, plus a 20 pixel gap.
         dy = dy + Math.Max(Fline.DeltayOnScreen, 0) + 20
 
@@ -54,7 +54,7 @@ Public Class TG2
 End Class
 
 Public MustInherit Class TG345
-    Inherits TypeGeval
+    Inherits Typegeval
     Private myInkl As InklemmingBegin
     Public Sub New()
     End Sub
@@ -128,7 +128,7 @@ Public Class TG3
             dist = force.Distance
         Else
             dist = Bresse.spafstand
-            Fline.x = MyLine.X2
+            Fline.x = myLine.X2
         End If
     End Sub
     Public Sub New(ByRef sp As Steunpunt, ByRef inkl As InklemmingBegin)
@@ -148,12 +148,12 @@ Public Class TG3
         myLine.y += dy
         MyBase.Draw()
 
-        Fline.y = MyLine.y
+        Fline.y = myLine.y
         Fline.Draw(DataManager.bresseDPanel)
 
         React__v04._00.Draw.DrawstringAtAngleDist(DataManager.bresseDPanel, myText, MyMath.MovePoint(Fline.Startpoint(), 0, -Math.Sin(MyMath.ToRAD(Fline.angle)) * 10), Fline.AngleRAD(), ScaleObj(Fline.Size), Settings.forceColor)
 
-        React__v04._00.Draw.DrawCurve(DataManager.bresseDPanel, Settings.graphColors(4), posup, MyLine, 0, Math.Abs(Fline.X1 - MyLine.X1), 0, 0, 0, -Fline.Size * dist, Fline.Size, 0, 0, 0, dy, ScaleVervorming(1))
+        React__v04._00.Draw.DrawCurve(DataManager.bresseDPanel, Settings.graphColors(4), posup, myLine, 0, Math.Abs(Fline.X1 - myLine.X1), 0, 0, 0, -Fline.Size * dist, Fline.Size, 0, 0, 0, dy, ScaleVervorming(1))
 
         ' The tip segment beyond the load exists only when the load lies inside the span.
         If dist < Bresse.spafstand Then
@@ -168,16 +168,16 @@ Public Class TG3
     End Sub
     Overrides Sub DrawKwispel(ByRef endvalue As Double, ByRef Fline As ArrowLine, ByRef dist As Double, ByRef posup As Integer, ByRef highestY As Integer)
         Dim startpoint As Point = MyMath.MovePoint(Fline.Startpoint, 0, -DataManager.bresseDPanel.ScaleVervorming(endvalue))
-        Dim endpoint As Point = MyMath.MovePoint(startpoint, MyLine.X2 - Fline.X1, 0)
+        Dim endpoint As Point = MyMath.MovePoint(startpoint, myLine.X2 - Fline.X1, 0)
         React__v04._00.Draw.DrawDashedLine(DataManager.bresseDPanel, Color.Yellow, startpoint, endpoint)
 
 
         ' Starts at the load point and continues the curve as a straight line, with the slope
         ' P·a²/(2·EI) there.
-        React__v04._00.Draw.DrawCurve(DataManager.bresseDPanel, Settings.graphColors(4), posup, MyLine, Math.Abs(Fline.X1 - MyLine.X1), ScaleConstr(MyLine.Size), Math.Abs(Fline.X1 - MyLine.X1), endvalue, -Math.Tan(Fline.Size * dist ^ 2 / (Formulas.EI() * 2)) * Formulas.EI(), 0, 0, 0, 0, endvalue, highestY, ScaleVervorming(1))
+        React__v04._00.Draw.DrawCurve(DataManager.bresseDPanel, Settings.graphColors(4), posup, myLine, Math.Abs(Fline.X1 - myLine.X1), ScaleConstr(myLine.Size), Math.Abs(Fline.X1 - myLine.X1), endvalue, -Math.Tan(Fline.Size * dist ^ 2 / (Formulas.EI() * 2)) * Formulas.EI(), 0, 0, 0, 0, endvalue, highestY, ScaleVervorming(1))
 
         startpoint = endpoint
-        endpoint = MyLine.Endpoint
+        endpoint = myLine.Endpoint
         endpoint = MyMath.MovePoint(endpoint, 0, -DataManager.bresseDPanel.ScaleVervorming(endvalue))
         DrawYLine(startpoint, endpoint)
         DrawKwispelTekst(startpoint, endpoint)
@@ -198,12 +198,12 @@ Public Class TG3
         ' Tip deflection per EI is the bend up to the load, P·a³/3, plus the drop past it,
         ' slope·(L−a) with slope P·a²/(2·EI). Tan of the slope times EI stays close to P·a²/2
         ' while that slope is small. For P=10, a=2, L=3 this gives −(26.67 + 20·1) ≈ −46.7.
-        Return -(Fline.Size * dist ^ 3 / 3 + Math.Tan(Fline.Size * (dist ^ 2 / (Formulas.EI() * 2))) * Formulas.EI() * (MyLine.Size - dist))
+        Return -(Fline.Size * dist ^ 3 / 3 + Math.Tan(Fline.Size * (dist ^ 2 / (Formulas.EI() * 2))) * Formulas.EI() * (myLine.Size - dist))
 
     End Function
 
     Public Overrides Function KwispelTekst() As String
-        Return "(" & MyMath.R3(Fline.Size) & " * " & MyMath.R3(dist) & "² / 2) * " & MyMath.R3(MyLine.Size - dist)
+        Return "(" & MyMath.R3(Fline.Size) & " * " & MyMath.R3(dist) & "² / 2) * " & MyMath.R3(myLine.Size - dist)
     End Function
     Overrides Sub AddToTGEquation()
         DataManager.AppendToWrittenEquation("+" & yTekst, 3, Fline.Size)

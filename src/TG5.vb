@@ -5,7 +5,7 @@ Public Class TG5
         MyBase.New(_M.parent, inkl)
         M = _M
         M.myline = myLine
-        myText = M.size & "kNm"
+        myText = M.Size & "kNm"
     End Sub
     ''' <summary>
     ''' The sign depends on which end is clamped, so the moment curve bends the right way for either

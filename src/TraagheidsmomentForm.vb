@@ -242,12 +242,12 @@ Public Class TraagheidsmomentForm
 
     End Sub
 
-    Sub MoveStartpoint(ByRef prevScale As Double)
+    Sub MoveStartpoint(ByRef scaleRatio As Double)
 
-        ' Moves the origin toward the mouse by (1 - prevScale) of the distance. Mouse X 500,
-        ' StartPoint.X 100 and prevScale 0.8 give 180.
-        StartPoint.X += CInt((DataManager.Mouse.X - StartPoint.X) * (1 - prevScale))
-        StartPoint.Y += CInt((DataManager.Mouse.Y - StartPoint.Y) * (1 - prevScale))
+        ' Moves the origin toward the mouse by (1 - scaleRatio) of the distance. Mouse X 500,
+        ' StartPoint.X 100 and scaleRatio 0.8 give 180.
+        StartPoint.X += CInt((DataManager.Mouse.X - StartPoint.X) * (1 - scaleRatio))
+        StartPoint.Y += CInt((DataManager.Mouse.Y - StartPoint.Y) * (1 - scaleRatio))
 
     End Sub
 
@@ -268,20 +268,20 @@ Public Class TraagheidsmomentForm
 
         CalculateStartpoints()
 
-        Dim xx As Integer
-        Dim yy As Integer
-        Dim xxx As Integer
-        Dim yyy As Integer
+        Dim minLeft As Integer
+        Dim minTop As Integer
+        Dim maxRight As Integer
+        Dim maxBottom As Integer
 
         ' The four values start at 0 and come back as the extent of the composition. Anything
         ' below 0 or above 1000 is pushed back inside the drawing area.
-        Shapes.First.ExtendBounds(xx, yy, xxx, yyy)
+        Shapes.First.ExtendBounds(minLeft, minTop, maxRight, maxBottom)
 
-        If xx < 0 Then Shapes.First.startpoint.X -= xx
-        If yy < 0 Then Shapes.First.startpoint.Y -= yy
+        If minLeft < 0 Then Shapes.First.startpoint.X -= minLeft
+        If minTop < 0 Then Shapes.First.startpoint.Y -= minTop
 
-        If xxx > 1000 Then Shapes.First.startpoint.X += (1000 - xxx)
-        If yyy > 1000 Then Shapes.First.startpoint.Y += (1000 - yyy)
+        If maxRight > 1000 Then Shapes.First.startpoint.X += (1000 - maxRight)
+        If maxBottom > 1000 Then Shapes.First.startpoint.Y += (1000 - maxBottom)
 
         CalculateStartpoints()
 
@@ -289,18 +289,18 @@ Public Class TraagheidsmomentForm
 
     Sub MoveBackWithinDrawingArea()
 
-        Dim xx As Integer
-        Dim yy As Integer
+        Dim minLeft As Integer
+        Dim minTop As Integer
 
         For Each s As Shape In Shapes
-            ' xx and yy start at 0, so only negative Left or Top values count. For example, Left =
+            ' minLeft and minTop start at 0, so only negative Left or Top values count. For example, Left =
             ' -30 gives MoveBase(-30, 0), which shifts the base +30.
-            xx = Math.Min(xx, s.Left)
-            yy = Math.Min(yy, s.Top)
+            minLeft = Math.Min(minLeft, s.Left)
+            minTop = Math.Min(minTop, s.Top)
         Next
 
-        If Not xx = 0 Or Not yy = 0 Then
-            MoveBase(xx, yy)
+        If Not minLeft = 0 Or Not minTop = 0 Then
+            MoveBase(minLeft, minTop)
         End If
 
     End Sub

@@ -96,10 +96,10 @@ Public Class InputForm
 				' The old size and each attached object's distance are stored before resize runs,
 				' so saveSizeChanges sees the pre-edit values.
 				obj.oldsize = obj.size
-				For Each puntkracht As ConstructionObject In CType(obj, ConstructionPart).objects
-					puntkracht.oldDistance = puntkracht.Distance
+				For Each o As ConstructionObject In CType(obj, ConstructionPart).objects
+					o.oldDistance = o.Distance
 				Next
-				CType(obj, ConstructionPart).resize(StringToDouble(TSize.text))
+				obj.Resize(StringToDouble(TSize.Text))
                 CType(obj,ConstructionPart).saveSizeChanges
 				partsNeedRecalculation = True
 			Else

@@ -35,8 +35,8 @@ Public MustInherit Class myPanel
     ''' An out-of-range value is dropped silently and the old scale stays. Index 0, 8 and any other
     ''' index not listed below are stored unchecked, and an index outside 0..8 throws.
     ''' </summary>
-    Public Sub Rescale(ByRef obj As Integer, ByRef newscale As Double)
-        Select Case obj
+    Public Sub Rescale(ByRef scaleIndex As Integer, ByRef newscale As Double)
+        Select Case scaleIndex
             Case 1
                 If newscale < 0.1 Or newscale > 100 Then Exit Sub
             Case 2
@@ -52,7 +52,7 @@ Public MustInherit Class myPanel
             Case 7
                 If newscale < 0.01 Or newscale > 10 Then Exit Sub
         End Select
-        scales(obj) = newscale
+        scales(scaleIndex) = newscale
     End Sub
 
     Public Property myOverallScale As Double
@@ -122,13 +122,13 @@ Public MustInherit Class myPanel
 
 
     Public Sub DrawRaster()
-        Dim surround As Integer = 0
+        Dim lineX As Integer = 0
         ' Vertical lines every 100 px across the screen working area, starting at 100. They are
         ' drawn on the construction panel, not necessarily on this one.
-        While surround < My.Computer.Screen.WorkingArea.Width
-            surround += 100
+        While lineX < My.Computer.Screen.WorkingArea.Width
+            lineX += 100
             With DataManager.NTMConstr.DPanel
-                Draw.DrawDottedLine(DataManager.NTMConstr.DPanel, Color.LightBlue, New Point(surround, 0), New Point(surround, My.Computer.Screen.WorkingArea.Height))
+                Draw.DrawDottedLine(DataManager.NTMConstr.DPanel, Color.LightBlue, New Point(lineX, 0), New Point(lineX, My.Computer.Screen.WorkingArea.Height))
             End With
         End While
     End Sub
