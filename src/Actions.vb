@@ -13,22 +13,20 @@ Public Class AngleChange
     End Sub
 
     Public Overrides Sub Undo()
-        '## REGULAR REVERSE MODIFICATION -> EXCEPT FOR REMOVING THE UNIT VECTORS, WE WON'T REMOVE THEM FOR NOW
         obj.Angle = oldvalue
         ' A ConstructionPart recalculates itself first and then its parent's parts, so the parent
         ' works from the new geometry. Other objects only get the angle set.
         If TypeOf obj Is ConstructionPart Then
             CType(obj, ConstructionPart).Recalculate()
-            CType(obj, ConstructionPart).ParentConstr.RecalculateParts()
+            obj.ParentConstr.RecalculateParts()
         End If
     End Sub
 
     Public Overrides Sub Redo()
-        '## REGULAR, SAME OLD MODIFICATION
         obj.Angle = newvalue
         If TypeOf obj Is ConstructionPart Then
             CType(obj, ConstructionPart).Recalculate()
-            CType(obj, ConstructionPart).ParentConstr.RecalculateParts()
+            obj.ParentConstr.RecalculateParts()
         End If
     End Sub
 
@@ -66,13 +64,12 @@ Public Class DistanceChange
         MyBase.New(_obj, _oldvalue, _newvalue)
     End Sub
 
-    Public Overrides Sub Undo()   '## REGULAR, SAME OLD MODIFICATION
+    Public Overrides Sub Undo()
         ' obj must be a ConstructionObject, or this cast throws InvalidCastException.
         CType(obj, ConstructionObject).Distance = oldvalue
     End Sub
 
     Public Overrides Sub Redo()
-        '## REGULAR, SAME OLD MODIFICATION
         CType(obj, ConstructionObject).Distance = newvalue
     End Sub
 

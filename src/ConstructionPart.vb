@@ -578,10 +578,10 @@ Public Class ConstructionPart
         Next
     End Sub
     ''' <summary>
-    ''' tekent alle objecten behalve de verdeelde en puntkrachten
+    ''' tekent alle objecten van dit constructieonderdeel
     ''' </summary>
     Sub DrawObjects()
-        For Each obj As Object In objects
+        For Each obj As ConstructionObject In objects
             obj.Draw()
         Next
     End Sub
@@ -750,8 +750,8 @@ Public Class ConstructionPart
         If Not IsNothing(parent) = True Then
             parent.AddParentToStartField(fields.Last, Me, Me)
         Else
-            fields.First.ax = Convert.ToDouble(ParentConstr.c1)
-            fields.First.zx = Convert.ToDouble(ParentConstr.c2)
+            fields.First.ax = ParentConstr.c1
+            fields.First.zx = ParentConstr.c2
         End If
         For index = 0 To objects.Count - 1
             If objects(index).distance > lastXvalue Then

@@ -248,7 +248,7 @@ Public MustInherit Class Drawingpanel
             Case Keys.I
                 'Scharnierpunt
                 If TypeOf closestObject Is ConstructionPart And Reactiekrachten.tabs.SelectedIndex = 0 Then
-                    DirectCast(closestObject, ConstructionPart).AddScharnierPunt(DirectCast(closestObject, ConstructionPart).Size / 2)
+                    DirectCast(closestObject, ConstructionPart).AddScharnierPunt(closestObject.Size / 2)
                 End If
             Case Keys.L
                 'loodrecht
@@ -268,19 +268,19 @@ Public MustInherit Class Drawingpanel
                 'puntkracht
                 If TypeOf closestObject Is ConstructionPart And Reactiekrachten.tabs.SelectedIndex = 0 Then
                     'puntkracht
-                    DirectCast(closestObject, ConstructionPart).AddPuntkracht(DirectCast(closestObject, ConstructionPart).Size / 2, 90, 10)
+                    DirectCast(closestObject, ConstructionPart).AddPuntkracht(closestObject.Size / 2, 90, 10)
                 End If
             Case Keys.R
                 'roloplegging
                 If TypeOf closestObject Is ConstructionPart And Reactiekrachten.tabs.SelectedIndex = 0 Then
-                    DirectCast(closestObject, ConstructionPart).AddRolOplegging(DirectCast(closestObject, ConstructionPart).Size / 2, 0)
+                    DirectCast(closestObject, ConstructionPart).AddRolOplegging(closestObject.Size / 2, 0)
                 elseIf TypeOf closestObject Is Steunpunt then
                     closestObject.ParentConstr.ChangeSteunpuntType(steunType.rol, closestObject)
                 End If
             Case Keys.S
                 'scharnier oplegging
                 If TypeOf closestObject Is ConstructionPart And Reactiekrachten.tabs.SelectedIndex = 0 Then
-                    DirectCast(closestObject, ConstructionPart).AddScharnieroplegging(DirectCast(closestObject, ConstructionPart).Size / 2, 0)
+                    DirectCast(closestObject, ConstructionPart).AddScharnieroplegging(closestObject.Size / 2, 0)
                 elseIf TypeOf closestObject Is Steunpunt then
                     closestObject.ParentConstr.ChangeSteunpuntType(steunType.scharnier, closestObject)
                 End If

@@ -34,7 +34,7 @@ Public MustInherit Class Moment
         Else
             ' The label shows the absolute value. The sign is conveyed only by which end of the
             ' arc gets the arrowhead.
-            message = CStr(Math.Abs(R3(value))) & "kNm"
+            message = Math.Abs(R3(value)) & "kNm"
         End If
 
         Dim pt1 As New Point(CInt(X()), starty)

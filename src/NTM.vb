@@ -47,10 +47,10 @@ Public Class NTM
                 Parts.First.AddPuntkracht(1, 90, 10)
                 Parts.First.AddPuntkracht(3, 30, 10)
                 Parts.First.AddEigengewicht(5, 0)
-                ' Both objects created by the distributed load are cast to Puntkracht, so they
-                ' must be the last two objects of the part.
-                CType(Parts.First.VoorlaatsteObject, Puntkracht).Size = 5
-                CType(Parts.First.LaatsteObject, Puntkracht).Size = 5
+                ' The distributed load adds its two objects last, so these set the size at both
+                ' of its ends.
+                Parts.First.VoorlaatsteObject.Size = 5
+                Parts.First.LaatsteObject.Size = 5
                 Parts.First.AddScharnierPunt(2)
                 Parts.First.AddRolOplegging(4, 0)
                 Settings.graphdx = 0
@@ -69,8 +69,8 @@ Public Class NTM
                 Parts.First.AddPuntkracht(1, 180, 10)
                 Parts.First.AddPuntkracht(3, 210, 10)
                 Parts.First.AddLoodrecht(5, 0)
-                CType(Parts.First.VoorlaatsteObject, Puntkracht).Size = 5
-                CType(Parts.First.LaatsteObject, Puntkracht).Size = 5
+                Parts.First.VoorlaatsteObject.Size = 5
+                Parts.First.LaatsteObject.Size = 5
                 ' Moves the start of the perpendicular load to 2, while its end stays at 5.
                 Parts.First.VoorlaatsteObject.Distance = 2
             Case 3
@@ -470,7 +470,7 @@ Public Class NTM
         Next
         ' With a fixed start, the last row keeps only columns UnknownCount and UnknownCount+1 and
         ' the last column. Every other coefficient in it is zeroed.
-        If CType(Parts.First.objects, List(Of ConstructionObject)).OfType(Of InklemmingBegin).Count > 0 Then
+        If Parts.First.objects.OfType(Of InklemmingBegin).Count > 0 Then
             'making last field constant
             For i = 0 To UnknownCount() - 1
                 MyMath.matrix(MyMath.matrix.Count - 1)(i) = 0
@@ -714,7 +714,7 @@ Public Class NTM
     Public Sub CalculateSpDistance()
         Dim counter As Integer
         spafstand = 0
-        For Each sp In CType(Parts.First.objects, List(Of ConstructionObject)).OfType(Of Steunpunt)
+        For Each sp In Parts.First.objects.OfType(Of Steunpunt)
             counter += 1
             If counter = 2 Then
                 spafstand = sp.Distance
@@ -777,26 +777,26 @@ Public Class NTM
                     ' relies on the add call putting the load's pair of objects at the end of the
                     ' part's list.
                     Parts.Last.objects(Parts.Last.objects.Count - 2).Distance = properties(1)
-                    CType(Parts.Last.objects.Last, PuntkrachtVerdeeld).Distance = properties(3)
+                    Parts.Last.objects.Last.Distance = properties(3)
 
 
                 Case "l"
                     Parts.Last.AddLoodrecht(properties(2), properties(4))
                     Parts.Last.objects(Parts.Last.objects.Count - 2).Distance = properties(1)
-                    CType(Parts.Last.objects.Last, PuntkrachtVerdeeld).Distance = properties(3)
+                    Parts.Last.objects.Last.Distance = properties(3)
 
                 Case "m"
                     Parts.Last.AddMobiel(properties(2), properties(4))
                     Parts.Last.objects(Parts.Last.objects.Count - 2).Distance = properties(1)
-                    CType(Parts.Last.objects.Last, PuntkrachtVerdeeld).Distance = properties(3)
+                    Parts.Last.objects.Last.Distance = properties(3)
 
                 Case "r" '= rolopl
                     Parts.Last.AddRolOplegging(properties(2), 0)
-                    CType(Parts.Last.objects.Last, Steunpunt).Angle = properties(1)
+                    Parts.Last.objects.Last.Angle = properties(1)
 
                 Case "s"
                     Parts.Last.AddScharnieroplegging(properties(2), 0)
-                    CType(Parts.Last.objects.Last, Steunpunt).Angle = properties(1)
+                    Parts.Last.objects.Last.Angle = properties(1)
 
                 Case "b"
                     Parts.Last.Addinklemmingbegin()

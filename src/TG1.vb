@@ -70,9 +70,9 @@ Public Class TG1
         React__v04._00.Draw.DrawstringAtAngleDist(bresseDPanel, myText, MovePoint(Fline.Startpoint, 0, -Math.Sin(ToRAD(Fline.angle)) * 10), Fline.AngleRAD, ScaleObj(Fline.Size), Settings.forceColor, 0, 0, False)
         ' The curve is drawn in two halves that meet at mid-span, each with its own coefficients;
         ' DrawYAtX then draws whatever yValue holds after this first half.
-        React__v04._00.Draw.DrawCurve(bresseDPanel, Settings.graphColors(4), 1, myLine, 0, (CType(myLine, ConstructionLine).DeltaxOnScreen / 2), 0, 0, (-ScaleVervorming(Fline.Size) * myLine.Size ^ 2 / 8), 0, (ScaleVervorming(Fline.Size) * 6 / 6), 0, 0, yValue, dy, ScaleVervorming(1))
+        React__v04._00.Draw.DrawCurve(bresseDPanel, Settings.graphColors(4), 1, myLine, 0, (myLine.DeltaxOnScreen / 2), 0, 0, (-ScaleVervorming(Fline.Size) * myLine.Size ^ 2 / 8), 0, ScaleVervorming(Fline.Size), 0, 0, yValue, dy, ScaleVervorming(1))
         DrawYAtX(yValue, Fline.Startpoint)
-        React__v04._00.Draw.DrawCurve(bresseDPanel, Settings.graphColors(4), 1, myLine, (CType(myLine, ConstructionLine).DeltaxOnScreen / 2), CType(myLine, ConstructionLine).DeltaxOnScreen, (CType(myLine, ConstructionLine).DeltaxOnScreen / 2), (-ScaleVervorming(Fline.Size) * myLine.Size ^ 3 / 24), 0, (ScaleVervorming(Fline.Size) * myLine.Size / 2), -ScaleVervorming(Fline.Size), 0, 0, yValue, dy, ScaleVervorming(1))
+        React__v04._00.Draw.DrawCurve(bresseDPanel, Settings.graphColors(4), 1, myLine, (myLine.DeltaxOnScreen / 2), myLine.DeltaxOnScreen, (myLine.DeltaxOnScreen / 2), (-ScaleVervorming(Fline.Size) * myLine.Size ^ 3 / 24), 0, (ScaleVervorming(Fline.Size) * myLine.Size / 2), -ScaleVervorming(Fline.Size), 0, 0, yValue, dy, ScaleVervorming(1))
         React__v04._00.Draw.DrawstringVarSize(bresseDPanel, "TG1", New Point(10, myLine.y - 10), True, False, Color.Yellow)
         ' Moves dy below the arrow plus a 20 px gap before the next case.
         dy += Math.Max(Fline.DeltayOnScreen, 0) + 20
