@@ -25,7 +25,7 @@ Public Class Area
     ''' M(i)*L1 + 2*M(i+1)*(L1+L2) + M(i+2)*L2 = the load terms of this span (from the left support)
     ''' and of the next span (from the right support).
     ''' </summary>
-    Public Sub BuildBaseClapeyronEquation(ByRef phiInt As Integer)
+    Public Sub BuildBaseClapeyronEquation()
         Dim nextArea As Area = areas(index + 1)
         equation = momenten(index).EquationText & "*" & Size() & "m + 2*" & momenten(index + 1).EquationText & "*(" & Size() & "m+" & nextArea.Size & "m) + " & momenten(index + 2).EquationText & "*" & nextArea.Size & "m ="
         For Each p In pks

@@ -51,10 +51,8 @@ Module Clapeyron
 
         equationTitles.Clear()
 
-        Dim phiInt As Integer
-
         For i = 0 To sps.Count - 3
-            areas(i).BuildBaseClapeyronEquation(phiInt)
+            areas(i).BuildBaseClapeyronEquation()
         Next i
 
     End Sub

@@ -36,7 +36,7 @@ Public MustInherit Class ConstructionObject
     End Function
 
     Function AngleRAD() As Double
-        Return Angle * Math.PI / 180
+        Return ToRAD(Angle)
     End Function
 
     Function xDistance() As Double

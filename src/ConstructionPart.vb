@@ -529,8 +529,7 @@ Public Class ConstructionPart
                         field.DrawGraph(myline, i, Me.ScaleConstr(field.startDistance), Me.ScaleConstr(field.EndDistance))
                     Next
 
-                    Dim determineMaxM = field.DetermineMaxM()
-                    If determineMaxM = True Then
+                    If field.DetermineMaxM() = True Then
                         ' maxMDist is measured from the field start, so the label sits at
                         ' startDistance + maxMDist. The peak also raises the moment maximum used
                         ' for scaling.

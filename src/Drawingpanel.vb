@@ -181,13 +181,11 @@ Public MustInherit Class Drawingpanel
                     DrawInstructions()
                 End If
             Case Keys.NumPad1 To Keys.NumPad7
-                ' NumPad1 has key code 97, so 97 - 96 = 1. Keys 1 to 7 become currentScaleObj 1
-                ' to 7.
-                currentScaleObj = e.KeyCode - 96
+                ' Keys 1 to 7 become currentScaleObj 1 to 7.
+                currentScaleObj = e.KeyCode - Keys.NumPad0
                 DrawInstructions()
             Case Keys.D1 To Keys.D7
-                ' D1 has key code 49, so 49 - 48 = 1.
-                currentScaleObj = e.KeyCode - 48
+                currentScaleObj = e.KeyCode - Keys.D0
                 DrawInstructions()
             Case Keys.Enter
                 If Not IsNothing(closestObject) Then

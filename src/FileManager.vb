@@ -1,8 +1,7 @@
 Module FileManager
     Public Function GetSaveFile(ByRef fileName As String) As System.IO.StreamWriter
         ' Opens in append mode, so text is added after any existing contents.
-        Dim streamwriter = My.Computer.FileSystem.OpenTextFileWriter(fileName, True)
-        Return streamwriter
+        Return My.Computer.FileSystem.OpenTextFileWriter(fileName, True)
     End Function
 
     Public Sub DeleteExistingSaveFile()

@@ -53,7 +53,7 @@ Public MustInherit Class Line
 
     'This converts the angle in degrees into radians.
     Public Overridable Function AngleRAD() As Double
-        Return angle * Math.PI / 180
+        Return ToRAD(angle)
     End Function
 
     'Returns the x-value of the start point.

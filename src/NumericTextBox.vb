@@ -261,8 +261,7 @@ Public Class ShapeTextbox : Inherits InputFormTextBox
     End Sub
     Public Overrides Function CheckNumeric() As Boolean Handles Me.Leave
         ChangeSizeForm.ongeldig.Visible = False
-        Dim Numeric = MyBase.CheckNumeric()
-        Return Numeric
+        Return MyBase.CheckNumeric()
     End Function
     Overridable Function CheckSize() As Boolean
         Return False

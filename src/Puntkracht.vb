@@ -70,12 +70,10 @@ Public Class Puntkracht
     Overridable Function GetUitkragingLinks(ByRef enddistance As Double) As Decimal
         ' Uses the full Size, not a component, times the lever arm to the first support. Example:
         ' Size 10 at 1 m with the support at 3 m gives -10*(3-1) = -20.
-        Dim uitkraging As Decimal = -Size * (enddistance - Distance)
-        Return uitkraging
+        Return -Size * (enddistance - Distance)
     End Function
     Overridable Function GetUitkragingRechts(ByRef startdistance As Double) As Decimal
-        Dim uitkraging As Decimal = -Size * (Distance - startdistance)
-        Return uitkraging
+        Return -Size * (Distance - startdistance)
     End Function
     Overridable Sub AddToBresseMatrixTG12(ByRef vbMatrixPosition As Integer)
         ' Adds -YComp*L³/48 with L = parent.Size. Example: YComp -10, L 4 gives 10*64/48 ≈ 13.333.
@@ -107,17 +105,14 @@ Public Class Puntkracht
     Overridable Sub AddToClapArea(ByRef areaIndex As Integer)
         ' An area starting at a FictionalRol is skipped, so the search begins one index further.
         If TypeOf sps(areaIndex) Is FictionalRol Then areaIndex += 1
-        Dim newmoment As ClapMoment
         ' Forces outside the outer supports join no area; their overhang moment is added to the
         ' first or last support moment.
         If Distance < sps.First.Distance Then
             ''further to the left than the first rol.
-            newmoment = momenten.First
-            newmoment.Size += GetUitkragingLinks(sps.First.Distance)
+            momenten.First.Size += GetUitkragingLinks(sps.First.Distance)
         ElseIf Distance > sps.Last.Distance Then
             ''further to the right than the last rol
-            newmoment = momenten.Last
-            newmoment.Size += GetUitkragingRechts(sps.Last.Distance)
+            momenten.Last.Size += GetUitkragingRechts(sps.Last.Distance)
         Else
             ' Needs sps sorted by Distance. The loop ends by the last support because Distance is
             ' not beyond it. A force exactly on a support lands in the area to its left.

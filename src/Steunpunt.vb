@@ -40,8 +40,7 @@ Public MustInherit Class Steunpunt
         ' The hit point lies 6 scaled units from the support point, turned with the support's
         ' angle. MaxDistance is narrowed by reference, so the caller keeps the closest object.
         Dim midden = MyMath.GetCoord(CInt(X), CInt(Y), 0, 0 - dPanel.ScaleSP(6), AngleRAD)
-        Dim muis = New Point(Mouse.X, Mouse.Y)
-        Dim newDist = DistanceBetweenPoints(midden, muis)
+        Dim newDist = DistanceBetweenPoints(midden, Mouse)
         If newDist < MaxDistance Then
             MaxDistance = newDist
             Return True

@@ -81,9 +81,9 @@ Public Class TraagheidsmomentForm
 
         If s.children.Count > 0 Then
             MarkChildren(s)
-            ' 6 is MsgBoxResult.Yes. On No nothing is removed, but the descendants stay marked as
-            ' blocking until UnblockAll runs.
-            If MsgBox("Er hangen andere figuren vast aan deze figuur. Deze worden ook verwijderd. Ben je zeker dat je wil doorgaan?", MsgBoxStyle.YesNo, "Figuren verwijderen?") = 6 Then
+            ' On No nothing is removed, but the descendants stay marked as blocking until
+            ' UnblockAll runs.
+            If MsgBox("Er hangen andere figuren vast aan deze figuur. Deze worden ook verwijderd. Ben je zeker dat je wil doorgaan?", MsgBoxStyle.YesNo, "Figuren verwijderen?") = MsgBoxResult.Yes Then
                 RemoveChildren(s)
                 Shapes.Remove(s)
                 If Not IsNothing(s.parent) Then s.parent.children.Remove(s)
@@ -186,9 +186,7 @@ Public Class TraagheidsmomentForm
 
     Function Scaledpoint(ByRef x As Integer, ByRef y As Integer) As Point
 
-        Dim p As New Point(dPanel.OverallScale(x) + StartPoint.X, dPanel.OverallScale(y) + StartPoint.Y)
-
-        Return p
+        Return New Point(dPanel.OverallScale(x) + StartPoint.X, dPanel.OverallScale(y) + StartPoint.Y)
 
     End Function
 
