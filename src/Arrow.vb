@@ -290,10 +290,6 @@ Public MustInherit Class ComponentLine
         ' zero and the other would repeat the parent.
         If MyMath.R3(parent.angle) Mod 90 <> 0 Then
             Draw()
-            Dim vergr As Double = 0.7
-            If Math.Abs(Size) < 1.1 Then
-                vergr = ((Math.Abs(Size)) / 1.1)
-            End If
             If Size > 0 Then
                 DataManager.NTMConstr.DPanel.DrawTriangle(Startpoint, AngleRAD, Settings.compColor, 3)
             ElseIf Size < 0 Then

@@ -22,7 +22,6 @@ Public Class ChangeSizeForm
         TWidth.Visible = True
         Label3.Visible = True
         Label1.Visible = True
-        TWidth.Visible = True
     End Sub
 
     Public Overridable Sub LoadObject(ByRef _shape As Shape)

@@ -22,30 +22,30 @@ Public Class ClapeyronPopUpPanel
         'in case they do overlap move this panel
 
         'firs check if a left or right inklemming is present
-        If TypeOf (First(First(NTMConstr.Parts).objects)) Is InklemmingBegin Then
+        If TypeOf (NTMConstr.Parts.First.objects.First) Is InklemmingBegin Then
             'check to see if the object is fully horizontal
-            If First(sps).parent.Angle = 0 Then
-                clapeyronDPanel.Left = First(NTMConstr.Parts).myline.X1 - ScaleConstr(0.5) - 100
-                clapeyronDPanel.Width = First(NTMConstr.Parts).myline.X2 - clapeyronDPanel.Left + 100
+            If sps.First.parent.Angle = 0 Then
+                clapeyronDPanel.Left = NTMConstr.Parts.First.myline.X1 - ScaleConstr(0.5) - 100
+                clapeyronDPanel.Width = NTMConstr.Parts.First.myline.X2 - clapeyronDPanel.Left + 100
             Else
                 ' On a sloped first part the width follows its on-screen horizontal span plus 200
                 ' pixels of margin.
-                clapeyronDPanel.Width = First(NTMConstr.Parts).myline.DeltaxOnScreen + 200
-                clapeyronDPanel.Left = First(NTMConstr.Parts).myline.X2 - 100
+                clapeyronDPanel.Width = NTMConstr.Parts.First.myline.DeltaxOnScreen + 200
+                clapeyronDPanel.Left = NTMConstr.Parts.First.myline.X2 - 100
             End If
-        ElseIf TypeOf (Last(First(NTMConstr.Parts).objects)) Is InklemmingEind Then
+        ElseIf TypeOf (NTMConstr.Parts.First.objects.Last) Is InklemmingEind Then
             'check to see if the object is fully horizontal
-            If First(sps).parent.Angle = 0 Then
-                clapeyronDPanel.Left = First(NTMConstr.Parts).myline.X1 - 100
-                clapeyronDPanel.Width = First(NTMConstr.Parts).myline.X2 - clapeyronDPanel.Left + ScaleConstr(0.5) + 100
+            If sps.First.parent.Angle = 0 Then
+                clapeyronDPanel.Left = NTMConstr.Parts.First.myline.X1 - 100
+                clapeyronDPanel.Width = NTMConstr.Parts.First.myline.X2 - clapeyronDPanel.Left + ScaleConstr(0.5) + 100
             Else
-                clapeyronDPanel.Left = First(NTMConstr.Parts).myline.X2 - ScaleConstr(0.5) - 100
+                clapeyronDPanel.Left = NTMConstr.Parts.First.myline.X2 - ScaleConstr(0.5) - 100
             End If
         Else
             ' With no clamped end, the panel spans the first part with 100 pixels on each side; X1
             ' = 300 and X2 = 700 give Left 200 and Width 600.
-            clapeyronDPanel.Left = First(NTMConstr.Parts).myline.X1 - 100
-            clapeyronDPanel.Width = First(NTMConstr.Parts).myline.X2 - clapeyronDPanel.Left + 100
+            clapeyronDPanel.Left = NTMConstr.Parts.First.myline.X1 - 100
+            clapeyronDPanel.Width = NTMConstr.Parts.First.myline.X2 - clapeyronDPanel.Left + 100
         End If
 
         ' The base call comes last so it uses the position and width set above.

@@ -1,6 +1,3 @@
-Imports System.Drawing.Imaging
-Imports System.IO
-
 ''' <summary>
 ''' Base for a construction. Subclasses supply the panel, the start construction, and open and save.
 ''' The first entry in Parts is the root part, and every other part hangs below it through its
@@ -109,7 +106,6 @@ Public MustInherit Class Construction
         DPanel.EndChange()
         reactionsNeedRecalculation = True
         UpdateUnknowns()
-        reactionsNeedRecalculation = True
     End Sub
 #End Region
 

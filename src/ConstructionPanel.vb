@@ -23,9 +23,6 @@ Public Class ConstructionPanel
                 Case MouseButtons.Left
                     If Not IsNothing(closestObject) Then
                         closestObject.LeftMove()
-                        If TypeOf (closestObject) Is ConstructionPart Then
-
-                        End If
                     Else
                         ' Left drag on empty space pans the whole construction by the offset since
                         ' the last remembered position.
@@ -67,13 +64,13 @@ Public Class ConstructionPanel
                 ' Consecutive wheel steps merge into one undo entry. If the newest change is a
                 ' ScaleChange at the current index, its original scale and start point are reused
                 ' and it is removed, so one undo returns to before the whole zoom.
-                If Last(changes).index = Change.currentIndex Then
+                If changes.Last.index = Change.currentIndex Then
                     'remove last redo/undo if it was the last one in the stack
-                    If TypeOf (Last(changes)) Is ScaleChange Then
-                        oldScale = DirectCast(Last(changes), ScaleChange).oldScale
-                        oldStartPoint = DirectCast(Last(changes), ScaleChange).oldStartpoint
+                    If TypeOf (changes.Last) Is ScaleChange Then
+                        oldScale = DirectCast(changes.Last, ScaleChange).oldScale
+                        oldStartPoint = DirectCast(changes.Last, ScaleChange).oldStartpoint
 
-                        changes.Remove(Last(changes))
+                        changes.Remove(changes.Last)
                         Change.currentIndex -= 1
                     End If
                 End If
@@ -91,15 +88,15 @@ Public Class ConstructionPanel
             End If
 
             If changes.Count > 0 Then
-                If Last(changes).index = Change.currentIndex Then
+                If changes.Last.index = Change.currentIndex Then
                     'remove last redo/undo if it was the last one in the stack
-                    If TypeOf (Last(changes)) Is ObjScaleChange Then
+                    If TypeOf (changes.Last) Is ObjScaleChange Then
                         ' Merged only for the same scale index, so switching objects starts a new
                         ' undo entry.
-                        If DirectCast(Last(changes), ObjScaleChange).scaleIndex = currentScaleObj Then
-                            previousScale = DirectCast(Last(changes), ObjScaleChange).oldScale
+                        If DirectCast(changes.Last, ObjScaleChange).scaleIndex = currentScaleObj Then
+                            previousScale = DirectCast(changes.Last, ObjScaleChange).oldScale
 
-                            changes.Remove(Last(changes))
+                            changes.Remove(changes.Last)
                             Change.currentIndex -= 1
                         End If
                     End If

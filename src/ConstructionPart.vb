@@ -249,8 +249,6 @@ Public Class ConstructionPart
 
     Public Sub AddMobiel(ByRef copiedobject As PuntkrachtVerdeeld)
         AddMobiel(copiedobject.BeginKracht.Size, copiedobject.EindKracht.Size)
-        DirectCast(Me.LaatsteObject, Mobiel).myArrow.y = Math.Min(Me.myline.Y1, Me.myline.Y2)
-        DirectCast(Me.VoorlaatsteObject, Mobiel).myArrow.y = DirectCast(Me.LaatsteObject, Mobiel).myArrow.y
     End Sub
     ''' <summary>
     ''' Precondition: the last two entries in objects are the begin and end force of one distributed
@@ -344,7 +342,6 @@ Public Class ConstructionPart
     Public Overrides Sub LeftMove()
         If Me.myline.selectedline = 0 Then
             If Me.BlipIsActive = True Then
-                Dim tempsize As Double = Me.Size
                 Resize()
                 For Each obj In Me.objects
                     ' oldDistance is the position saved in LeftClick. Comparing it instead of the
@@ -516,9 +513,7 @@ Public Class ConstructionPart
         If Reactiekrachten.CheckLines.Checked = True Then
             DrawWaarnemer()
             If ParentConstr.hasSolution = True Then
-                Dim dist As Double
                 If fields.Count = 0 Then MsgBox("error")
-                dist = MyMath.R3(fields.First.Nx(0))
 
                 DrawGraphValues(0.0, MyMath.R3(fields.First.Nx(0)), 0, 0.0, ParentConstr.maxima(0))
                 DrawGraphValues(0.0, MyMath.R3(fields.First.Vx(0)), 1, 0.0, ParentConstr.maxima(0))
@@ -706,7 +701,6 @@ Public Class ConstructionPart
     ''' </summary>
     Sub DrawClapeyronGebieden(ByRef starty As Integer)
         clapeyronDPanel.needsUpdate = False
-        Dim lokstarty = starty
         clapeyronDPanel.ClearDrawing()
         clapeyronDPanel.DrawStringFixedSize("Methode van Clapeyron", New Rectangle(10, 0, 300, 20), Color.Yellow)
         clapeyronDPanel.ShowPanel(ParentConstr.DPanel)

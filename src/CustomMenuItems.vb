@@ -1,8 +1,8 @@
-Partial Public Class AngleMenuItem
+''' <summary>
+''' Menu item that applies one fixed angle to the selected object as an undoable change.
+''' </summary>
+Public Class AngleMenuItem
     Inherits CustomToolstripMenuItem
-    ''' <summary>
-    ''' Menu item that applies one fixed angle to the selected object as an undoable change.
-    ''' </summary>
     Private angle As Double
     Public Sub New(ByRef _angle As Integer, ByRef pen As Pen)
         MyBase.New(MyMath.R3(_angle) & "°")

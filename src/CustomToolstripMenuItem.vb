@@ -9,8 +9,7 @@ Public Class CustomToolstripMenuItem
     Public Sub New(text As String, image As Image, onclick As EventHandler, Optional ByRef shortcut As String = vbNullString)
         MyBase.New(text, image, onclick)
         ' vbNullString is Nothing, so the shortcut text is only set when a caller passes one.
-        If IsNothing(shortcut) Then
-        Else
+        If Not IsNothing(shortcut) Then
             ShortcutKeyDisplayString = shortcut
         End If
     End Sub

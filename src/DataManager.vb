@@ -51,8 +51,8 @@ Module DataManager
     End Function
 
     ''' <summary>
-    ''' The solvability check reads the status label's colour on the Reactiekrachten form, with
-    ''' green meaning solvable. Any other colour counts as no solution.
+    ''' The solvability check reads the colour of the method's check box on the Reactiekrachten
+    ''' form, with green meaning solvable. Any other colour counts as no solution.
     ''' </summary>
     Public Function BresseHasSolution() As Boolean
         If Reactiekrachten.checkBresse.ForeColor = Color.Green Then Return True Else Return False

@@ -54,7 +54,7 @@ Public Class Field
         End Select
     End Function
 
-    'Egy Field feltételez?en homogén, vagyis teste átment Q~ és M~ értékb?l N-be és V-be.
+    'Egy Field feltételezően homogén, vagyis teste átment Q~ és M~ értékből N-be és V-be.
     Public Sub New(ByRef _distance As Double)
         ' EndDistance stays 0 until it is set, so size() returns -startDistance until then.
         startDistance = _distance

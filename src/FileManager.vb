@@ -82,27 +82,22 @@ Module FileManager
     End Sub
     Public Sub Save(ByRef fileName As String, ByRef constr As Construction)
         ' Any failure while deleting or writing is passed on to the caller.
-        Try
-            ' The writer appends, so the old file is removed first; otherwise the new save would
-            ' follow the previous contents.
-            If My.Computer.FileSystem.FileExists(fileName) Then
-                My.Computer.FileSystem.DeleteFile(fileName)
-            End If
+        ' The writer appends, so the old file is removed first; otherwise the new save would
+        ' follow the previous contents.
+        If My.Computer.FileSystem.FileExists(fileName) Then
+            My.Computer.FileSystem.DeleteFile(fileName)
+        End If
 
-            If Not IsNothing(fileName) Then
-                Using writer = My.Computer.FileSystem.OpenTextFileWriter(fileName, True)
-                    constr.Save(writer)
+        If Not IsNothing(fileName) Then
+            Using writer = My.Computer.FileSystem.OpenTextFileWriter(fileName, True)
+                constr.Save(writer)
 
-                    writer.Close()
-                End Using
-            Else
-                'first let user decide where to save the file, thus
-                SaveAs(NTMConstr)
-            End If
-
-        Catch
-            Throw
-        End Try
+                writer.Close()
+            End Using
+        Else
+            'first let user decide where to save the file, thus
+            SaveAs(NTMConstr)
+        End If
 
     End Sub
 

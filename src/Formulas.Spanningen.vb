@@ -298,7 +298,7 @@ Partial Public Class Formulas
         Dim maxima() As Double = NTMConstr.maxima
         RTBTensionCalculations.Clear()
         ' With invalid beam data nothing is calculated: the error shows on the calculation tabs,
-        ' and the chosen tab stays, so the data can be mended. The boxes are read themselves:
+        ' and the chosen tab stays, so the data can be corrected. The boxes are checked directly:
         ' ongeldig is never Visible here while its GroupBox4 is hidden on the calculation tabs.
         If Not New NumericTextBox() {TTau, TSigma, TE, TW, TI, Tb, TS, THoogte, TBasis, TA}.All(Function(vak) IsNumeric(vak.Text)) Then
             RTBTensionCalculations.AddText("Ongeldige balkgegevens ingevoerd", Color.Red, False)

@@ -5,10 +5,6 @@ Partial Public Class Formulas
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    ''' <summary>
-    ''' WithEvents lets event handlers bind to these controls through Handles clauses; assigning a
-    ''' different control to one of these fields moves those handlers to the new instance.
-    ''' </summary>
     Friend WithEvents TabFuncties As TabPage
     Friend WithEvents Label18 As Label
     Friend WithEvents tbFinal As RichTextBox
@@ -138,20 +134,12 @@ Partial Public Class Formulas
     Friend WithEvents Label50 As Label
     Friend WithEvents EGCustomTB As numericTextBoxEG
 
-    ''' <summary>
-    ''' Public Double fields start at zero until code assigns them, so a reader gets 0 rather than
-    ''' an error when no value has been set.
-    ''' </summary>
     Public traagheidsmoment As Double 'Rechthoek
     Public oppervlakte As Double
     Public weerstandsmoment As Double
 
-    ''' <summary>
-    ''' Dim at class level makes these tables private to the form; both hold Nothing until a table
-    ''' is assigned.
-    ''' </summary>
     Dim profielen As DataTable 'Profielen
-    Dim materialen As DataTable 'Profielen
+    Dim materialen As DataTable 'Materialen
 
     Public EG As Double 'Eigengewichten
     Public I As Double 'Eigengewichten
@@ -164,7 +152,7 @@ Partial Public Class Formulas
 
     Public specialb As Double ' Kan gebruikt worden als de breedte moet worden ingevuld door spanningen.
     Public specialA As Double ' Opp
-    Public specialI As Double ' torsiemoment
+    Public specialI As Double ' traagheidsmoment
     Public specialW As Double ' weerstandsmoment
     Public specialcz As Double ' StaalBalken op tortie
     Public specialcy As Double
@@ -172,10 +160,6 @@ Partial Public Class Formulas
     Public specialBBuiten As Double
     Public profiel As Integer
 
-    ''' <summary>
-    ''' These are not WithEvents, so no Handles clause can bind to their events, and each holds
-    ''' Nothing until the form assigns it.
-    ''' </summary>
     Public RTBReactionCalculations As BackGroundTextBox
     Public RTBTensionCalculations As BackGroundTextBox
 

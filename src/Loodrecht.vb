@@ -1,14 +1,14 @@
 Public Class Loodrecht
     Inherits PuntkrachtVerdeeld
 
-    ''' <summary>
-    ''' Angle is derived from the member and the setter ignores assignments: member angle plus 90,
-    ''' wrapped below 360. For example, a member at 300° gives 30° and one at 100° gives 190°.
-    ''' </summary>
     Public Overrides Function Type() As VerdeeldType
         Return VerdeeldType.loodrecht
     End Function
 
+    ''' <summary>
+    ''' Angle is derived from the member and the setter ignores assignments: member angle plus 90,
+    ''' wrapped below 360. For example, a member at 300° gives 30° and one at 100° gives 190°.
+    ''' </summary>
     Public Overrides Property Angle As Double
         Get
             If parent.Angle >= 270 Then
@@ -28,7 +28,6 @@ Public Class Loodrecht
     ''' </summary>
     Public Sub New(ByRef _parent As ConstructionPart, ByRef distance As Double, ByRef size As Double)
         MyBase.New(_parent, distance, size)
-        R = New Resultante(parent)
         If Angle >= 360 Then
             R.Angle = Angle - 360
             myArrow.angle = Angle - 360

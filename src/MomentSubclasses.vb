@@ -1,5 +1,3 @@
-Imports System.Drawing
-Imports System.Drawing.Drawing2D
 ''' <summary>
 ''' Moment of a support reaction, drawn in the reaction colour along the parent's line angle.
 ''' </summary>

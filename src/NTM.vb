@@ -409,12 +409,6 @@ Public Class NTM
             For Each p In Parts
                 p.InitializeFields()
             Next
-            If Reactiekrachten.CheckVervorming.Checked Then
-            End If
-            GetMax()
-            If Reactiekrachten.Checkberekeningen.Checked Then
-                Formulas.CalculateTensions()
-            End If
         Else
             hasSolution = False
         End If

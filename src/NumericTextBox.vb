@@ -237,7 +237,7 @@ Public Class DistanceTextBox : Inherits InputFormTextBox
                 Return False
             End If
             Me.ForeColor = Color.Black
-            ' The length check runs on leaving the box too, so its warning stays until it is mended.
+            ' The length check runs on leaving the box too, so its warning stays until the value is corrected.
             CheckDistance()
             Return True
         End If
@@ -390,7 +390,7 @@ Public MustInherit Class SizeTextbox : Inherits ShapeTextbox
             TraagheidsmomentForm.MoveBackWithinDrawingArea()
             ' Runs after the move, because resizing can leave attached child shapes no longer
             ' touching this shape.
-            selectedShape.CheckIfChildrenStillOnMe(False)
+            selectedShape.CheckIfChildrenStillOnMe(0)
 
         End If
     End Sub

@@ -93,7 +93,7 @@ Public Class Puntkracht
         If Distance > spafstand Then
             s = Math.Abs(R3(F)) & "kN*(" & R3(spafstand) & "m)³/3"
             AppendToWrittenEquation(s, 3, F)
-            s = "(" & R3(Math.Abs(R3(F))) & "kN*" & R3(Distance - spafstand) & "m)*(" & R3(spafstand) & "m)²/2"
+            s = "(" & Math.Abs(R3(F)) & "kN*" & R3(Distance - spafstand) & "m)*(" & R3(spafstand) & "m)²/2"
             AppendToWrittenEquation(s, 3, F)
         Else
             s = Math.Abs(R3(F)) & "kN*(" & R3(Distance) & "m)³/3"
@@ -248,7 +248,7 @@ Public Class Puntkracht
             AppendToWrittenEquation(vtxt, 1, VSign)
             AppendToWrittenEquation(hs, 2, MHSign(sp))
             ' The vertical component's moment sign is inverted relative to the horizontal one.
-            AppendToWrittenEquation(vs, 2, 0 - MVSign(sp))
+            AppendToWrittenEquation(vs, 2, -MVSign(sp))
         End If
     End Sub
     Overrides Function CheckMouseCloserToObject(ByRef minDistance As Double) As Boolean

@@ -169,7 +169,6 @@ Public MustInherit Class PuntkrachtVerdeeld
         ' Only the begin point builds the cases, and it clears Typegevallen first, so the pair
         ' yields a single set.
         If IsBeginKracht() Then
-            Dim resindex As Integer = 1
 
             Typegevallen.Clear()
 

@@ -101,9 +101,6 @@ Partial Public Class Reactiekrachten
     End Function
 
 
-#End Region
-#Region "Rendering"
-
 
     Private Sub RenderDrawing()
         Select Case tabs.SelectedIndex
@@ -311,8 +308,6 @@ Partial Public Class Reactiekrachten
                     Else
                         Formulas.RTBReactionCalculations.Clear()
                         Formulas.RTBReactionCalculations.AddText("Niet te berekenen met de methoden die gezien worden in deze cursus", Color.Red, False)
-                        If checkBresse.ForeColor = Color.Green Then
-                        End If
                     End If
                     ' Called for every branch, including the plain-message ones.
                     Formulas.FinishEquations()
@@ -374,7 +369,6 @@ Partial Public Class Reactiekrachten
             Else
                 checkScharnier.ForeColor = Color.Red
             End If
-        Else
         End If
     End Sub
 
@@ -384,7 +378,6 @@ Partial Public Class Reactiekrachten
             CheckTooltip.SetToolTip(checkScharnier, "De constructie is hyperstatisch")
             checkEvenwicht.ForeColor = System.Drawing.Color.Red
             checkScharnier.ForeColor = System.Drawing.Color.Red
-        Else
         End If
 
 
@@ -433,7 +426,6 @@ Partial Public Class Reactiekrachten
                 checkScharnier.ForeColor = System.Drawing.Color.Red
                 errorMsg = "De constructie is niet stabiel omdat er niet genoeg steunpunten zijn: er zijn minder reactiekrachten (" & NTMConstr.UnknownCount & ") dan evenwichtsvoorwaarden (H, V en M-evenwicht). Er kan geen oplossing gevonden worden."
             End If
-        Else
         End If
     End Sub
 #End Region

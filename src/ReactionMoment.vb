@@ -1,4 +1,4 @@
-Partial Public Class ReactionMoment
+Public Class ReactionMoment
     Inherits Moment
     Private parentInkl As Inklemming
     Public myUnknown As Unknown

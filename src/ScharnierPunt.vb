@@ -63,8 +63,6 @@ Public Class ScharnierPunt
                 React__v04._00.Draw.DrawTriangle(dPanel(), New Point(CInt(X() + ScaleConstr(1.5) * Math.Cos(ToRAD(parent.Angle))) + ScaleConstr(1.5) * Math.Cos(ToRAD(parent.Angle + 100)), Y() - ScaleConstr(1.5) * Math.Sin(ToRAD(parent.Angle)) - ScaleConstr(1.5) * Math.Sin(ToRAD(parent.Angle + 100))), ToRAD(parent.Angle + 195), Settings.hulpcolor, 20)
                 React__v04._00.Draw.DrawTriangle(dPanel(), New Point(CInt(X() + ScaleConstr(1.5) * Math.Cos(ToRAD(parent.Angle))) + ScaleConstr(1.5) * Math.Cos(ToRAD(parent.Angle - 100)), Y() - ScaleConstr(1.5) * Math.Sin(ToRAD(parent.Angle)) - ScaleConstr(1.5) * Math.Sin(ToRAD(parent.Angle - 100))), ToRAD(parent.Angle + 165), Settings.hulpcolor, 20)
 
-                React__v04._00.Draw.DrawstringAtAngleDist(dPanel(), "Evenwicht momenten links", New Point(CInt(X() - ScaleConstr(1.5) * Math.Cos(ToRAD(parent.Angle))) + ScaleConstr(1.5) * Math.Cos(ToRAD(parent.Angle + 80)), Y() + ScaleConstr(1.5) * Math.Sin(ToRAD(parent.Angle)) - ScaleConstr(1.5) * Math.Sin(ToRAD(parent.Angle + 80))), ToRAD(50 + parent.Angle), 20, Settings.hulpcolor, 0, 0, False)
-
                 React__v04._00.Draw.DrawstringAtAngleDist(dPanel(), "Evenwicht momenten rechts", New Point(CInt(X() + ScaleConstr(1.5) * Math.Cos(ToRAD(parent.Angle))) - ScaleConstr(1.5) * Math.Cos(ToRAD(parent.Angle + 100)), Y() - ScaleConstr(1.5) * Math.Sin(ToRAD(parent.Angle)) + ScaleConstr(1.5) * Math.Sin(ToRAD(parent.Angle + 100))), ToRAD(50 + parent.Angle + 180), 20, Settings.hulpcolor, 0, 0, False)
             End If
 
@@ -157,7 +155,7 @@ Public Class ScharnierPunt
         For i = row To MyMath.matrix.Count - 1
             MyMath.matrix.Item(i).Item(k) = Distance
         Next
-        If (From obj In parent.objects.OfType(Of InklemmingEind)()).Count > 0 Then
+        If parent.objects.OfType(Of InklemmingEind)().Count > 0 Then
 
             For i = k To MyMath.matrix.Count
                 MyMath.matrix.Item(MyMath.matrix.Count - 1).Item(i) = 1

@@ -272,7 +272,7 @@ Module Settings
 
     Public Function SmallTextSize() As Integer
         ' CInt rounds half to even, so 10 gives 5 but 9 gives 4.
-        Return CInt(baseTextSize * 1 / 2)
+        Return CInt(baseTextSize / 2)
     End Function
 
     Public Function Font(ByRef scaledTextSize As Double) As Font

@@ -36,13 +36,13 @@ Public MustInherit Class Shape
     ''' Shapes that do not override these calculations show "0".
     ''' </summary>
     Public Overridable Function GetACalculation() As String
-        Return 0
+        Return "0"
     End Function
     Public Overridable Function GetIxCalculation() As String
-        Return 0
+        Return "0"
     End Function
     Public Overridable Function GetIyCalculation() As String
-        Return 0
+        Return "0"
     End Function
     Public Overridable Sub AddToGTable()
         TraagheidsmomentForm.GxTable1.Addrow(Me)
@@ -268,7 +268,6 @@ Public MustInherit Class Shape
     ''' shape back onto its parent.
     ''' </summary>
     Public Overridable Sub MoveOnParent(ByRef prevx As Double, ByRef prevy As Double)
-        Dim prevoffset As Integer = offset
         PrepareStretchMove(prevx, prevy)
         Dim dist As Double = GetMoveDistance(prevx, prevy)
         ChangeSize(dist)
@@ -311,7 +310,6 @@ Public MustInherit Class Shape
         Next
     End Sub
     Public Overridable Sub Stretch(ByRef prevx As Double, ByRef prevy As Double)
-        Dim prevoffset As Integer = offset
 
         PrepareStretchMove(prevx, prevy)
 
@@ -421,7 +419,6 @@ Public MustInherit Class Shape
                 If HasChangedCTRLALT(dimsize, offset, adjust, 1) Then
                     dpanel.RememberMousePosition()
                 End If
-                Exit Select
             Case Side.up
                 ' Dragging the top edge changes height with sign -1. A root shape shifts its
                 ' startpoint by the same amount so its bottom stays put. A child on a left or

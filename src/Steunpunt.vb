@@ -234,12 +234,7 @@ Public MustInherit Class Steunpunt
 
         For i = index To index + 2
             sps(i).DrawSteunpunt(clapeyronDPanel, constructionColor, sps(i).X - clapeyronDPanel.Left, starty, "M" & sps(i).Name)
-            If i = 0 Or i = sps.Count - 1 Then
-                momenten(i).DrawClapMoment(i - index, starty)
-            Else
-                momenten(i).DrawClapMoment(i - index, starty)
-
-            End If
+            momenten(i).DrawClapMoment(i - index, starty)
 
         Next
         offset = 0

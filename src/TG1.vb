@@ -48,7 +48,6 @@ Public Class TG1
     Public Sub New(ByRef s As Steunpunt(), ByRef F As Puntkracht)
         MyBase.New(F.parent)
         Fline = CreateFline(F)
-        myText = F.GetWrittenVComponent
         sps = s
     End Sub
     Public Sub New(ByRef s As Steunpunt())

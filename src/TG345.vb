@@ -119,8 +119,6 @@ Public Class TG3
         MyBase.New(force.parent, inkl)
         Fline = CreateFline(force)
 
-        myText = force.GetWrittenVComponent
-
 
         ' A load past the span end is drawn at the end with dist = span, so no tip segment
         ' follows.

@@ -11,7 +11,7 @@ Public Class Tutorial
     ''' </summary>
     Private picbox(2) As PictureBox
     Private Sub Tutorial_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim imagesSub As New List(Of Image)
+        Dim imagesSub As List(Of Image)
         picbox(0) = PictureBox1
         picbox(1) = PictureBox2
         picbox(2) = PictureBox3

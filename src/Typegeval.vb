@@ -52,13 +52,11 @@ Public MustInherit Class Typegeval
     Public Function CreateFline(ByRef force As Puntkracht) As ArrowLine
         ' X is made relative to the panel by subtracting its Left; y follows the beam line.
         Dim Fline As ArrowLine = New ArrowLine(force.myArrow.x - bresseDPanel.Left, myLine.y)
-        Fline.angle = force.myArrow.vComp.angle
         Fline.Size = force.myArrow.vComp.Size
         ' The arrow always ends up at 90 degrees; the sign of Size carries the direction, kept
         ' when the vertical component points at 90 and negated otherwise.
         Fline.angle = 90
         If force.myArrow.vComp.angle = 90 Then
-            Fline.angle = 90
             Fline.Size = force.myArrow.vComp.Size
         Else
             Fline.Size = -force.myArrow.vComp.Size

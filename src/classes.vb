@@ -297,7 +297,6 @@ Public Class LReaction
         End Set
     End Property
     Sub DrawValue(ByRef c As Color, ByRef eenheid As String)
-        Dim b = New SolidBrush(c)
         ' The label shows only the magnitude; the direction is carried by where it is drawn.
         Dim text = Name() & "=" & Math.Abs(R3(Size)) & eenheid
         If Size > 0 Then
@@ -307,7 +306,6 @@ Public Class LReaction
         Else
             DrawstringAtAngleDist(NTMConstr.DPanel, text, Startpoint, AngleRAD - Math.PI, ScaleObj(-Size), reactionColor, 0, 0, False)
         End If
-        b.Dispose()
     End Sub
 End Class
 Public Class EReaction
@@ -336,9 +334,7 @@ Public Class EReaction
         End If
     End Function
     Sub DrawValue(ByRef c As Color, ByRef eenheid As String)
-        Dim b = New SolidBrush(c)
         Dim text = Name() & "=" & Math.Abs(R3(Size)) & eenheid
         DrawstringAtAngleDist(NTMConstr.DPanel, text, Startpoint, AngleRAD, ScaleObj(Size), reactionColor, 0, 0, False)
-        b.Dispose()
     End Sub
 End Class

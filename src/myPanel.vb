@@ -127,9 +127,7 @@ Public MustInherit Class myPanel
         ' drawn on the construction panel, not necessarily on this one.
         While lineX < My.Computer.Screen.WorkingArea.Width
             lineX += 100
-            With DataManager.NTMConstr.DPanel
-                Draw.DrawDottedLine(DataManager.NTMConstr.DPanel, Color.LightBlue, New Point(lineX, 0), New Point(lineX, My.Computer.Screen.WorkingArea.Height))
-            End With
+            Draw.DrawDottedLine(DataManager.NTMConstr.DPanel, Color.LightBlue, New Point(lineX, 0), New Point(lineX, My.Computer.Screen.WorkingArea.Height))
         End While
     End Sub
 
