@@ -41,7 +41,7 @@ Module Clapeyron
         ' momenten is indexed in step with sps. Fictional supports get no printed moment.
         For i = 0 To sps.Count - 1
             If Not TypeOf sps(i) Is FictionalRol Then
-                AddCalculationText("          " & momenten(i).Name & "=" & momenten(i).valuetext & vbNewLine, Color.White)
+                AddCalculationText("          " & momenten(i).Name & "=" & momenten(i).ValueText & vbNewLine, Color.White)
             End If
         Next i
 

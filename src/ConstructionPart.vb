@@ -589,10 +589,10 @@ Public Class ConstructionPart
         For i = 0 To objects.Count - 1
             If i = 0 Then 'eerste getal van startpunt naar het eerste object
                 If objects.First.distance > 0 Then _
-                    ParentConstr.DPanel.drawstringAtAngleDist(MyMath.R3(objects.First.distance) & "m", myline.Startpoint, myline.AngleRAD(), Me.ScaleConstr(objects(i).Distance / 2), Settings.distanceColor, 0, -20)
+                    ParentConstr.DPanel.DrawstringAtAngleDist(MyMath.R3(objects.First.distance) & "m", myline.Startpoint, myline.AngleRAD(), Me.ScaleConstr(objects(i).Distance / 2), Settings.distanceColor, 0, -20)
             Else
                 If objects(i).Distance > objects(i - 1).Distance Then
-                    ParentConstr.DPanel.drawstringAtAngleDist(MyMath.R3(objects(i).Distance - objects(i - 1).Distance) & "m", myline.Startpoint, myline.AngleRAD(), Me.ScaleConstr((objects(i).Distance + objects(i - 1).Distance) / 2), Settings.distanceColor, 0, -20)
+                    ParentConstr.DPanel.DrawstringAtAngleDist(MyMath.R3(objects(i).Distance - objects(i - 1).Distance) & "m", myline.Startpoint, myline.AngleRAD(), Me.ScaleConstr((objects(i).Distance + objects(i - 1).Distance) / 2), Settings.distanceColor, 0, -20)
                 End If
             End If
         Next
@@ -605,10 +605,10 @@ Public Class ConstructionPart
     Sub DrawExtraDistances()
         ' With no objects, the whole length is labelled at the middle of the line.
         If objects.Count = 0 Then
-            ParentConstr.DPanel.drawstringAtAngleDist(MyMath.R3(size) & "m", myline.Startpoint, myline.AngleRAD(), Me.ScaleConstr(Me.size / 2), Settings.distanceColor)
+            ParentConstr.DPanel.DrawstringAtAngleDist(MyMath.R3(size) & "m", myline.Startpoint, myline.AngleRAD(), Me.ScaleConstr(Me.size / 2), Settings.distanceColor)
         Else
             If objects.Last.distance < size() Then
-                ParentConstr.DPanel.drawstringAtAngleDist(MyMath.R3(size - objects.Last.distance) & "m", myline.Startpoint, myline.AngleRAD(), Me.ScaleConstr((objects.Last.distance + Me.size) / 2), Settings.distanceColor)
+                ParentConstr.DPanel.DrawstringAtAngleDist(MyMath.R3(size - objects.Last.distance) & "m", myline.Startpoint, myline.AngleRAD(), Me.ScaleConstr((objects.Last.distance + Me.size) / 2), Settings.distanceColor)
             End If
         End If
     End Sub

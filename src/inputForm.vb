@@ -83,44 +83,44 @@ Public Class InputForm
 		If ongeldig.Visible Then Exit Sub
 		If TAngle.Visible Then
 			' A lone minus sign is taken as 0.
-			If TAngle.Text = "-" Then TAngle.text = "0"
+			If TAngle.Text = "-" Then TAngle.Text = "0"
 			' The change is recorded before the assignment, so it captures the old angle.
-			obj.ParentConstr.DPanel.AddChange(New AngleChange(obj, obj.Angle, StringToDouble(TAngle.text)))
+			obj.ParentConstr.DPanel.AddChange(New AngleChange(obj, obj.Angle, StringToDouble(TAngle.Text)))
             obj.Angle = StringToDouble(TAngle.Text)
             If TypeOf obj Is ConstructionPart Then partsNeedRecalculation = True
 		End If
 		If TSize.Visible Then
-			If TSize.Text = "-" Then TSize.text = "0"
-			obj.ParentConstr.DPanel.AddChange(New SizeChange(obj, obj.size, StringToDouble(TSize.text)))
+			If TSize.Text = "-" Then TSize.Text = "0"
+			obj.ParentConstr.DPanel.AddChange(New SizeChange(obj, obj.Size, StringToDouble(TSize.Text)))
 			If TypeOf obj Is ConstructionPart Then
 				' The old size and each attached object's distance are stored before resize runs,
-				' so saveSizeChanges sees the pre-edit values.
-				obj.oldsize = obj.size
+				' so SaveSizeChanges sees the pre-edit values.
+				obj.oldsize = obj.Size
 				For Each o As ConstructionObject In CType(obj, ConstructionPart).objects
 					o.oldDistance = o.Distance
 				Next
 				obj.Resize(StringToDouble(TSize.Text))
-                CType(obj,ConstructionPart).saveSizeChanges
+                CType(obj, ConstructionPart).SaveSizeChanges()
 				partsNeedRecalculation = True
 			Else
-                obj.size = StringToDouble(TSize.text)
+                obj.Size = StringToDouble(TSize.Text)
             End If
 		End If
 		If TSize2.Visible Then
-			If TSize2.Text = "-" Then TSize2.text = "0"
+			If TSize2.Text = "-" Then TSize2.Text = "0"
 			' TSize2 and TDistance2 are shown only for PuntkrachtVerdeeld, so this cast holds.
-			obj.ParentConstr.DPanel.AddChange(New SizeChange(CType(obj, PuntkrachtVerdeeld).anderePuntkracht, CType(obj, PuntkrachtVerdeeld).anderePuntkracht.Size, StringToDouble(TSize2.text)))
-        CType(obj, PuntkrachtVerdeeld).anderePuntkracht.Size = StringToDouble(TSize2.text)
+			obj.ParentConstr.DPanel.AddChange(New SizeChange(CType(obj, PuntkrachtVerdeeld).anderePuntkracht, CType(obj, PuntkrachtVerdeeld).anderePuntkracht.Size, StringToDouble(TSize2.Text)))
+        CType(obj, PuntkrachtVerdeeld).anderePuntkracht.Size = StringToDouble(TSize2.Text)
 		End If
 		If TDistance.Visible Then
-			If TDistance.Text = "-" Then TDistance.text = "0"
-			obj.ParentConstr.DPanel.AddChange(New DistanceChange(obj, CType(obj, ConstructionObject).Distance, StringToDouble(TDistance.text)))
-			CType(obj, ConstructionObject).Distance = StringToDouble(TDistance.text)
+			If TDistance.Text = "-" Then TDistance.Text = "0"
+			obj.ParentConstr.DPanel.AddChange(New DistanceChange(obj, CType(obj, ConstructionObject).Distance, StringToDouble(TDistance.Text)))
+			CType(obj, ConstructionObject).Distance = StringToDouble(TDistance.Text)
 		End If
 		If TDistance2.Visible Then
-			If TDistance2.Text = "-" Then TDistance2.text = "0"
-			obj.ParentConstr.DPanel.AddChange(New DistanceChange(CType(obj, PuntkrachtVerdeeld).anderePuntkracht, CType(obj, PuntkrachtVerdeeld).anderePuntkracht.Distance, StringToDouble(TDistance2.text)))
-			CType(obj, PuntkrachtVerdeeld).anderePuntkracht.Distance = StringToDouble(TDistance2.text)
+			If TDistance2.Text = "-" Then TDistance2.Text = "0"
+			obj.ParentConstr.DPanel.AddChange(New DistanceChange(CType(obj, PuntkrachtVerdeeld).anderePuntkracht, CType(obj, PuntkrachtVerdeeld).anderePuntkracht.Distance, StringToDouble(TDistance2.Text)))
+			CType(obj, PuntkrachtVerdeeld).anderePuntkracht.Distance = StringToDouble(TDistance2.Text)
 		End If
 		' EndChange runs once, after all field edits from this dialog have been recorded.
 		obj.ParentConstr.DPanel.EndChange
