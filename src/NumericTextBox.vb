@@ -237,7 +237,8 @@ Public Class DistanceTextBox : Inherits InputFormTextBox
                 Return False
             End If
             Me.ForeColor = Color.Black
-            ' The length check runs on leaving the box too, so its warning stays until the value is corrected.
+            ' The length check runs on leaving the box too, so its warning stays until the value
+            ' is corrected.
             CheckDistance()
             Return True
         End If

@@ -291,8 +291,8 @@ Public Class TraagheidsmomentForm
         Dim minTop As Integer
 
         For Each s As Shape In Shapes
-            ' minLeft and minTop start at 0, so only negative Left or Top values count. For example, Left =
-            ' -30 gives MoveBase(-30, 0), which shifts the base +30.
+            ' minLeft and minTop start at 0, so only negative Left or Top values count. For example,
+            ' Left = -30 gives MoveBase(-30, 0), which shifts the base +30.
             minLeft = Math.Min(minLeft, s.Left)
             minTop = Math.Min(minTop, s.Top)
         Next
